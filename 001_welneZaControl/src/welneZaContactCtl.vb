@@ -207,9 +207,9 @@ Public Class welneZaContactCtl
                                 .IsPrivate = False
                             End If
                         Case "cat_id"
-                        Case "last_mod"
+                        Case "modtime"
                             ' The server time is shifted by ServerTimeOffset minutes. For
-                            ' example, with an offset of 60, a last_mod of 10:00 becomes 11:00
+                            ' example, with an offset of 60, a modtime of 10:00 becomes 11:00
                             ' in LastModeGW.
                             .LastModeGW = CDate(actObjectEntry.Value)
                             .LastModeGW = .LastModeGW.AddMinutes(ServerTimeOffset)

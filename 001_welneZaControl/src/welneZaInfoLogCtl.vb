@@ -32,21 +32,21 @@ Public Class welneZaInfoLogCtl
             ' Both types run the same search; the type filter is applied in AssembleCollection.
             ' Any other type returns an empty collection.
             Select Case peGWType
-                Case welneZaBase.welneZaItemType.InfoLogMemo
+                Case welneZaBase.welneZaItemType.welneZaNote
                     arrResponse = InfoLogSearch(xmlPara)
-                    colReturn = AssembleCollection(arrResponse, welneZaBase.welneZaItemType.InfoLogMemo, True)
+                    colReturn = AssembleCollection(arrResponse, welneZaBase.welneZaItemType.welneZaNote, True)
 
-                Case welneZaBase.welneZaItemType.InfoLogTask
+                Case welneZaBase.welneZaItemType.welneZaToDo
                     arrResponse = InfoLogSearch(xmlPara)
-                    colReturn = AssembleCollection(arrResponse, welneZaBase.welneZaItemType.InfoLogTask, True)
+                    colReturn = AssembleCollection(arrResponse, welneZaBase.welneZaItemType.welneZaToDo, True)
 
             End Select
             Return colReturn
         Catch ex As Exception
             ' If the error handlers return, the function ends without a Return and the caller gets
             ' Nothing.
-            RaiseWarning(ControlSource.welneZaInfoLogCtl, "Error in Source/function: welneZaInfoLogCtl/GetAllBase")
-            RaiseCriticalErr(ControlSource.welneZaInfoLogCtl, ex.Message)
+            RaiseWarning(0, "Error in Source/function: welneZaInfoLogCtl/GetAllBase")
+            RaiseCriticalErr(0, ex.Message)
         End Try
     End Function
     ''' <summary>
@@ -96,8 +96,8 @@ Public Class welneZaInfoLogCtl
             Next
             Return colReturn
         Catch ex As Exception
-            RaiseWarning(ControlSource.welneZaInfoLogCtl, "Error in Source/function: welneZaInfoLogCtl/AssembleCollection")
-            RaiseCriticalErr(ControlSource.welneZaInfoLogCtl, ex.Message)
+            RaiseWarning(0, "Error in Source/function: welneZaInfoLogCtl/AssembleCollection")
+            RaiseCriticalErr(0, ex.Message)
         End Try
 
     End Function
@@ -188,8 +188,8 @@ Public Class welneZaInfoLogCtl
 
             Return welneZaInfoLog
         Catch ex As Exception
-            RaiseWarning(ControlSource.welneZaInfoLogCtl, "Error in Source/function: welneZaInfoLogCtl/AssembleItem")
-            RaiseCriticalErr(ControlSource.welneZaInfoLogCtl, ex.Message)
+            RaiseWarning(0, "Error in Source/function: welneZaInfoLogCtl/AssembleItem")
+            RaiseCriticalErr(0, ex.Message)
         End Try
 
     End Function
@@ -202,7 +202,7 @@ Public Class welneZaInfoLogCtl
 
         Try
             Select Case peGWItem.ItemType
-                Case welneZa.Items.welneZaBase.welneZaItemType.InfoLogMemo
+                Case welneZa.Items.welneZaBase.welneZaItemType.welneZaNote
                     With peGWItem
                         xmlPara.Add("info_id", .eGWID)
                         xmlPara.Add("type", "note")
@@ -213,7 +213,7 @@ Public Class welneZaInfoLogCtl
                     End With
 
 
-                Case welneZa.Items.welneZaBase.welneZaItemType.InfoLogTask
+                Case welneZa.Items.welneZaBase.welneZaItemType.welneZaToDo
                     With peGWItem
                         xmlPara.Add("info_id", .eGWID)
                         xmlPara.Add("type", "task")
@@ -231,8 +231,8 @@ Public Class welneZaInfoLogCtl
                             xmlPara.Add("access", "public")
                         End If
 
-                        xmlPara.Add("startDate", .StartDate)
-                        xmlPara.Add("endDate", .EndDate)
+                        xmlPara.Add("startdate", .StartDate)
+                        xmlPara.Add("enddate", .EndDate)
 
                         xmlPara.Add("planned_time", .PlannedWork.ToString)
                         xmlPara.Add("used_time", .ActualWork.ToString)
@@ -274,8 +274,8 @@ Public Class welneZaInfoLogCtl
             Return peGWItem
 
         Catch ex As Exception
-            RaiseWarning(ControlSource.welneZaInfoLogCtl, "Error in Source/function: welneZaInfoLogCtl/SubmitItem")
-            RaiseCriticalErr(ControlSource.welneZaInfoLogCtl, ex.Message)
+            RaiseWarning(0, "Error in Source/function: welneZaInfoLogCtl/SubmitItem")
+            RaiseCriticalErr(0, ex.Message)
         End Try
 
     End Function
@@ -292,8 +292,8 @@ Public Class welneZaInfoLogCtl
 
             Return InfoLogDelete(pinteGWID)
         Catch ex As Exception
-            RaiseWarning(ControlSource.welneZaInfoLogCtl, "Error in Source/function: welneZaInfoLogCtl/DelItem")
-            RaiseCriticalErr(ControlSource.welneZaInfoLogCtl, ex.Message)
+            RaiseWarning(0, "Error in Source/function: welneZaInfoLogCtl/DelItem")
+            RaiseCriticalErr(0, ex.Message)
         End Try
 
     End Function
@@ -313,8 +313,8 @@ Public Class welneZaInfoLogCtl
                 Return AssembleItem(CType(xmlResponse, CookComputing.XmlRpc.XmlRpcStruct))
             End If
         Catch ex As Exception
-            RaiseWarning(ControlSource.welneZaInfoLogCtl, "Error in Source/function: welneZaInfoLogCtl/GetItem")
-            RaiseCriticalErr(ControlSource.welneZaInfoLogCtl, ex.Message)
+            RaiseWarning(0, "Error in Source/function: welneZaInfoLogCtl/GetItem")
+            RaiseCriticalErr(0, ex.Message)
         End Try
     End Function
 

@@ -1,6 +1,6 @@
 Imports welneZa.Items
 Imports Microsoft.VisualBasic
-Imports OL = Outlook
+Imports OL = Microsoft.Office.Interop.Outlook
 
 ''' <summary>
 ''' Helpers that compare sync timestamps between a mail client item and its groupware
@@ -61,9 +61,9 @@ Public Class welneZaUtils
             ' Only notes and to-dos get a BaseType. Any other ItemType leaves BaseType at its
             ' default value.
             Select Case peGWItem.ItemType
-                Case welneZaInfoLog.InfoLogType.welneZaNote
+                Case welneZaBase.welneZaItemType.welneZaNote
                     lBase.BaseType = welneZaBase.welneZaItemType.welneZaNote
-                Case welneZaInfoLog.InfoLogType.welneZaToDo
+                Case welneZaBase.welneZaItemType.welneZaToDo
                     lBase.BaseType = welneZaBase.welneZaItemType.welneZaToDo
             End Select
         End With
@@ -205,7 +205,7 @@ Public Class welneZaConvert
         With lContact
             .HomeAdrCity = poContact.HomeAddressCity
             .HomeAdrState = poContact.HomeAddressState
-            .HomeAdrStreet = poContact.HomeAddress
+            .HomeAdrStreet = poContact.HomeAddressStreet
             .HomeAdrZip = poContact.HomeAddressPostalCode
             .HomeAdrCountry = poContact.HomeAddressCountry
             .HomeEmail = poContact.Email1Address
@@ -354,14 +354,14 @@ Public Class welneZaConvert
             Select Case poRecurPat.RecurrenceType
                 Case OL.OlRecurrenceType.olRecursDaily
                     .Interval = poRecurPat.Interval
-                    .DateType = welneZaRecurrence.RecurType.welneZaDaily
+                    .DateType = welneZaRecurrence.RecurType.Daily
                 Case OL.OlRecurrenceType.olRecursWeekly
-                    .DateType = welneZaRecurrence.RecurType.welneZaWeekly
+                    .DateType = welneZaRecurrence.RecurType.Weekly
                     .Interval = poRecurPat.Interval
                     'Outlook uses the same assignment to the same days as ws
                     .DayPattern = poRecurPat.DayOfWeekMask
                 Case OL.OlRecurrenceType.olRecursMonthly
-                    .DateType = welneZaRecurrence.RecurType.welneZaMonthlyByDate
+                    .DateType = welneZaRecurrence.RecurType.MonthlyByDate
                     .PatStartDate = poRecurPat.PatternStartDate
                     .Interval = poRecurPat.Interval
                 ' Only a warning is raised here. DateType stays at its default, and execution
@@ -369,7 +369,7 @@ Public Class welneZaConvert
                 Case OL.OlRecurrenceType.olRecursMonthNth
                     RaiseEvent WarningErr(gstrRecurCantConvertOutlookNthMonth)
                 Case OL.OlRecurrenceType.olRecursYearly
-                    .DateType = welneZaRecurrence.RecurType.welneZaYearly
+                    .DateType = welneZaRecurrence.RecurType.Yearly
                     .Interval = poRecurPat.Interval
                     .PatStartDate = poRecurPat.PatternStartDate
                 ' Unlike the Nth-month case, this returns before the pattern dates are copied.
@@ -384,7 +384,6 @@ Public Class welneZaConvert
             ' Reached by every recurrence type except yearly Nth, including the unconverted
             ' Nth-month case.
             .PatStartDate = poRecurPat.PatternStartDate
-            .PatEndDate = poRecurPat.PatternEndDate
         End With
         Return lRecurrence
     End Function
@@ -392,7 +391,7 @@ Public Class welneZaConvert
     ''' <summary>
     ''' Writes the server rule onto the appointment's own recurrence pattern and returns that
     ''' pattern's parent item. Getting the pattern makes the appointment recurring in Outlook,
-    ''' even when the rule is welneZaNoRecur. Nothing is saved in this method.
+    ''' even when the rule is None. Nothing is saved in this method.
     ''' </summary>
     Public Function ConvertRecurrence(ByVal pegwRecur As welneZaRecurrence, ByVal poItem As OL.AppointmentItem) As OL.AppointmentItem
         poItem = ConvRecur(poItem.GetRecurrencePattern, pegwRecur).Parent
@@ -409,26 +408,26 @@ Public Class welneZaConvert
 
         With poRecur
             Select Case peGWrecur.DateType
-                Case welneZaRecurrence.RecurType.welneZaDaily
+                Case welneZaRecurrence.RecurType.Daily
                     .RecurrenceType = OL.OlRecurrenceType.olRecursDaily
                     ' An interval of zero keeps whatever interval the pattern already had.
                     If peGWrecur.Interval <> 0 Then
                         .Interval = peGWrecur.Interval
                     End If
-                Case welneZaRecurrence.RecurType.welneZaMonthlyByDate
+                Case welneZaRecurrence.RecurType.MonthlyByDate
                     .RecurrenceType = OL.OlRecurrenceType.olRecursMonthly
                     .DayOfMonth = peGWrecur.DayOfMonth
                     If peGWrecur.Interval <> 0 Then
                         .Interval = peGWrecur.Interval
                     End If
-                Case welneZaRecurrence.RecurType.welneZaMonthlyByDay
+                Case welneZaRecurrence.RecurType.MonthlyByDay
                     ' No Return follows the warning. The recurrence type stays unchanged, but
                     ' the times and end date below are still applied.
                     RaiseEvent WarningErr(gstrRecurCantConverteGWMonthlyByDay)
                     'You can not get number of week from eGroupware so 
                     'no way to convert
 
-                Case welneZaRecurrence.RecurType.welneZaWeekly
+                Case welneZaRecurrence.RecurType.Weekly
                     .RecurrenceType = OL.OlRecurrenceType.olRecursWeekly
                     If peGWrecur.Interval <> 0 Then
                         .Interval = peGWrecur.Interval
@@ -436,7 +435,7 @@ Public Class welneZaConvert
                     'Assing the same mask to the days
                     .DayOfWeekMask = peGWrecur.DayPattern
 
-                Case welneZaRecurrence.RecurType.welneZaYearly
+                Case welneZaRecurrence.RecurType.Yearly
                     .RecurrenceType = OL.OlRecurrenceType.olRecursYearly
                     If peGWrecur.Interval <> 0 Then
                         .DayOfMonth = peGWrecur.DayOfMonth
@@ -444,7 +443,7 @@ Public Class welneZaConvert
                     .MonthOfYear = peGWrecur.MonthOfYear
 
                 ' Returns before the start time, end time and end date are touched.
-                Case welneZaRecurrence.RecurType.welneZaNoRecur
+                Case welneZaRecurrence.RecurType.None
                     Return poRecur
             End Select
             .StartTime = peGWrecur.StartTime

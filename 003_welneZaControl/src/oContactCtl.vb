@@ -55,6 +55,7 @@ nearMissRetry:
 				.HomeAddressState = peGWItem.HomeAdrState
 				.HomeAddressStreet = peGWItem.HomeAdrStreet
 				.HomeAddressPostalCode = peGWItem.HomeAdrZip
+				.HomeAddressCountry = peGWItem.HomeAdrCountry
 				' Home e-mail goes to Email1 and organisation e-mail to Email2.
 				.Email1Address = peGWItem.HomeEmail
 				.Email1AddressType = peGWItem.HomeEmailType
@@ -62,6 +63,7 @@ nearMissRetry:
 				.FullName = peGWItem.NameFull
 				.FirstName = peGWItem.NameGiven
 				.MiddleName = peGWItem.NameMiddle
+				.LastName = peGWItem.NameFamily
 				.Title = peGWItem.NamePrefix
 				.Suffix = peGWItem.NameSuffix
 				.Body = peGWItem.Note

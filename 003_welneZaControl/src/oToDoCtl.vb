@@ -119,7 +119,7 @@ Public Class oToDoCtl
                 End Select
 
                 'Dates
-                If Not peGWItem.EndDate = Date.MinValue And peGWItem.StartDate = Date.MinValue Then
+                If Not peGWItem.EndDate = Date.MinValue And Not peGWItem.StartDate = Date.MinValue Then
                     .DueDate = peGWItem.EndDate
                     .StartDate = peGWItem.StartDate
                 Else

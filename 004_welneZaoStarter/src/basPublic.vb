@@ -184,6 +184,34 @@ Friend Module basPublic
         SyncToDo()
     End Sub
 
+    Public Sub SyncCalendar()
+        goCalendarSync.SyncAll()
+    End Sub
+
+    Public Sub SyncContact()
+        goContactSync.SyncAll()
+    End Sub
+
+    Public Sub SyncNotes()
+        goNoteSync.SyncAll()
+    End Sub
+
+    Public Sub SyncToDo()
+        goToDoSync.SyncAll()
+    End Sub
+
+    ''' <summary>
+    ''' Start of the program: Outlook first, then the first-time guide, the version check and the
+    ''' log window as the settings say, and the main window until it closes.
+    ''' </summary>
+    Public Sub Main()
+        goApp = CreateObject("Outlook.Application")
+        If Not gSettings.NotFirstTime Then frmFirstTime1.DefInstance.Show()
+        If gSettings.CheckForNewVersion Then CheckForNewVersion()
+        If gSettings.StartupShowLog Then frmLog.DefInstance.Show()
+        Application.Run(frmMain.DefInstance)
+    End Sub
+
     ''' <summary>
     ''' Only the calendar and contact syncs are told to cancel here.
     ''' </summary>

@@ -268,11 +268,11 @@ nextintCount:
                     enuOverwrite = meGWUtil.WitchIsNewest(oTmpBase, oTmpBase2, oBase.LastSync)
 
                     Select Case enuOverwrite
-                        Case welneZaUtils.welneZaNewestItem.OverwriteeGroupware
+                        Case welneZaUtils.welneZaNewestItem.OutlookNewest
                             UpdateeGW(moCtl.GetItem(oTmpBase.EntryID, True))
-                        Case welneZaUtils.welneZaNewestItem.OverwriteOutlook
+                        Case welneZaUtils.welneZaNewestItem.eGroupwareNewest
                             UpdateOutlook(meGWCtl.GetItem(oTmpBase2.eGWID))
-                        Case welneZaUtils.welneZaNewestItem.OverwriteConflict
+                        Case welneZaUtils.welneZaNewestItem.BothNewest
                             'Both has been modetified
                             AddToLog("Both items has been updated since last sync, user has to decide what to do. ID: " & oTmpBase2.eGWID, LogLevel.Info)
                             oOverwrite = New frmOverwriteDialog
@@ -289,7 +289,7 @@ nextintCount:
                                 Case clsUtils.genuOverwrite.OverwriteNothing
                                     AddToLog("User as decided not to update anything, leaving eGroupware and Outlook out of sync!", LogLevel.Info)
                             End Select
-                        Case welneZaUtils.welneZaNewestItem.OverwriteNothing
+                        Case welneZaUtils.welneZaNewestItem.NoNewest
                             AddToLog("No update necessary for item with ID: " & oTmpBase2.eGWID, LogLevel.Info)
                     End Select
                 End If

@@ -294,15 +294,15 @@ LABEL_Cont_01:
                         ' Do update check
 
                         Select Case meGWUtil.WitchIsNewest(oTmpoItem, oTmpeGWItem, oSyncedItem.LastSync)
-                            Case welneZaUtils.welneZaNewestItem.OutlookIsNewest
+                            Case welneZaUtils.welneZaNewestItem.OutlookNewest
                                 'Update welneZa
                                 UpdateeGW(moCtl.GetItem(oTmpoItem.EntryID, True))
 
-                            Case welneZaUtils.welneZaNewestItem.welneZaIsNewest
+                            Case welneZaUtils.welneZaNewestItem.eGroupwareNewest
                                 'Update Outlook
                                 UpdateOutlook(meGWCtl.GetItem(oTmpeGWItem.eGWID))
 
-                            Case welneZaUtils.welneZaNewestItem.BothChanged
+                            Case welneZaUtils.welneZaNewestItem.BothNewest
                                 'Don't update anything, just log it!
                                 AddToLog("Both items has been updated since last sync, user has to decide what to do. ID: " & oTmpeGWItem.eGWID, LogLevel.Info)
 
@@ -325,7 +325,7 @@ LABEL_Cont_01:
                                         Exit Select
                                 End Select
 
-                            Case welneZaUtils.welneZaNewestItem.SyncNotNeeded
+                            Case welneZaUtils.welneZaNewestItem.NoNewest
                                 'Don't update anything, a sync is not needed either way
                                 AddToLog("No update necessary for item with ID: " & oTmpeGWItem.eGWID, LogLevel.Info)
                         End Select

@@ -103,7 +103,7 @@ Public Class clsNoteSync
             AddToLog("Getting items ID's, and dates from eGroupware, this could be a while", LogLevel.Info)
             ' Only id, uid and modtime are fetched, which is enough to find additions, removals
             ' and changes without loading every full note.
-            mcolOrgeGWItems = meGWCtl.GetAllBase(welneZaBase.welneZaItemType.welneZaSystemNote, uudID)
+            mcolOrgeGWItems = meGWCtl.GetAllBase(welneZaBase.welneZaItemType.welneZaNote, uudID)
             ' colItems and mcolOrgeGWItems are the same Collection object, so removals made by
             ' DelFromeGW also show up in colItems.
             colItems = mcolOrgeGWItems
@@ -212,9 +212,9 @@ Public Class clsNoteSync
                         Select Case wItem
                             Case welneZaUtils.welneZaNewestItem.OutlookNewest
                                 UpdateeGW(moCtl.GetItem(oItem.EntryID, True))
-                            Case welneZaUtils.welneZaNewestItem.welneZaNewest
+                            Case welneZaUtils.welneZaNewestItem.eGroupwareNewest
                                 UpdateOutlook(meGWCtl.GetItem(oBase.eGWID, Nothing))
-                            Case welneZaUtils.welneZaNewestItem.ConflictBoth
+                            Case welneZaUtils.welneZaNewestItem.BothNewest
                                 AddToLog("Both items has been updated since last sync, user has to decide what to do. ID: " & oBase.eGWID, LogLevel.Info)
                                 Dim frmDial As New frmOverwriteDialog
                                 Dim welneZaItem As welneZaInfoLog
@@ -231,7 +231,7 @@ Public Class clsNoteSync
                                     Case clsUtils.genuOverwrite.OverwriteNothing
                                         AddToLog("User as decided not to update anything, leaving eGroupware and Outlook out of sync!", LogLevel.Info)
                                 End Select
-                            Case welneZaUtils.welneZaNewestItem.SameAsBeforeSync
+                            Case welneZaUtils.welneZaNewestItem.NoNewest
                                 AddToLog("No update necessary for item with ID: " & oBase.eGWID, LogLevel.Info)
                         End Select
                     End If

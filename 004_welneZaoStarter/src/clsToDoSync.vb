@@ -139,7 +139,7 @@ Public Class clsToDoSync
             basPublic.AddToLog("Getting items ID's, and dates from eGroupware, this could be a while", basPublic.LogLevel.Info)
             ' Only id, uid and modtime are fetched here. Full items are fetched one at a time
             ' through GetItem, and only when they are needed.
-            mcolOrgeGWItems = meGWCtl.GetAllBase(welneZa.Items.welneZaBase.welneZaItemType.Task, strAttrList)
+            mcolOrgeGWItems = meGWCtl.GetAllBase(welneZa.Items.welneZaBase.welneZaItemType.welneZaToDo, strAttrList)
             ' This is the same collection object, not a copy, so removals made by DelFromeGW show
             ' up here too.
             colOrgeGWItems = mcolOrgeGWItems
@@ -266,11 +266,11 @@ Public Class clsToDoSync
                         'Get the most current part, Outlook or eGroupware
                         struct = meGWUtil.WitchIsNewest(oOutlookItem0, oeGWItem0, oBase.LastSync)
                         Select Case struct
-                            Case welneZaUtils.welneZaNewestItem.Outlook
+                            Case welneZaUtils.welneZaNewestItem.OutlookNewest
                                 UpdateeGW(moCtl.GetItem(oOutlookItem0.EntryID, True))
-                            Case welneZaUtils.welneZaNewestItem.eGroupware
+                            Case welneZaUtils.welneZaNewestItem.eGroupwareNewest
                                 UpdateOutlook(meGWCtl.GetItem(oeGWItem0.eGWID))
-                            Case welneZaUtils.welneZaNewestItem.Both
+                            Case welneZaUtils.welneZaNewestItem.BothNewest
                                 basPublic.AddToLog("Both items has been updated since last sync, user has to decide what to do. ID: " & _
                                 oeGWItem0.eGWID, basPublic.LogLevel.Info)
                                 objeGWToDoOverwriteCtl = New frmOverwriteDialog()
@@ -288,7 +288,7 @@ Public Class clsToDoSync
                                     Case clsUtils.genuOverwrite.OverwriteNothing
                                         basPublic.AddToLog("User as decided not to update anything, leaving eGroupware and Outlook out of sync!", basPublic.LogLevel.Info)
                                 End Select
-                            Case welneZaUtils.welneZaNewestItem.Neither
+                            Case welneZaUtils.welneZaNewestItem.NoNewest
                                 basPublic.AddToLog("No update necessary for item with ID: " & oeGWItem0.eGWID, basPublic.LogLevel.Info)
                         End Select
                     End If

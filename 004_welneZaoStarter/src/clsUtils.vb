@@ -43,13 +43,13 @@ Friend Class clsUtils
         ' Each item type has its own sync file under the user's roaming application data
         ' folder, in the eGWOSync subfolder.
         Select Case Type
-            Case welneZaItemType.welneZaTypeCalendar
+            Case welneZaItemType.welneZaCalendar
                 lcShareFilePath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\eGWOSync\CalendarSync.xml"
-            Case welneZaItemType.welneZaTypeContact
+            Case welneZaItemType.welneZaContact
                 lcShareFilePath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\eGWOSync\ContactSync.xml"
-            Case welneZaItemType.welneZaTypeNote
+            Case welneZaItemType.welneZaNote
                 lcShareFilePath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\eGWOSync\NotesSync.xml"
-            Case welneZaItemType.welneZaTypeTodo
+            Case welneZaItemType.welneZaToDo
                 lcShareFilePath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\eGWOSync\ToDoSync.xml"
         End Select
 

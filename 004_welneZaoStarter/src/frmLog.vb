@@ -54,10 +54,11 @@ Partial Friend Class frmLog
     ''' The Keys text matches only Ctrl+Alt+U exactly; holding Shift as well changes the string.
     ''' </summary>
     Private Sub txtLog_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtLog.KeyDown
-        ' Ctrl+Alt+U solange drücken, dann frmUtils anzeigen.
+        ' Ctrl+Alt+U solange drücken, dann die Utilities der Einstellungen anzeigen.
         If e.KeyData.ToString = "U, Control, Alt" Then
-            frmUtils.DefInstance.Show()
-            frmUtils.DefInstance.Activate()
+            frmSettings.DefInstance.SSTab1.SelectedTab = frmSettings.DefInstance._SSTab1_TabPage4
+            frmSettings.DefInstance.Show()
+            frmSettings.DefInstance.Activate()
         End If
     End Sub
 

@@ -13,6 +13,7 @@ Partial Friend Class frmMain
 	Private components As System.ComponentModel.IContainer
 	Public ToolTip1 As System.Windows.Forms.ToolTip
 	Public WithEvents cmdNotesSyncAll As System.Windows.Forms.Button
+	Public WithEvents cmdToDoSyncAll As System.Windows.Forms.Button
 	Public WithEvents cmdUtils As System.Windows.Forms.Button
 	Public WithEvents cmdCalendarSyncAll As System.Windows.Forms.Button
 	Public WithEvents cmdShowLog As System.Windows.Forms.Button
@@ -33,6 +34,7 @@ Partial Friend Class frmMain
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmMain))
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(components)
         Me.cmdNotesSyncAll = New System.Windows.Forms.Button
+        Me.cmdToDoSyncAll = New System.Windows.Forms.Button
         Me.cmdUtils = New System.Windows.Forms.Button
         Me.cmdCalendarSyncAll = New System.Windows.Forms.Button
         Me.cmdShowLog = New System.Windows.Forms.Button
@@ -61,6 +63,19 @@ Partial Friend Class frmMain
         Me.cmdNotesSyncAll.Size = New System.Drawing.Size(97, 25)
         Me.cmdNotesSyncAll.TabIndex = 9
         Me.cmdNotesSyncAll.Text = "Sync Notes"
+        '
+        'cmdToDoSyncAll
+        '
+        Me.cmdToDoSyncAll.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdToDoSyncAll.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdToDoSyncAll.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdToDoSyncAll.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdToDoSyncAll.Location = New System.Drawing.Point(8, 168)
+        Me.cmdToDoSyncAll.Name = "cmdToDoSyncAll"
+        Me.cmdToDoSyncAll.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdToDoSyncAll.Size = New System.Drawing.Size(97, 25)
+        Me.cmdToDoSyncAll.TabIndex = 11
+        Me.cmdToDoSyncAll.Text = "Sync ToDo's"
         '
         'cmdUtils
         '
@@ -185,6 +200,7 @@ Partial Friend Class frmMain
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ClientSize = New System.Drawing.Size(217, 230)
         Me.Controls.Add(Me.cmdNotesSyncAll)
+        Me.Controls.Add(Me.cmdToDoSyncAll)
         Me.Controls.Add(Me.cmdUtils)
         Me.Controls.Add(Me.cmdCalendarSyncAll)
         Me.Controls.Add(Me.cmdShowLog)

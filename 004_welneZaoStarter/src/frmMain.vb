@@ -53,7 +53,11 @@ Partial Friend Class frmMain
 	End Sub
 
 	Private Sub cmdNotesSyncAll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNotesSyncAll.Click
+		Call basPublic.SyncNotes()
+	End Sub
 
+	Private Sub cmdToDoSyncAll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdToDoSyncAll.Click
+		Call basPublic.SyncToDo()
 	End Sub
 
 	Private Sub cmdShowLog_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdShowLog.Click
@@ -67,7 +71,8 @@ Partial Friend Class frmMain
 	End Sub
 
 	Private Sub cmdUtils_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdUtils.Click
-		Call frmUtils.DefInstance.Show()
+		frmSettings.DefInstance.SSTab1.SelectedTab = frmSettings.DefInstance._SSTab1_TabPage4
+		Call frmSettings.DefInstance.Show()
 	End Sub
 
 	Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

@@ -17,7 +17,7 @@ Public Class welneZaRecurrence
 	Private mintDayPattern As Integer
 	Private mcolExceptions As Collection = New Collection
 	Private mintInterval As Integer
-	Private mdatPatEndDate As Date
+	Private mdatPatEndDate As Date = #12/30/1899#
 	Private menuDateType As RecurType = RecurType.None
 	Private mdatPatDateStart As Date
 
@@ -56,8 +56,8 @@ Public Class welneZaRecurrence
 
 	Public ReadOnly Property NoEndDate() As Boolean
 		Get
-			' 12/30/1899 is the zero date of OLE Automation dates and marks an open-ended pattern.
-			' A never-set Date is 1/1/0001, which does not match.
+			' 12/30/1899 is the zero date of OLE Automation dates and marks an open-ended pattern;
+			' a new rule starts with it.
 			If mdatPatEndDate = #12/30/1899# Then Return True
 			Return False
 		End Get
