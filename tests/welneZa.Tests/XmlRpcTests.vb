@@ -1,0 +1,69 @@
+Imports welneZa.Control
+Imports Xunit
+
+''' <summary>
+''' The XML-RPC client as welneZaSystemCtl uses it, against the eGroupware stand-in.
+''' </summary>
+<Collection("egw")> Public Class XmlRpcTests
+    Private ReadOnly mEnv As TestEnv
+
+    Public Sub New(ByVal env As TestEnv)
+        mEnv = env
+    End Sub
+
+    Private Shared Function LoginInfo(ByVal pstrPassword As String) As welneZaSystemCtl.welneZaLoginInfo
+        Dim oInfo As welneZaSystemCtl.welneZaLoginInfo
+        oInfo.username = "demo"
+        oInfo.password = pstrPassword
+        oInfo.domain = "default"
+        Return oInfo
+    End Function
+
+    <Fact> Public Sub LoginVersionTimeAndLogoutGoOverTheWire()
+        Dim ctl As New welneZaSystemCtl
+        Dim requests As New List(Of String)
+        Dim responses As New List(Of String)
+        AddHandler ctl.RequestedXML, Sub(x, id) requests.Add(id & x)
+        AddHandler ctl.ReponseXML, Sub(x, id) responses.Add(id & x)
+
+        Dim reply = ctl.Login(LoginInfo("guest"), mEnv.Url)
+        Assert.True(ctl.IsloggedIn)
+        Assert.NotEmpty(CStr(reply("sessionid")))
+        Assert.Equal("1.2.007", ctl.welneZaVersion())
+        Dim t = ctl.GetServerTime()
+        Assert.InRange(Math.Abs(t.ServerOffset.TotalSeconds), 0, 5)
+        Assert.True(ctl.Logout().ContainsKey("GOODBYE"))
+        Assert.False(ctl.IsloggedIn)
+
+        Assert.Equal(4, requests.Count)
+        Assert.Contains("<methodName>system.login</methodName>", requests(0))
+        Assert.Contains("sessionid", responses(0))
+        Assert.Equal(requests(3).Substring(0, 36), responses(3).Substring(0, 36))
+    End Sub
+
+    <Fact> Public Sub WrongPasswordAndFaultsAreReported()
+        Dim ctl As New welneZaSystemCtl
+        Dim errors As New List(Of Integer)
+        AddHandler ctl.CriticalErr, Sub(code, text) errors.Add(code)
+
+        Assert.Null(ctl.Login(LoginInfo("wrong"), mEnv.Url))
+        Assert.False(ctl.IsloggedIn)
+        ' Without a session the server answers with a fault, which the control reports.
+        Assert.Null(ctl.welneZaVersion())
+        Assert.Equal(New Integer() {9}, errors.ToArray())
+
+        ctl.Login(LoginInfo("guest"), mEnv.Url)
+        Assert.Null(ctl.CalendarRead(4711))
+        Assert.Equal(10, errors(1))
+        ctl.Logout()
+    End Sub
+
+    <Fact> Public Sub ServerNotRunningRaisesCriticalErr()
+        Dim ctl As New welneZaSystemCtl
+        Dim errors As New List(Of String)
+        AddHandler ctl.CriticalErr, Sub(code, text) errors.Add(text)
+        Assert.Null(ctl.Login(LoginInfo("guest"), "http://127.0.0.1:1/egroupware/xmlrpc.php"))
+        Assert.Single(errors)
+        Assert.False(ctl.IsloggedIn)
+    End Sub
+End Class
