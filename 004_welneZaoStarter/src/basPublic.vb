@@ -206,6 +206,7 @@ Friend Module basPublic
     ''' </summary>
     Public Sub Main()
         goApp = CreateObject("Outlook.Application")
+        frmMain.DefInstance.Show()
         If Not gSettings.NotFirstTime Then frmFirstTime1.DefInstance.Show()
         If gSettings.CheckForNewVersion Then CheckForNewVersion()
         If gSettings.StartupShowLog Then frmLog.DefInstance.Show()
