@@ -104,6 +104,12 @@ Imports Xunit
         Assert.Equal("cid@new.example", ServerContact(ctl, "Cid").HomeEmail)
         Assert.Equal("555-0000", OutlookContact("Dan").BusinessTelephoneNumber)
         Assert.Equal("555-outlook", ServerContact(ctl, "Bob").OrgTel)
+
+        ' Never delete: a contact deleted in Outlook stays on the server.
+        gSettings.DeleteNever = True
+        OutlookContact("Cid").Delete()
+        goContactSync.SyncAll()
+        Assert.Equal("cid@new.example", ServerContact(ctl, "Cid").HomeEmail)
         ctl.Logout()
     End Sub
 
