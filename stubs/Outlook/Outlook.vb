@@ -93,45 +93,45 @@ Namespace Microsoft.Office.Interop.Outlook
 
         ''' <summary>A new, unsaved item; its first Save puts it in its default folder.</summary>
         Public Function CreateItem(ByVal ItemType As OlItemType) As Object
-            Return MakeItem(ItemType).Item
+            Return MakeItem(ItemType)
         End Function
 
         Friend Function Folder(ByVal FolderType As OlDefaultFolders) As MAPIFolder
             Return mFolders(FolderType)
         End Function
 
-        Private Function MakeItem(ByVal ItemType As OlItemType) As ItemState
+        Private Function MakeItem(ByVal ItemType As OlItemType) As OutlookItem
             Select Case ItemType
                 Case OlItemType.olAppointmentItem
-                    Return New AppointmentItem(Me).State
+                    Return New AppointmentItem(Me)
                 Case OlItemType.olContactItem
-                    Return New ContactItem(Me).State
+                    Return New ContactItem(Me)
                 Case OlItemType.olTaskItem
-                    Return New TaskItem(Me).State
+                    Return New TaskItem(Me)
                 Case OlItemType.olNoteItem
-                    Return New NoteItem(Me).State
+                    Return New NoteItem(Me)
             End Select
             Throw New ArgumentException("No such item type: " & ItemType.ToString(), "ItemType")
         End Function
 
-        Friend Sub SaveItem(ByVal State As ItemState)
+        Friend Sub SaveItem(ByVal Item As OutlookItem)
             ' Outlook keeps no null strings: a property set to Nothing reads "" after the Save.
-            For Each lProp As PropertyInfo In StoredProperties(State.Item)
-                If lProp.PropertyType Is GetType(String) AndAlso lProp.GetValue(State.Item, Nothing) Is Nothing Then
-                    lProp.SetValue(State.Item, "", Nothing)
+            For Each lProp As PropertyInfo In StoredProperties(Item)
+                If lProp.PropertyType Is GetType(String) AndAlso lProp.GetValue(Item, Nothing) Is Nothing Then
+                    lProp.SetValue(Item, "", Nothing)
                 End If
             Next
-            If State.EntryID = "" Then
-                State.EntryID = NewEntryID()
-                mFolders(State.DefaultFolder).List.Add(State)
+            If Item.mEntryID = "" Then
+                Item.mEntryID = NewEntryID()
+                mFolders(Item.DefaultFolder).List.Add(Item)
             End If
-            State.LastModificationTime = Now
+            Item.mLastModificationTime = Now
             Write()
         End Sub
 
-        Friend Sub DeleteItem(ByVal State As ItemState)
+        Friend Sub DeleteItem(ByVal Item As OutlookItem)
             For Each lFolder As MAPIFolder In mFolders.Values
-                If lFolder.List.Remove(State) Then
+                If lFolder.List.Remove(Item) Then
                     Write()
                     Return
                 End If
@@ -173,15 +173,15 @@ Namespace Microsoft.Office.Interop.Outlook
             Dim lRoot As XElement = XElement.Load(lPath, LoadOptions.PreserveWhitespace)
             For Each lFolder As KeyValuePair(Of OlDefaultFolders, String) In FolderNames
                 For Each lElement As XElement In lRoot.Elements(lFolder.Value).Elements()
-                    Dim lState As ItemState = MakeItem(CType([Enum].Parse(GetType(OlItemType), "ol" & lElement.Name.LocalName), OlItemType))
-                    lState.EntryID = lElement.Element("EntryID").Value
-                    lState.LastModificationTime = CDate(FromText(lElement.Element("LastModificationTime").Value, GetType(Date)))
-                    ReadProperties(lState.Item, lElement)
+                    Dim lItem As OutlookItem = MakeItem(CType([Enum].Parse(GetType(OlItemType), "ol" & lElement.Name.LocalName), OlItemType))
+                    lItem.mEntryID = lElement.Element("EntryID").Value
+                    lItem.mLastModificationTime = CDate(FromText(lElement.Element("LastModificationTime").Value, GetType(Date)))
+                    ReadProperties(lItem, lElement)
                     Dim lPattern As XElement = lElement.Element("RecurrencePattern")
                     If lPattern IsNot Nothing Then
-                        ReadProperties(DirectCast(lState.Item, AppointmentItem).GetRecurrencePattern(), lPattern)
+                        ReadProperties(DirectCast(lItem, AppointmentItem).GetRecurrencePattern(), lPattern)
                     End If
-                    mFolders(lFolder.Key).List.Add(lState)
+                    mFolders(lFolder.Key).List.Add(lItem)
                 Next
             Next
         End Sub
@@ -190,14 +190,14 @@ Namespace Microsoft.Office.Interop.Outlook
             Dim lRoot As New XElement("OutlookStandIn")
             For Each lFolder As KeyValuePair(Of OlDefaultFolders, String) In FolderNames
                 Dim lFolderElement As New XElement(lFolder.Value)
-                For Each lState As ItemState In mFolders(lFolder.Key).List
-                    Dim lElement As New XElement(lState.Item.GetType().Name,
-                        Field("EntryID", lState.EntryID),
-                        Field("LastModificationTime", lState.LastModificationTime))
-                    For Each lProp As PropertyInfo In StoredProperties(lState.Item)
-                        lElement.Add(Field(lProp.Name, lProp.GetValue(lState.Item, Nothing)))
+                For Each lItem As OutlookItem In mFolders(lFolder.Key).List
+                    Dim lElement As New XElement(lItem.GetType().Name,
+                        Field("EntryID", lItem.EntryID),
+                        Field("LastModificationTime", lItem.LastModificationTime))
+                    For Each lProp As PropertyInfo In StoredProperties(lItem)
+                        lElement.Add(Field(lProp.Name, lProp.GetValue(lItem, Nothing)))
                     Next
-                    Dim lAppointment As AppointmentItem = TryCast(lState.Item, AppointmentItem)
+                    Dim lAppointment As AppointmentItem = TryCast(lItem, AppointmentItem)
                     If lAppointment IsNot Nothing AndAlso lAppointment.Pattern IsNot Nothing Then
                         lElement.Add(lAppointment.Pattern.ToXml())
                     End If
@@ -272,7 +272,7 @@ Namespace Microsoft.Office.Interop.Outlook
             "7400740069006E00670073005C004100700070006C00690063006100740069006F006E002000440061007400" &
             "61005C004D006900630072006F0073006F00660074005C004F00750074006C006F006F006B005C004F007500" &
             "74006C006F006F006B002E007000730074000000"
-        Friend ReadOnly List As New List(Of ItemState)
+        Friend ReadOnly List As New List(Of OutlookItem)
         Private ReadOnly mItems As Items
 
         Friend Sub New()
@@ -295,9 +295,9 @@ Namespace Microsoft.Office.Interop.Outlook
     ''' <summary>A folder's items, indexed from 1; the same item objects every time.</summary>
     Public Class Items
         Implements IEnumerable
-        Private ReadOnly mList As List(Of ItemState)
+        Private ReadOnly mList As List(Of OutlookItem)
 
-        Friend Sub New(ByVal List As List(Of ItemState))
+        Friend Sub New(ByVal List As List(Of OutlookItem))
             mList = List
         End Sub
 
@@ -308,37 +308,55 @@ Namespace Microsoft.Office.Interop.Outlook
         End Property
 
         Public Function Item(ByVal Index As Object) As Object
-            Return mList(CInt(Index) - 1).Item
+            Return mList(CInt(Index) - 1)
         End Function
 
         ''' <summary>Walks a copy, so an item may be deleted during For Each.</summary>
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mList.ConvertAll(Function(s As ItemState) s.Item).GetEnumerator()
+            Return mList.ToArray().GetEnumerator()
         End Function
     End Class
 
     ''' <summary>What every item has besides its own properties.</summary>
-    Friend Class ItemState
+    Public MustInherit Class OutlookItem
         Friend ReadOnly App As Application
-        Friend ReadOnly Item As Object
         Friend ReadOnly DefaultFolder As OlDefaultFolders
-        Friend EntryID As String = ""
+        Friend mEntryID As String = ""
         ' Outlook's "none" date until the first Save.
-        Friend LastModificationTime As Date = #1/1/4501#
+        Friend mLastModificationTime As Date = #1/1/4501#
 
-        Friend Sub New(ByVal App As Application, ByVal Item As Object, ByVal DefaultFolder As OlDefaultFolders)
+        Friend Sub New(ByVal App As Application, ByVal DefaultFolder As OlDefaultFolders)
             Me.App = App
-            Me.Item = Item
             Me.DefaultFolder = DefaultFolder
+        End Sub
+
+        Public ReadOnly Property EntryID() As String
+            Get
+                Return mEntryID
+            End Get
+        End Property
+
+        Public ReadOnly Property LastModificationTime() As Date
+            Get
+                Return mLastModificationTime
+            End Get
+        End Property
+
+        Public Sub Save()
+            App.SaveItem(Me)
+        End Sub
+
+        Public Sub Delete()
+            App.DeleteItem(Me)
         End Sub
     End Class
 
     Public Class AppointmentItem
-        Friend ReadOnly State As ItemState
+        Inherits OutlookItem
         Friend Pattern As RecurrencePattern
 
         Friend Sub New(ByVal App As Application)
-            State = New ItemState(App, Me, OlDefaultFolders.olFolderCalendar)
+            MyBase.New(App, OlDefaultFolders.olFolderCalendar)
             ' Like Outlook: a new appointment starts at the next half hour and lasts 30 minutes.
             Start = Today.AddMinutes(30 * Math.Ceiling(Now.TimeOfDay.TotalMinutes / 30))
             [End] = Start.AddMinutes(30)
@@ -365,26 +383,6 @@ Namespace Microsoft.Office.Interop.Outlook
             If Pattern Is Nothing Then Pattern = New RecurrencePattern(Me)
             Return Pattern
         End Function
-
-        Public ReadOnly Property EntryID() As String
-            Get
-                Return State.EntryID
-            End Get
-        End Property
-
-        Public ReadOnly Property LastModificationTime() As Date
-            Get
-                Return State.LastModificationTime
-            End Get
-        End Property
-
-        Public Sub Save()
-            State.App.SaveItem(State)
-        End Sub
-
-        Public Sub Delete()
-            State.App.DeleteItem(State)
-        End Sub
     End Class
 
     Public Class RecurrencePattern
@@ -490,10 +488,10 @@ Namespace Microsoft.Office.Interop.Outlook
     End Class
 
     Public Class ContactItem
-        Friend ReadOnly State As ItemState
+        Inherits OutlookItem
 
         Friend Sub New(ByVal App As Application)
-            State = New ItemState(App, Me, OlDefaultFolders.olFolderContacts)
+            MyBase.New(App, OlDefaultFolders.olFolderContacts)
         End Sub
 
         ' FullName is kept as set; Outlook would compute it from the parts.
@@ -531,33 +529,13 @@ Namespace Microsoft.Office.Interop.Outlook
         Public Property WebPage() As String = ""
         Public Property Body() As String = ""
         Public Property Sensitivity() As OlSensitivity = OlSensitivity.olNormal
-
-        Public ReadOnly Property EntryID() As String
-            Get
-                Return State.EntryID
-            End Get
-        End Property
-
-        Public ReadOnly Property LastModificationTime() As Date
-            Get
-                Return State.LastModificationTime
-            End Get
-        End Property
-
-        Public Sub Save()
-            State.App.SaveItem(State)
-        End Sub
-
-        Public Sub Delete()
-            State.App.DeleteItem(State)
-        End Sub
     End Class
 
     Public Class TaskItem
-        Friend ReadOnly State As ItemState
+        Inherits OutlookItem
 
         Friend Sub New(ByVal App As Application)
-            State = New ItemState(App, Me, OlDefaultFolders.olFolderTasks)
+            MyBase.New(App, OlDefaultFolders.olFolderTasks)
         End Sub
 
         Public Property Subject() As String = ""
@@ -575,33 +553,13 @@ Namespace Microsoft.Office.Interop.Outlook
         Public Property ActualWork() As Integer
         Public Property ReminderSet() As Boolean
         Public Property NoAging() As Boolean
-
-        Public ReadOnly Property EntryID() As String
-            Get
-                Return State.EntryID
-            End Get
-        End Property
-
-        Public ReadOnly Property LastModificationTime() As Date
-            Get
-                Return State.LastModificationTime
-            End Get
-        End Property
-
-        Public Sub Save()
-            State.App.SaveItem(State)
-        End Sub
-
-        Public Sub Delete()
-            State.App.DeleteItem(State)
-        End Sub
     End Class
 
     Public Class NoteItem
-        Friend ReadOnly State As ItemState
+        Inherits OutlookItem
 
         Friend Sub New(ByVal App As Application)
-            State = New ItemState(App, Me, OlDefaultFolders.olFolderNotes)
+            MyBase.New(App, OlDefaultFolders.olFolderNotes)
         End Sub
 
         Public Property Body() As String = ""
@@ -613,26 +571,6 @@ Namespace Microsoft.Office.Interop.Outlook
                 Return Body.Split(New Char() {ChrW(13), ChrW(10)})(0)
             End Get
         End Property
-
-        Public ReadOnly Property EntryID() As String
-            Get
-                Return State.EntryID
-            End Get
-        End Property
-
-        Public ReadOnly Property LastModificationTime() As Date
-            Get
-                Return State.LastModificationTime
-            End Get
-        End Property
-
-        Public Sub Save()
-            State.App.SaveItem(State)
-        End Sub
-
-        Public Sub Delete()
-            State.App.DeleteItem(State)
-        End Sub
     End Class
 
 End Namespace
