@@ -117,15 +117,18 @@ Public Class clsNoteSync
                     If colSyncedItems.Count = 0 Then
                         AddNewToeGW(moCtl.GetItem(oItem.EntryID, True))
                     Else
+                        bolFound = False
                         For Each welneZaBase In colSyncedItems
                             If oItem.EntryID = welneZaBase.EntryID Then
                                 AddToLog("Deleting item from Outlook with EntryID: " & oItem.EntryID, LogLevel.Info)
-                                DelFromOutlook(oItem.EntryID)
+                                If DelFromOutlook(oItem.EntryID) Then colOItems.Remove(oItem.EntryID)
+                                bolFound = True
                                 Exit For
-                            Else
-                                AddNewToeGW(moCtl.GetItem(oItem.EntryID, True))
                             End If
                         Next
+                        If Not bolFound Then
+                            AddNewToeGW(moCtl.GetItem(oItem.EntryID, True))
+                        End If
                     End If
                 Next
                 'Since we might have del/add some items.. Just need to reload the database array
