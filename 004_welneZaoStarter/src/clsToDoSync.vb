@@ -158,7 +158,7 @@ Public Class clsToDoSync
                         For Each oeGWSyncedItem As welneZaBase In colSyncedItemsEG
                             If oBase.EntryID = oeGWSyncedItem.EntryID Then
                                 basPublic.AddToLog("Deleting item from Outlook with EntryID: " & oBase.EntryID, basPublic.LogLevel.Info)
-                                DelFromOutlook(oBase.EntryID)
+                                If DelFromOutlook(oBase.EntryID) Then colOrgOutlookItems.Remove(oBase.EntryID)
                                 blnFound = True
                                 Exit For
                             End If
