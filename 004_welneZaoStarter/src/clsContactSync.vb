@@ -185,16 +185,16 @@ Public Class clsContactSync
                             ' on the server is then treated as a delete made on the server side.
                             If StrComp(oItem.EntryID, oSyncedItem.EntryID) = 0 Then
                                 AddToLog("Deleting item from Outlook with EntryID: " & oItem.EntryID, LogLevel.Info)
-                                DelFromOutlook(oItem.EntryID)
-                                Exit For
-                            Else
-                                AddNewToeGW(moCtl.GetItem(oItem.EntryID, True))
+                                If DelFromOutlook(oItem.EntryID) Then mcolOoItems.Remove(oItem.EntryID)
+                                GoTo LABEL_Cont_00
                             End If
                         Next
+                        AddNewToeGW(moCtl.GetItem(oItem.EntryID, True))
                     Else
                         AddNewToeGW(moCtl.GetItem(oItem.EntryID, True))
                     End If
 
+LABEL_Cont_00:
                 Next
 
                 ' Rebuilding the snapshot from mcolSyncedItems makes items just added or removed

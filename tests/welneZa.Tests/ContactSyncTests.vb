@@ -144,4 +144,23 @@ Imports Xunit
             Assert.Equal(CallByName(o, p, CallType.Get), CallByName(back, p, CallType.Get))
         Next
     End Sub
+    <Fact> Public Sub ContactsDeletedOnTheServerGoFromOutlookAndNewOnesGoUp()
+        AddOutlookContact("Ann", "Lee")
+        AddOutlookContact("Bob", "Ray")
+        goContactSync.SyncAll()
+        Dim ctl = Server()
+        For Each b As welneZaBase In ctl.GetAllBase()
+            ctl.DelItem(b.eGWID)
+        Next
+        AddOutlookContact("Cid", "Moe")
+        frmLog.DefInstance.txtLog.Text = ""
+
+        goContactSync.SyncAll()
+
+        Assert.DoesNotContain("CRITICAL", frmLog.DefInstance.txtLog.Text)
+        Assert.Equal(1, OutlookContacts().Count)
+        Assert.Equal(1, ctl.GetAllBase().Count)
+        Assert.Equal("Moe", ServerContact(ctl, "Cid").NameFamily)
+        ctl.Logout()
+    End Sub
 End Class

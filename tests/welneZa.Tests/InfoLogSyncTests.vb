@@ -33,7 +33,7 @@ Imports Xunit
         ctl.Logout()
     End Sub
 
-    ''' <summary>Deletes every infolog entry on the server (the server lives for all tests).</summary>
+    ''' <summary>Deletes every infolog entry on the server.</summary>
     Private Shared Sub ClearServer()
         OnServer(Sub(ctl)
                      For Each b As welneZaBase In ctl.GetAllBase(welneZaBase.welneZaItemType.welneZaNote)
@@ -83,7 +83,7 @@ Imports Xunit
 #End Region
 
     <Fact> Public Sub NotesSyncCopiesNotesBothWaysAndLeavesToDosAlone()
-        mEnv.Reset() : ClearServer()
+        mEnv.Reset()
         OnServer(Sub(ctl)
                      ctl.SubmitItem(NewInfo(True, "Server note"))
                      ctl.SubmitItem(NewInfo(False, "Server task"))
@@ -106,7 +106,7 @@ Imports Xunit
     End Sub
 
     <Fact> Public Sub ToDoSyncCopiesTasksBothWaysAndLeavesNotesAlone()
-        mEnv.Reset() : ClearServer()
+        mEnv.Reset()
         Dim urgent = NewInfo(False, "Server task")
         urgent.Priority = welneZaInfoLog.InfoLogPriority.Urgent
         urgent.IsPrivate = True
@@ -206,7 +206,7 @@ Imports Xunit
     ''' are sent up; the run ends without an error.
     ''' </summary>
     <Fact> Public Sub EmptiedServerDeletesPairedItemsInOutlookAndSendsNewOnes()
-        mEnv.Reset() : ClearServer()
+        mEnv.Reset()
         NewOutlookNote("Note 1") : NewOutlookNote("Note 2")
         NewOutlookTask("Task 1") : NewOutlookTask("Task 2")
         goNoteSync.SyncAll()
@@ -233,7 +233,7 @@ Imports Xunit
     ''' Before Deletion says never, and a one-sided edit is copied over.
     ''' </summary>
     <Fact> Public Sub EditsConflictsAndDeletionsFollowTheSettings()
-        mEnv.Reset() : ClearServer()
+        mEnv.Reset()
         Dim conflict = NewOutlookNote("Conflict")
         Dim edited = NewOutlookNote("Edited")
         Dim kept = NewOutlookNote("Kept")

@@ -16,25 +16,13 @@ Public Class TestEnv
     Implements IDisposable
 
     Public Shared ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "welneZaTests" & Process.GetCurrentProcess().Id)
-    Private ReadOnly mServer As Process
-    Public ReadOnly Port As Integer
+    Private mServer As Process
+    Public Port As Integer
 
     Shared Sub New()
         Directory.CreateDirectory(Dir)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Dir, "config"))
         Environment.SetEnvironmentVariable("OUTLOOK_STANDIN_FILE", Path.Combine(Dir, "outlook.xml"))
-    End Sub
-
-    Public Sub New()
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Port = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "egwserver.exe") & """ " & Url)
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        mServer = Process.Start(psi)
-        mServer.StandardOutput.ReadLine() ' "egwserver listening on ..."
     End Sub
 
     Public ReadOnly Property Url() As String
@@ -44,10 +32,21 @@ Public Class TestEnv
     End Property
 
     ''' <summary>
-    ''' Fresh settings for this server (no dialog: password saved, no version check), an empty
-    ''' Outlook stand-in and no sync databases.
+    ''' A new, empty server; fresh settings for it (no dialog: password saved, no version check),
+    ''' an empty Outlook stand-in and no sync databases.
     ''' </summary>
     Public Sub Reset()
+        If mServer IsNot Nothing Then Dispose()
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Port = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "egwserver.exe") & """ " & Url)
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        mServer = Process.Start(psi)
+        mServer.StandardOutput.ReadLine() ' "egwserver listening on ..."
+
         File.Delete(Path.Combine(Dir, "outlook.xml"))
         For Each f As String In Directory.GetFiles(Dir, "*Sync.xml", SearchOption.AllDirectories)
             File.Delete(f)
@@ -67,6 +66,7 @@ Public Class TestEnv
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mServer.Kill()
+        mServer.WaitForExit()
     End Sub
 End Class
 

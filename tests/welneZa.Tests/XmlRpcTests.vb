@@ -9,6 +9,7 @@ Imports Xunit
 
     Public Sub New(ByVal env As TestEnv)
         mEnv = env
+        env.Reset()
     End Sub
 
     Private Shared Function LoginInfo(ByVal pstrPassword As String) As welneZaSystemCtl.welneZaLoginInfo
