@@ -27,7 +27,7 @@ Public Class clsCalendarSync
     'welneZaPreferences Class for reading / Writing settings for the sync
     Private meGWPref As New welneZaPreferences
     'welneZaConvert for converting items between Outlook and eGroupware
-    Private meGWConv As welneZaConvert
+    Private WithEvents meGWConv As welneZaConvert
     'welneZaUtils for doing basic tast on the items
     Private meGWUtil As New welneZaUtils
     ''' <summary>
@@ -169,18 +169,18 @@ Public Class clsCalendarSync
                             'We already have the item so it's been syncd
                             If oTmpBase.EntryID = oBase.EntryID Then
                                 AddToLog("Deleting item from Outlook with EntryID: " & oTmpBase.EntryID, LogLevel.Info)
-                                DelFromOutlook(oTmpBase.EntryID)
+                                If DelFromOutlook(oTmpBase.EntryID) Then colCurrentOullookItems.Remove(oTmpBase.EntryID)
                                 'We have found the item in the list and therefore  we can go on
-                                Exit For
-                            Else
-                                'Missing Item add it to Outlook
-                                AddNewToeGW(moCtl.GetItem(oTmpBase.EntryID, True))
+                                GoTo nextoTmpBase
                             End If
                         Next
+                        'Missing Item add it to eGroupware
+                        AddNewToeGW(moCtl.GetItem(oTmpBase.EntryID, True))
                     Else
                         ' With no sync history at all, every Outlook item counts as new.
                         AddNewToeGW(moCtl.GetItem(oTmpBase.EntryID, True))
                     End If
+nextoTmpBase:
                 Next
                 'And the previous collection now need to add all to the serialized collection
                 colCurrentPrevItems = New Collection
@@ -641,5 +641,9 @@ nextBase:
 
     Private Sub meGWCtl_WarningErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String) Handles meGWCtl.WarningErr
         AddToLog("Warning Returned from eGWOSync eGroupware engine. Code/Message: " & pintErrorCode & " - " & pstrErrorString, LogLevel.Warning)
+    End Sub
+
+    Private Sub meGWConv_WarningErr(ByVal pstrWarning As String) Handles meGWConv.WarningErr
+        AddToLog(pstrWarning, LogLevel.Warning)
     End Sub
 End Class
