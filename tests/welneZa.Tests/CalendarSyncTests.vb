@@ -15,12 +15,6 @@ Imports Xunit
         mEnv = env
     End Sub
 
-    ''' <summary>The fixture's reset, and no appointments left on the server by other tests.</summary>
-    Private Sub Reset()
-        mEnv.Reset()
-        ServerItems(True)
-    End Sub
-
     Private Shared Function RunSync() As String
         frmLog.DefInstance.txtLog.Text = ""
         goCalendarSync.SyncAll()
@@ -73,7 +67,7 @@ Imports Xunit
     End Function
 
     <Fact> Public Sub FirstSyncJoinsBothSidesWithTheirPatterns()
-        Reset()
+        mEnv.Reset()
         Dim oBoard As welneZaCalendar = AddServer("Board")
         oBoard.Location = "Room 1" : oBoard.Description = "Agenda" : oBoard.welneZaPriority = welneZaCalendar.CalendarPriority.High
         Dim ctl As New welneZaCalendarCtl
@@ -126,7 +120,7 @@ Imports Xunit
     End Sub
 
     <Fact> Public Sub EditsConflictsAndDeletionsFollowTheSettings()
-        Reset()
+        mEnv.Reset()
         AddServer("Srv") : AddServer("Both") : AddServer("SrvGone")
         NewOutlook("Ol").Save() : NewOutlook("OlGone").Save()
         RunSync()
@@ -168,7 +162,7 @@ Imports Xunit
     End Sub
 
     <Fact> Public Sub EmptiedServerDeletesPairedOutlookItemsOnceAndSendsUpTheNewOne()
-        Reset()
+        mEnv.Reset()
         AddServer("Paired1") : AddServer("Paired2")
         RunSync()
         ServerItems(True)
