@@ -127,7 +127,7 @@ Friend Module basConstants
     ''' The count of removed entries follows this text.
     ''' </summary>
     Public Const gstrSettingsDBCheckFixed As String = "Corrupt entries deleted: "
-    Public Const gstrSettingsDBCheckNotFixed As String = "Corrupt entries found, none deleted"
+    Public Const gstrSettingsDBCheckNotFixed As String = "Corrupt entries not fixed"
 
     'check Data base Messages
     Public Const gstrUtilsDBCheckFix As String = "There was found dublicates/errors in your database, delete them?"

@@ -41,7 +41,7 @@ Public Class clsNoteSync
                 gbolSyncRunning = True
             End If
 
-            AddToLog("Starting Calendar Sync Now!", LogLevel.Info)
+            AddToLog("Starting Notes Sync Now!", LogLevel.Info)
             moCtl.ClearCache()
 
             Dim welneZaBase, oBase As welneZaBase
@@ -112,7 +112,7 @@ Public Class clsNoteSync
 
             'First check for no items and check for items removed
             If colItems.Count = 0 Then
-                AddToLog("No eGroupware items was found, wonder if it's a empty calendar?", LogLevel.Warning)
+                AddToLog("No eGroupware items was found, wonder if it's a empty notes folder?", LogLevel.Warning)
                 For Each oItem In colOItems
                     If colSyncedItems.Count = 0 Then
                         AddNewToeGW(moCtl.GetItem(oItem.EntryID, True))
@@ -141,7 +141,7 @@ Public Class clsNoteSync
             ' No Outlook notes: with an empty database every server note is copied down; otherwise
             ' paired notes were deleted in Outlook and are deleted on the server.
             If colOItems.Count = 0 Then
-                AddToLog("No Outlook items was found, wonder if it's a empty calendar?", LogLevel.Warning)
+                AddToLog("No Outlook items was found, wonder if it's a empty notes folder?", LogLevel.Warning)
                 ' Walks backwards because DelFromeGW removes entries from mcolOrgeGWItems, which
                 ' is this same collection; going forward, removing item 2 of 5 would shift item 3
                 ' into slot 2 and skip it.

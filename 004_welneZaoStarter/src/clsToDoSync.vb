@@ -73,7 +73,7 @@ Public Class clsToDoSync
                 basPublic.gbolSyncRunning = True
             End If
 
-            basPublic.AddToLog("Starting Calendar Sync Now!", basPublic.LogLevel.Info)
+            basPublic.AddToLog("Starting ToDo Sync Now!", basPublic.LogLevel.Info)
 
             moCtl.ClearCache()
 
@@ -151,7 +151,7 @@ Public Class clsToDoSync
             ' on the server, so it is deleted locally. Any other Outlook task is new and is sent
             ' up.
             If colOrgeGWItems.Count = 0 Then
-                basPublic.AddToLog("No eGroupware items was found, wonder if it's a empty calendar?", basPublic.LogLevel.Warning)
+                basPublic.AddToLog("No eGroupware items was found, wonder if it's a empty ToDo list?", basPublic.LogLevel.Warning)
                 For Each oBase As welneZaBase In colOrgOutlookItems
                     If colSyncedItemsEG.Count Then
                         blnFound = False
@@ -185,7 +185,7 @@ Public Class clsToDoSync
             ' Mirror of the branch above. A server task known to the database was deleted in
             ' Outlook, and one that is not known is new.
             If colOrgOutlookItems.Count = 0 Then
-                basPublic.AddToLog("No Outlook items was found, wonder if it's a empty calendar?", basPublic.LogLevel.Warning)
+                basPublic.AddToLog("No Outlook items was found, wonder if it's a empty ToDo list?", basPublic.LogLevel.Warning)
                 ' Runs backwards by index because DelFromeGW removes entries from mcolOrgeGWItems,
                 ' and colOrgeGWItems is that same collection, so removing while counting up would
                 ' skip items.
