@@ -119,12 +119,12 @@ Public Class clsCalendarSync
             'Check the version, if it is older than the required version then we should not work
             If gSettings.CheckeGWVersion Then
                 strGWVersion = meGWCtl.welneZaVersion
-                ' The versions are compared as text, character by character. For example "1.10"
-                ' sorts before "1.2".
-                If strGWVersion < gstrRequiredeGWVer Then
+                ' The versions are compared part by part as numbers, so "1.10" comes after "1.2".
+                If New Version(strGWVersion) < New Version(gstrRequiredeGWVer) Then
                     AddToLog("Running on eGroupware version: " & strGWVersion, LogLevel.Info)
                     AddToLog("Sorry but your eGroupware install is simply too old to use with this version of eGWOSync, please upgrade it!", LogLevel.Critical)
                     AddToLog("Sync was aborted!", LogLevel.Critical)
+                    meGWCtl.Logout()
                     gbolSyncRunning = False
                     Exit Sub
                 Else
@@ -185,7 +185,7 @@ nextoTmpBase:
                 'And the previous collection now need to add all to the serialized collection
                 colCurrentPrevItems = New Collection
                 For Each oBase In mcolSyncedItems
-                    colCurrentPrevItems.Add(oBase, oBase.eGWID)
+                    If oBase.eGWID <> 0 Then colCurrentPrevItems.Add(oBase, oBase.eGWID)
                 Next
             End If
 
@@ -218,7 +218,7 @@ nextintCount:
                 'And the previous collection now need to add all to the serialized collection
                 colCurrentPrevItems = New Collection
                 For Each oBase In mcolSyncedItems
-                    colCurrentPrevItems.Add(oBase, oBase.eGWID)
+                    If oBase.eGWID <> 0 Then colCurrentPrevItems.Add(oBase, oBase.eGWID)
                 Next
             End If
             'OK we have everything we need so now we can check if the items either has gotten deleted
@@ -412,12 +412,12 @@ nextBase:
         Dim tmpeGW As welneZaCalendar
         Dim intID As Integer
         Dim oBase As welneZaBase
-        For intID = intCount To mcolSyncedItems.Count
+        For intID = intCount To mcolSyncedItems.Count - 1
             If mcolSyncedItems(intID).EntryID = poItem.EntryID Then Exit For
         Next
-        ' A For loop that runs to the end leaves its counter at Count + 1, so this means no record
+        ' A For loop that runs to the end leaves its counter at Count, so this means no record
         ' matched.
-        If intID > mcolSyncedItems.Count Then
+        If intID >= mcolSyncedItems.Count Then
             AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
             Return False
         End If
@@ -446,11 +446,11 @@ nextBase:
         Dim tmpOutlook As Outlook.AppointmentItem
         Dim intID As Integer
         Dim oBase As welneZaBase
-        For intID = intCount To mcolSyncedItems.Count
+        For intID = intCount To mcolSyncedItems.Count - 1
             If mcolSyncedItems(intID).eGWID = peGWItem.eGWID Then Exit For
         Next
         'Something went wrong, means that it was not found
-        If intID > mcolSyncedItems.Count Then
+        If intID >= mcolSyncedItems.Count Then
             AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
             Return False
         End If
@@ -518,14 +518,12 @@ nextBase:
         oBase.LastModOutlook = oatmp.LastModificationTime
         oBase.LastSync = Now
         oBase.NewItem = True
-        ' The record is added before the EntryID check. It stays in memory even when False is
-        ' returned and is written by the next save.
-        mcolSyncedItems.Add(oBase)
         If oBase.EntryID = "" Then
             AddToLog("There was no ID for the just updated item.. This is _bad_ and should not happen. If it does please try and launch Outlook, if it does not help report it to support@calsync.example", LogLevel.Warning)
             AddToLog("oItem ID was: " & oatmp.EntryID, LogLevel.Warning)
             Return False
         End If
+        mcolSyncedItems.Add(oBase)
         If gSettings.SaveDB Then SaveDB(False)
         Return True
     End Function
@@ -533,8 +531,8 @@ nextBase:
         Dim oBase As welneZaBase
         For Each oBase In mcolSyncedItems
             If oBase.eGWID = peGWBase.eGWID Or oBase.EntryID = peGWBase.EntryID Then
-                oBase = peGWBase
-                Exit Sub
+                mcolSyncedItems.Remove(oBase.EntryID)
+                Exit For
             End If
         Next
         mcolSyncedItems.Add(peGWBase)
@@ -557,28 +555,32 @@ nextBase:
     ''' flag is left as the control passed it.
     ''' </summary>
     Private Sub meGWCtl_CancelDelete(ByRef pintID As Integer, ByRef bolCancel As Boolean) Handles meGWCtl.CancelDelete
-        Dim oOverwrite As New frmOverwriteDialog
+        Dim oOverwrite As frmOverwriteDialog
         If gSettings.DeleteAllways Then
             'If we are allways then we cancel the cancel flag..
             bolCancel = False
         ElseIf gSettings.DeleteNever Then
             bolCancel = True
         ElseIf gSettings.DeleteAskUser Then
+            oOverwrite = New frmOverwriteDialog
             bolCancel = oOverwrite.SetForDel(pintID)
+            oOverwrite.Dispose()
         End If
     End Sub
     ''' <summary>
     ''' Same rule as the eGroupware handler, for Outlook deletes.
     ''' </summary>
     Private Sub moCtl_CancelDelete(ByVal pstrEntryID As String, ByRef pbolCancel As Boolean) Handles moCtl.CancelDelete
-        Dim oOverwrite As New frmOverwriteDialog
+        Dim oOverwrite As frmOverwriteDialog
         If gSettings.DeleteAllways Then
             'If we are allways then we cancel the cancel flag..
             pbolCancel = False
         ElseIf gSettings.DeleteNever Then
             pbolCancel = True
         ElseIf gSettings.DeleteAskUser Then
+            oOverwrite = New frmOverwriteDialog
             pbolCancel = oOverwrite.SetForDel(pstrEntryID)
+            oOverwrite.Dispose()
         End If
     End Sub
     Private Sub meGWCtl_StatusLog(ByRef strLog As String) Handles meGWCtl.StatusLog

@@ -124,14 +124,15 @@ Public Class clsContactSync
 
                 mstrVersion = meGWCtl.welneZaVersion()
 
-                ' StrComp orders the strings as text. The sync aborts only when the server version
-                ' sorts before the required one; an equal or later version continues.
-                If StrComp(mstrVersion, gstrRequiredeGWVer) < 0 Then
+                ' The versions are compared part by part as numbers. The sync aborts only when the
+                ' server version is older than the required one; an equal or later version continues.
+                If New Version(mstrVersion) < New Version(gstrRequiredeGWVer) Then
 
                     AddToLog("Running on eGroupware version: " & mstrVersion, LogLevel.Info)
                     AddToLog("Sorry but your eGroupware install is simply too old to use with this version of eGWOSync, please upgrade it!", LogLevel.Critical)
                     AddToLog("Sync was aborted!", LogLevel.Critical)
 
+                    meGWCtl.Logout()
                     gbolSyncRunning = False
                     Exit Sub
 
@@ -520,7 +521,7 @@ LABEL_Cont_02:
         Dim intIndexNo As Integer
         Dim oTmpBase As welneZa.Items.welneZaBase
 
-        For intIndexNo = 0 To mcolSyncedItems.Count
+        For intIndexNo = 0 To mcolSyncedItems.Count - 1
             If StrComp(mcolSyncedItems.Item(intIndexNo).EntryID, poItem.EntryID) = 0 Then
                 ' Find the item, where the EntryID match this Outlook Item
                 GoTo LABEL_ContNo_01
@@ -576,7 +577,7 @@ LABEL_ContNo_01:
         Dim oItem As Outlook.ContactItem
         Dim oTmpBase As welneZa.Items.welneZaBase
 
-        For intIndexNo = 0 To mcolSyncedItems.Count
+        For intIndexNo = 0 To mcolSyncedItems.Count - 1
             If mcolSyncedItems.Item(intIndexNo).eGWID = peGWItem.eGWID Then
                 GoTo LABEL_ContNo_02
             End If
@@ -695,9 +696,6 @@ LABEL_ContNo_02:
         oBase.LastSync = Now()
         oBase.NewItem = True
 
-        ' Append this Base to the Collection..
-        mcolSyncedItems.Add(oBase)
-
         ' This should _never_ happen if outlook is running correct
         If StrComp(oBase.EntryID, "") = 0 Then
             AddToLog("There was no ID for the just updated item.. This is _bad_ and should not happen. If it does please try and launch Outlook, if it does not help report it to sync-support@mail.example", LogLevel.Warning)
@@ -705,6 +703,9 @@ LABEL_ContNo_02:
             Return False
 
         End If
+
+        ' Append this Base to the Collection..
+        mcolSyncedItems.Add(oBase)
 
         ' Save DB if user as selected with an immediate save
         If gSettings.SaveDB Then
@@ -726,13 +727,13 @@ LABEL_ContNo_02:
 
         For Each oItem In mcolSyncedItems
             If oItem.eGWID = peGWBase.eGWID Or oItem.EntryID = peGWBase.EntryID Then
-                ' If we have found a match
-                oItem = peGWBase
-                Exit Sub
+                ' If we have found a match, it is replaced by the new one
+                mcolSyncedItems.Remove(oItem.EntryID)
+                Exit For
             End If
         Next
 
-        ' If no match was found, add it to database..
+        ' Add it to database..
         mcolSyncedItems.Add(peGWBase)
 
         ' Save DB if user as selected with an immediate save
@@ -763,7 +764,7 @@ LABEL_ContNo_02:
 
     Private Sub meGWCtl_CancelDelete(ByRef pintID As Integer, ByRef bolCancel As Boolean) Handles meGWCtl.CancelDelete
 
-        Dim frmOvD As New frmOverwriteDialog()
+        Dim frmOvD As frmOverwriteDialog
 
         ' The options are tested in this order, so DeleteAllways wins if more than one is set. If
         ' none is set, bolCancel keeps the value the caller passed in.
@@ -775,14 +776,16 @@ LABEL_ContNo_02:
             bolCancel = True
         ElseIf gSettings.DeleteAskUser Then
             ' SetForDel returns True when the delete should be cancelled.
+            frmOvD = New frmOverwriteDialog
             bolCancel = frmOvD.SetForDel(CStr(pintID))
+            frmOvD.Dispose()
         End If
 
     End Sub
 
     Private Sub moCtl_CancelDelete(ByVal pstrEntryID As String, ByRef pbolCancel As Boolean) Handles moCtl.CancelDelete
 
-        Dim frmOvD As New frmOverwriteDialog()
+        Dim frmOvD As frmOverwriteDialog
 
         If gSettings.DeleteAllways Then
             ' If this option is selected don't cancel the delete
@@ -793,7 +796,9 @@ LABEL_ContNo_02:
         ElseIf gSettings.DeleteAskUser Then
             ' This applies the same delete policy as the server-side handler, so deletes on both
             ' sides follow one setting.
+            frmOvD = New frmOverwriteDialog
             pbolCancel = frmOvD.SetForDel(pstrEntryID)
+            frmOvD.Dispose()
         End If
 
     End Sub

@@ -75,10 +75,11 @@ Public Class clsNoteSync
             If gSettings.CheckeGWVersion Then
                 Dim strVer As String
                 strVer = meGWCtl.welneZaVersion
-                If strVer < gstrRequiredeGWVer Then
+                If New Version(strVer) < New Version(gstrRequiredeGWVer) Then
                     AddToLog("Running on eGroupware version: " & strVer, LogLevel.Info)
                     AddToLog("Sorry but your eGroupware install is simply too old to use with this version of eGWOSync, please upgrade it!", LogLevel.Critical)
                     AddToLog("Sync was aborted!", LogLevel.Critical)
+                    meGWCtl.Logout()
                     gbolSyncRunning = False
                     Exit Sub
                 Else
@@ -134,7 +135,7 @@ Public Class clsNoteSync
                 'Since we might have del/add some items.. Just need to reload the database array
                 colSyncedItems = New Collection
                 For Each welneZaBase In mcolSyncedItems
-                    colSyncedItems.Add(welneZaBase, CStr(welneZaBase.eGWID))
+                    If Not welneZaBase.eGWID = 0 Then colSyncedItems.Add(welneZaBase, CStr(welneZaBase.eGWID))
                 Next
             End If
 
@@ -166,7 +167,7 @@ Public Class clsNoteSync
                 'Since we might have del/add some items.. Just need to reload the database array
                 colSyncedItems = New Collection
                 For Each welneZaBase In mcolSyncedItems
-                    colSyncedItems.Add(welneZaBase, CStr(welneZaBase.eGWID))
+                    If Not welneZaBase.eGWID = 0 Then colSyncedItems.Add(welneZaBase, CStr(welneZaBase.eGWID))
                 Next
             End If
 
@@ -354,14 +355,14 @@ Public Class clsNoteSync
         Dim bintID As Integer
         Dim welneZaBase As welneZaBase
         intCount = 0
-        ' When nothing matches, the For loop runs to the end and leaves bintID at Count + 1 (Count
-        ' 4 gives 5), which is the not-found test below.
-        For bintID = intCount To mcolSyncedItems.Count
+        ' When nothing matches, the For loop runs to the end and leaves bintID at Count (Count 4
+        ' gives 4), which is the not-found test below.
+        For bintID = intCount To mcolSyncedItems.Count - 1
             If mcolSyncedItems.Item(bintID).EntryID = poItem.EntryID Then
                 Exit For
             End If
         Next
-        If bintID > mcolSyncedItems.Count Then
+        If bintID >= mcolSyncedItems.Count Then
             AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
             Return False
         End If
@@ -391,14 +392,14 @@ Public Class clsNoteSync
         Dim poItem As Outlook.NoteItem
         Dim welneZaBase As welneZaBase
         intCount = 0
-        ' When nothing matches, the loop leaves bintID at Count + 1, which is the not-found test
+        ' When nothing matches, the loop leaves bintID at Count, which is the not-found test
         ' below.
-        For bintID = intCount To mcolSyncedItems.Count
+        For bintID = intCount To mcolSyncedItems.Count - 1
             If mcolSyncedItems.Item(bintID).eGWID = peGWItem.eGWID Then
                 Exit For
             End If
         Next
-        If bintID > mcolSyncedItems.Count Then
+        If bintID >= mcolSyncedItems.Count Then
             AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
             Return False
         End If
@@ -460,25 +461,22 @@ Public Class clsNoteSync
         welneZaBase.LastModOutlook = oItem.LastModificationTime
         welneZaBase.LastSync = Now()
         welneZaBase.NewItem = True
-        ' The entry is added before the EntryID check, so it stays in memory even when False is
-        ' returned and the save is skipped.
-        mcolSyncedItems.Add(welneZaBase)
         If welneZaBase.EntryID = "" Then
             AddToLog("There was no ID for the just updated item.. This is _bad_ and should not happen. If it does please try and launch Outlook, if it does not help report it to support@notesync.example", LogLevel.Warning)
             AddToLog("oItem ID was: " & oItem.EntryID, LogLevel.Warning)
             Return False
         End If
+        mcolSyncedItems.Add(welneZaBase)
         If gSettings.SaveDB Then SaveDB(False)
         Return True
     End Function
     Private Sub ModeGWBase(ByVal peGWBase As welneZaBase)
         Dim welneZaBase As welneZaBase
         For Each welneZaBase In mcolSyncedItems
-            ' A match on either ID returns without adding or saving; otherwise peGWBase is
-            ' appended.
+            ' A match on either ID is replaced by peGWBase, which is appended and saved.
             If welneZaBase.eGWID = peGWBase.eGWID Or welneZaBase.EntryID = peGWBase.EntryID Then
-                welneZaBase = peGWBase
-                Exit Sub
+                mcolSyncedItems.Remove(welneZaBase.EntryID)
+                Exit For
             End If
         Next
         mcolSyncedItems.Add(peGWBase)
@@ -499,7 +497,7 @@ Public Class clsNoteSync
     End Sub
 
     Private Sub meGWCtl_CancelDelete(ByRef pintID As Integer, ByRef bolCancel As Boolean) Handles meGWCtl.CancelDelete
-        Dim frmDial As New frmOverwriteDialog
+        Dim frmDial As frmOverwriteDialog
         ' The first setting that is True wins. If none is set, the cancel value is left as passed
         ' in.
         If gSettings.DeleteAllways Then
@@ -507,18 +505,22 @@ Public Class clsNoteSync
         ElseIf gSettings.DeleteNever Then
             bolCancel = True
         ElseIf gSettings.DeleteAskUser Then
+            frmDial = New frmOverwriteDialog
             bolCancel = frmDial.SetForDel(CStr(pintID))
+            frmDial.Dispose()
         End If
     End Sub
 
     Private Sub moCtl_CancelDelete(ByVal pstrEntryID As String, ByRef pbolCancel As Boolean) Handles moCtl.CancelDelete
-        Dim frmDial As New frmOverwriteDialog
+        Dim frmDial As frmOverwriteDialog
         If gSettings.DeleteAllways Then
             pbolCancel = False
         ElseIf gSettings.DeleteNever Then
             pbolCancel = True
         ElseIf gSettings.DeleteAskUser Then
+            frmDial = New frmOverwriteDialog
             pbolCancel = frmDial.SetForDel(pstrEntryID)
+            frmDial.Dispose()
         End If
     End Sub
     Private Sub meGWCtl_StatusLog(ByRef strLog As String) Handles meGWCtl.StatusLog

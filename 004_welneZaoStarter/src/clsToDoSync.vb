@@ -107,10 +107,11 @@ Public Class clsToDoSync
 
             If basPublic.gSettings.CheckeGWVersion = True Then
                 strVersion = meGWCtl.welneZaVersion
-                If strVersion < basPublic.gstrRequiredeGWVer Then
+                If New Version(strVersion) < New Version(basPublic.gstrRequiredeGWVer) Then
                     basPublic.AddToLog("Running on eGroupware version: " & strVersion, basPublic.LogLevel.Info)
                     basPublic.AddToLog("Sorry but your eGroupware install is simply too old to use with this version of eGWOSync, please upgrade it!", basPublic.LogLevel.Critical)
                     basPublic.AddToLog("Sync was aborted!", basPublic.LogLevel.Critical)
+                    meGWCtl.Logout()
                     basPublic.gbolSyncRunning = False
                     Exit Sub
                 Else
@@ -177,7 +178,7 @@ Public Class clsToDoSync
                 ' find them by ID.
                 colSyncedItemsEG = New Microsoft.VisualBasic.Collection
                 For Each oSyncedItem As welneZaBase In mcolSyncedItems
-                    colSyncedItemsEG.Add(oSyncedItem, oSyncedItem.eGWID)
+                    If oSyncedItem.eGWID <> 0 Then colSyncedItemsEG.Add(oSyncedItem, oSyncedItem.eGWID)
                 Next
 
             End If
@@ -214,7 +215,7 @@ Public Class clsToDoSync
 
                 colSyncedItemsEG = New Microsoft.VisualBasic.Collection
                 For Each oSyncedItem As welneZaBase In mcolSyncedItems
-                    colSyncedItemsEG.Add(oSyncedItem, oSyncedItem.eGWID)
+                    If oSyncedItem.eGWID <> 0 Then colSyncedItemsEG.Add(oSyncedItem, oSyncedItem.eGWID)
                 Next
             End If
 
@@ -576,14 +577,13 @@ Public Class clsToDoSync
             .NewItem = True 'We need to do this in case it has been a long time since eGroupware
             'was first synced with this computer. 
         End With
-        'If it was added succesfully, add it to the sync collection
-        mcolSyncedItems.Add(obSync)
-
         If obSync.EntryID = "" Then 'Something is wrong, the item has not been created in outlook.
             basPublic.AddToLog("There was no ID for the just updated item.. This is _bad_ and should not happen. If it does please try and launch Outlook, if it does not help report it to maintainer@mail.example", basPublic.LogLevel.Warning)
             basPublic.AddToLog("oItem ID was: " & oOutlookItem.EntryID, basPublic.LogLevel.Warning)
             Return False
         End If
+        'If it was added succesfully, add it to the sync collection
+        mcolSyncedItems.Add(obSync)
 
         If basPublic.gSettings.SaveDB Then
             SaveDB()
@@ -596,11 +596,11 @@ Public Class clsToDoSync
         For Each oBase As welneZaBase In mcolSyncedItems
 
             If oBase.eGWID = peGWBase.eGWID Or oBase.EntryID = peGWBase.EntryID Then
-                oBase = peGWBase
-                Exit Sub
+                mcolSyncedItems.Remove(oBase.EntryID)
+                Exit For
             End If
         Next
-        'The Base was not found, so add it
+        'Add the Base, in place of the one found if any
         mcolSyncedItems.Add(peGWBase)
         If basPublic.gSettings.SaveDB Then
             SaveDB()
@@ -627,7 +627,7 @@ Public Class clsToDoSync
     Private Sub meGWCtl_CancelDelete(ByRef pintID As Integer, ByRef bolCancel As Boolean) Handles meGWCtl.CancelDelete
 
         'if no cancel is set we ask the user
-        Dim objeGWToDoOverwriteCtl As frmOverwriteDialog = New frmOverwriteDialog()
+        Dim objeGWToDoOverwriteCtl As frmOverwriteDialog
 
         'Check the delete option in the settings
         If basPublic.gSettings.DeleteAllways Then
@@ -638,7 +638,9 @@ Public Class clsToDoSync
             bolCancel = True
         ElseIf basPublic.gSettings.DeleteAskUser Then
             'If delete ask user
+            objeGWToDoOverwriteCtl = New frmOverwriteDialog
             bolCancel = objeGWToDoOverwriteCtl.SetForDel(pintID)
+            objeGWToDoOverwriteCtl.Dispose()
         End If
 
     End Sub
@@ -648,7 +650,7 @@ Public Class clsToDoSync
     ''' </summary>
     Private Sub moCtl_CancelDelete(ByVal pstrEntryID As String, ByRef pbolCancel As Boolean) Handles moCtl.CancelDelete
         'if no cancel is set we ask the user
-        Dim objeGWToDoOverwriteCtl As frmOverwriteDialog = New frmOverwriteDialog()
+        Dim objeGWToDoOverwriteCtl As frmOverwriteDialog
 
         'Check the delete option in the settings
         If basPublic.gSettings.DeleteAllways Then
@@ -659,7 +661,9 @@ Public Class clsToDoSync
             pbolCancel = True
         ElseIf basPublic.gSettings.DeleteAskUser Then
             'If delete ask user
+            objeGWToDoOverwriteCtl = New frmOverwriteDialog
             pbolCancel = objeGWToDoOverwriteCtl.SetForDel(pstrEntryID)
+            objeGWToDoOverwriteCtl.Dispose()
         End If
     End Sub
 

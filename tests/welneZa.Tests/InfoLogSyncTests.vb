@@ -258,4 +258,43 @@ Imports Xunit
         Assert.Equal(3, OutlookItems(Outlook.OlDefaultFolders.olFolderNotes).Count)
         Assert.Equal(3, SyncDB("NotesSync").Count)
     End Sub
+
+    ''' <summary>
+    ''' The server version is compared part by part: 1.10 is newer than the required 1.2.
+    ''' </summary>
+    <Fact> Public Sub ServerVersionWithATwoDigitPartIsNotTooOld()
+        mEnv.Reset("--version 1.10.001")
+        gSettings.CheckeGWVersion = True
+        NewOutlookNote("Note") : NewOutlookTask("Task")
+        frmLog.DefInstance.txtLog.Text = ""
+
+        goNoteSync.SyncAll()
+        goToDoSync.SyncAll()
+
+        Assert.DoesNotContain("too old", frmLog.DefInstance.txtLog.Text)
+        Assert.Single(ServerItems(welneZaBase.welneZaItemType.welneZaNote))
+        Assert.Single(ServerItems(welneZaBase.welneZaItemType.welneZaToDo))
+    End Sub
+
+    ''' <summary>
+    ''' A database entry with ID 0 is ignored, also after the lists are rebuilt when the server is
+    ''' empty: the Outlook item it names is sent up and not deleted.
+    ''' </summary>
+    <Fact> Public Sub EntryWithID0TakesNoPartWhenTheServerIsEmpty()
+        mEnv.Reset()
+        Dim path = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\eGWOSync\"
+        For Each name In New String() {"NotesSync", "ToDoSync"}
+            Dim entryID = If(name = "NotesSync", NewOutlookNote("Note").EntryID, NewOutlookTask("Task").EntryID)
+            Dim col As New welneZaBaseCol
+            col.Add(New welneZaBase With {.EntryID = entryID, .LastSync = Now})
+            welneZaBaseCol.Serialize(path & name & ".xml", col)
+        Next
+
+        goNoteSync.SyncAll()
+        goToDoSync.SyncAll()
+
+        Assert.Single(OutlookItems(Outlook.OlDefaultFolders.olFolderNotes))
+        Assert.Single(OutlookItems(Outlook.OlDefaultFolders.olFolderTasks))
+        Assert.Single(ServerItems(welneZaBase.welneZaItemType.welneZaToDo))
+    End Sub
 End Class

@@ -20,7 +20,7 @@ Public Class TestEnv
     Public Port As Integer
 
     Shared Sub New()
-        Directory.CreateDirectory(Dir)
+        Directory.CreateDirectory(Path.Combine(Dir, "config", "eGWOSync"))
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Dir, "config"))
         Environment.SetEnvironmentVariable("OUTLOOK_STANDIN_FILE", Path.Combine(Dir, "outlook.xml"))
     End Sub
@@ -33,15 +33,15 @@ Public Class TestEnv
 
     ''' <summary>
     ''' A new, empty server; fresh settings for it (no dialog: password saved, no version check),
-    ''' an empty Outlook stand-in and no sync databases.
+    ''' an empty Outlook stand-in and no sync databases. pstrServerArgs goes to the server after its URL.
     ''' </summary>
-    Public Sub Reset()
+    Public Sub Reset(Optional ByVal pstrServerArgs As String = "")
         If mServer IsNot Nothing Then Dispose()
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
         Port = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "egwserver.exe") & """ " & Url)
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "egwserver.exe") & """ " & Url & " " & pstrServerArgs)
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
         mServer = Process.Start(psi)
