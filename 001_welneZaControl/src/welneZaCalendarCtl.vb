@@ -310,13 +310,13 @@ Public Class welneZaCalendarCtl : Inherits welneZaSystemCtl
 								End If
 							Case "recur_interval"
 								' Empty values are skipped, so the item keeps its default
-								' interval.
-								If CType(xmlEntry.Value = "", Boolean) = False Then
+								' interval; an integer is taken as it is.
+								If CStr(xmlEntry.Value) <> "" Then
 									.Recurrence.Interval = xmlEntry.Value
 								End If
 							Case "recur_data"
 								' Hmm PHP sends somethings with this, but the info is not used in eGroupware
-								If CType(xmlEntry.Value = "", Boolean) = False Then
+								If CStr(xmlEntry.Value) <> "" Then
 									.Recurrence.DayPattern = xmlEntry.Value
 								End If
 							Case "recur_exception"

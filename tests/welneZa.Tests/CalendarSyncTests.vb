@@ -213,4 +213,21 @@ Imports Xunit
             Assert.Equal(New Object() {Outlook.OlRecurrenceType.olRecursMonthly, 2, 15, True}, New Object() {.RecurrenceType, .Interval, .DayOfMonth, .NoEndDate})
         End With
     End Sub
+
+    <Fact> Public Sub IntegerRecurrenceFromTheServerIsRead()
+        mEnv.Reset()
+        Dim ctl As New welneZaCalendarCtl
+        ctl.Login(gSettings.welneZaLoginInfo, gSettings.URL)
+        ' The server gives the recurrence type, interval and day mask as integers.
+        Dim xmlData As New CookComputing.XmlRpc.XmlRpcStruct
+        xmlData.Add("id", 0) : xmlData.Add("title", "Standup")
+        xmlData.Add("start", #1/10/2030 10:00:00 AM#) : xmlData.Add("end", #1/10/2030 11:00:00 AM#)
+        xmlData.Add("recur_type", 2) : xmlData.Add("recur_interval", 2) : xmlData.Add("recur_data", 10)
+        Dim intID As Integer = ctl.CalendarWrite(xmlData)
+        With ctl.GetItem(intID).Recurrence
+            Assert.Equal(New Object() {welneZaRecurrence.RecurType.Weekly, 2, 10}, New Object() {.DateType, .Interval, .DayPattern})
+        End With
+        Assert.Equal(1, ctl.GetAllBase().Count)
+        ctl.Logout()
+    End Sub
 End Class
