@@ -52,7 +52,7 @@ Imports System.Text
             Me.XmlEncoding = Encoding.UTF8
 
             If mbolUseSimpleDate Then
-                Me.Headers.Add("isoDate", "simple") ' !!Important
+                Me.Headers.Set("isoDate", "simple") ' !!Important
             End If
 
             xmlresult = Me.Invoke("Login", New Object() {pstrctLogin})
@@ -81,7 +81,8 @@ Imports System.Text
             Me.SeteGWCookie(strSessionID, strKP3, pstrctLogin.domain, pstrctLogin.username)
             ' Headers.Add with a single string parses "Name: value", so the cookie text must keep
             ' its "Cookie: " prefix. The header stays on the client for every later call,
-            ' including Logout.
+            ' including Logout, until the next Login replaces it.
+            Me.Headers.Remove("Cookie")
             Me.Headers.Add(Me.GeteGWCookie)
             ' This is set only after the header is in place. Any exception above leaves the flag
             ' as it was.
@@ -130,7 +131,7 @@ Imports System.Text
                 Me.XmlEncoding = Encoding.UTF8
 
                 If mbolUseSimpleDate Then
-                    Me.Headers.Add("isoDate", "simple") ' !!Important
+                    Me.Headers.Set("isoDate", "simple") ' !!Important
                 End If
 
                 xmlresult = Me.Invoke("Logout", New Object() {welneZaAuth})

@@ -185,14 +185,14 @@ Module egwserver
     End Function
 
     ''' <summary>
-    ''' True when any sessionid= in the Cookie header names a live session; a client that logged in
-    ''' twice sends both cookie strings joined by a comma.
+    ''' True when the first sessionid= in the Cookie header names a live session: as in PHP, only
+    ''' ";" parts the cookies and a repeated name keeps its first value.
     ''' </summary>
     Private Function HasSession(ByVal strCookie As String) As Boolean
         If strCookie Is Nothing Then Return False
-        For Each strPart As String In strCookie.Split(";"c, ","c)
+        For Each strPart As String In strCookie.Split(";"c)
             strPart = strPart.Trim()
-            If strPart.StartsWith("sessionid=") AndAlso mcolSessions.ContainsKey(strPart.Substring(10)) Then Return True
+            If strPart.StartsWith("sessionid=") Then Return mcolSessions.ContainsKey(strPart.Substring(10))
         Next
         Return False
     End Function

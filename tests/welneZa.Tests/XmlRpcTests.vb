@@ -67,4 +67,13 @@ Imports Xunit
         Assert.Single(errors)
         Assert.False(ctl.IsloggedIn)
     End Sub
+
+    <Fact> Public Sub SecondLoginOnTheSameClientUsesTheNewSession()
+        Dim ctl As New welneZaSystemCtl
+        ctl.Login(LoginInfo("guest"), mEnv.Url)
+        ctl.Logout()
+        ctl.Login(LoginInfo("guest"), mEnv.Url)
+        Assert.Equal("1.2.007", ctl.welneZaVersion())
+        ctl.Logout()
+    End Sub
 End Class
