@@ -630,10 +630,10 @@ Imports System.Text
         ' throws, and GetServerTime catches that.
         xmlTime.UserTimeGMT = xmlTime.UserTimeGMT.AddHours(-xmlTime.UserTimeZone)
 
-        ' Only the time of day is compared and the dates are dropped, so the offset always stays
-        ' between -24 and +24 hours. Local 10:05 GMT against server 10:00 GMT gives +5 minutes.
-        dtSS = xmlTime.ServerTimeGMT.TimeOfDay
-        dtSL = xmlTime.LocalTimeGMT.TimeOfDay
+        ' Date and time are compared, so clocks on either side of midnight keep their real
+        ' distance. Local 10:05 GMT against server 10:00 GMT gives +5 minutes.
+        dtSS = New TimeSpan(xmlTime.ServerTimeGMT.Ticks)
+        dtSL = New TimeSpan(xmlTime.LocalTimeGMT.Ticks)
 
         ' A positive value means the local clock is ahead of the server.
         xmlTime.ServerOffset = dtSL.Subtract(dtSS)
@@ -717,7 +717,7 @@ Imports System.Text
 
     ''' <summary>
     ''' ServerTimeZone and UserTimeZone hold whole hours. ServerOffset is local GMT minus server
-    ''' GMT, compared by time of day only.
+    ''' GMT.
     ''' </summary>
     Public Structure welneZaTime
         Public ServerTimeGMT As DateTime

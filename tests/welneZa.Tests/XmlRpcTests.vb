@@ -76,4 +76,29 @@ Imports Xunit
         Assert.Equal("1.2.007", ctl.welneZaVersion())
         ctl.Logout()
     End Sub
+
+    <Fact> Public Sub ServerClockBeforeMidnightGmtGivesItsRealOffset()
+        ' A server answering system.time with 23:55 GMT of the day before.
+        Dim dtServer As Date = Date.UtcNow.Date.AddMinutes(-5)
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim strUrl As String = "http://127.0.0.1:" & CType(l.LocalEndpoint, Net.IPEndPoint).Port & "/"
+        l.Stop()
+        Dim listener As New Net.HttpListener
+        listener.Prefixes.Add(strUrl)
+        listener.Start()
+        Dim xmlTime As New CookComputing.XmlRpc.XmlRpcStruct
+        xmlTime("system") = dtServer : xmlTime("system_tz_offset") = 0
+        Threading.Tasks.Task.Run(Sub()
+                                     Dim ctx = listener.GetContext()
+                                     Dim bytReply() As Byte = CookComputing.XmlRpc.XmlRpcSerializer.WriteResponse(xmlTime, Text.Encoding.UTF8)
+                                     ctx.Response.OutputStream.Write(bytReply, 0, bytReply.Length)
+                                     ctx.Response.Close()
+                                 End Sub)
+        Dim ctl As New welneZaSystemCtl
+        ctl.Url = strUrl
+        Dim t = ctl.GetServerTime()
+        listener.Stop()
+        Assert.InRange((Date.UtcNow - dtServer - t.ServerOffset).TotalSeconds, 0, 5)
+    End Sub
 End Class
