@@ -228,7 +228,9 @@ Public Class welneZaContactCtl
                         Case "n_sound"
                         Case "b_day"
                         Case "note"
+                            ' OrgNote is what SetFields sends back as the note.
                             .Note = CStr(actObjectEntry.Value)
+                            .OrgNote = .Note
                         Case "tz"
                         Case "geo"
                         Case "url"
@@ -253,7 +255,6 @@ Public Class welneZaContactCtl
                         Case "adr_one_countryname"
                             .OrgAdrCountry = CStr(actObjectEntry.Value)
                         Case "label"
-                            .OrgNote = CStr(actObjectEntry.Value)
                         Case "adr_two_street"
                             .HomeAdrStreet = CStr(actObjectEntry.Value)
                         Case "adr_two_locality"
@@ -502,7 +503,7 @@ Public Class welneZaContactCtl
 
             strFields(0) = "org_name"
             strFields(1) = "org_unit"
-            strFields(2) = "Title"
+            strFields(2) = "title"
 
             'Names and for home address
             strFields(3) = "n_prefix"

@@ -163,4 +163,15 @@ Imports Xunit
         Assert.Equal("Moe", ServerContact(ctl, "Cid").NameFamily)
         ctl.Logout()
     End Sub
+
+    <Fact> Public Sub ContactReadAndSentBackKeepsItsNote()
+        Dim ctl = Server()
+        Dim xmlData As New CookComputing.XmlRpc.XmlRpcStruct
+        xmlData.Add("id", 0) : xmlData.Add("n_given", "Eve") : xmlData.Add("note", "Real note") : xmlData.Add("label", "Label text")
+        Dim c = ctl.GetItem(CInt(ctl.ContactWrite(xmlData)))
+        Assert.NotEqual(New Date, c.LastModeGW)
+        ctl.SubmitItem(c)
+        Assert.Equal("Real note", ctl.GetItem(c.eGWID).Note)
+        ctl.Logout()
+    End Sub
 End Class
