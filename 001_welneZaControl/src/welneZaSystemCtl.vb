@@ -49,7 +49,7 @@ Imports System.Text
             ' Url is set only here. Every other call goes to the host of the last Login, or to the
             ' attribute URL before any Login.
             Me.Url = mstrHost 'Appending the host path
-            Me.XmlEncoding = Encoding.UTF8
+            Me.XmlEncoding = menuEncoding
 
             If mbolUseSimpleDate Then
                 Me.Headers.Set("isoDate", "simple") ' !!Important
@@ -128,7 +128,7 @@ Imports System.Text
         Try
             ' When the client is not logged in, nothing is sent and Nothing is returned.
             If mbolIsLoggedIn Then
-                Me.XmlEncoding = Encoding.UTF8
+                Me.XmlEncoding = menuEncoding
 
                 If mbolUseSimpleDate Then
                     Me.Headers.Set("isoDate", "simple") ' !!Important
@@ -751,7 +751,7 @@ Imports System.Text
             RaiseEvent RequestedXML(strTMP, args.RequestID.ToString)
 
         Catch ex As Exception
-            RaiseEvent ReponseXML(strTMP, args.RequestID.ToString)
+            RaiseEvent RequestedXML(strTMP, args.RequestID.ToString)
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/RequestEvent")
             RaiseEvent CriticalErr(0, ex.Message)
         End Try
