@@ -49,10 +49,10 @@ Imports System.Text
             ' Url is set only here. Every other call goes to the host of the last Login, or to the
             ' attribute URL before any Login.
             Me.Url = mstrHost 'Appending the host path
-            Me.XmlEncoding = Encoding.UTF8
+            Me.XmlEncoding = menuEncoding
 
             If mbolUseSimpleDate Then
-                Me.Headers.Add("isoDate", "simple") ' !!Important
+                Me.Headers.Set("isoDate", "simple") ' !!Important
             End If
 
             xmlresult = Me.Invoke("Login", New Object() {pstrctLogin})
@@ -81,7 +81,8 @@ Imports System.Text
             Me.SeteGWCookie(strSessionID, strKP3, pstrctLogin.domain, pstrctLogin.username)
             ' Headers.Add with a single string parses "Name: value", so the cookie text must keep
             ' its "Cookie: " prefix. The header stays on the client for every later call,
-            ' including Logout.
+            ' including Logout, until the next Login replaces it.
+            Me.Headers.Remove("Cookie")
             Me.Headers.Add(Me.GeteGWCookie)
             ' This is set only after the header is in place. Any exception above leaves the flag
             ' as it was.
@@ -127,10 +128,10 @@ Imports System.Text
         Try
             ' When the client is not logged in, nothing is sent and Nothing is returned.
             If mbolIsLoggedIn Then
-                Me.XmlEncoding = Encoding.UTF8
+                Me.XmlEncoding = menuEncoding
 
                 If mbolUseSimpleDate Then
-                    Me.Headers.Add("isoDate", "simple") ' !!Important
+                    Me.Headers.Set("isoDate", "simple") ' !!Important
                 End If
 
                 xmlresult = Me.Invoke("Logout", New Object() {welneZaAuth})
@@ -629,10 +630,10 @@ Imports System.Text
         ' throws, and GetServerTime catches that.
         xmlTime.UserTimeGMT = xmlTime.UserTimeGMT.AddHours(-xmlTime.UserTimeZone)
 
-        ' Only the time of day is compared and the dates are dropped, so the offset always stays
-        ' between -24 and +24 hours. Local 10:05 GMT against server 10:00 GMT gives +5 minutes.
-        dtSS = xmlTime.ServerTimeGMT.TimeOfDay
-        dtSL = xmlTime.LocalTimeGMT.TimeOfDay
+        ' Date and time are compared, so clocks on either side of midnight keep their real
+        ' distance. Local 10:05 GMT against server 10:00 GMT gives +5 minutes.
+        dtSS = New TimeSpan(xmlTime.ServerTimeGMT.Ticks)
+        dtSL = New TimeSpan(xmlTime.LocalTimeGMT.Ticks)
 
         ' A positive value means the local clock is ahead of the server.
         xmlTime.ServerOffset = dtSL.Subtract(dtSS)
@@ -716,7 +717,7 @@ Imports System.Text
 
     ''' <summary>
     ''' ServerTimeZone and UserTimeZone hold whole hours. ServerOffset is local GMT minus server
-    ''' GMT, compared by time of day only.
+    ''' GMT.
     ''' </summary>
     Public Structure welneZaTime
         Public ServerTimeGMT As DateTime
@@ -750,7 +751,7 @@ Imports System.Text
             RaiseEvent RequestedXML(strTMP, args.RequestID.ToString)
 
         Catch ex As Exception
-            RaiseEvent ReponseXML(strTMP, args.RequestID.ToString)
+            RaiseEvent RequestedXML(strTMP, args.RequestID.ToString)
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/RequestEvent")
             RaiseEvent CriticalErr(0, ex.Message)
         End Try
