@@ -46,6 +46,9 @@ Public Class oCalendarCtl
             If peGWItem.Recurrence.IsRecurring Then
                 ' The converter returns the item to keep working with, and it replaces mItem.
                 mItem = meGWConv.ConvertRecurrence(peGWItem.Recurrence, mItem)
+            ElseIf mItem.IsRecurring Then
+                ' The server item is no longer a series, so the appointment stops being one.
+                mItem.ClearRecurrencePattern()
             End If
 
             With mItem

@@ -79,6 +79,8 @@ Public Class oSharedCtl
                 If pstrEntryID = oFolder.Items.Item(p).EntryID Then
                     'We found it, delete it...
                     oFolder.Items.Item(p).Delete()
+                    ' A cached lookup must not return the deleted item.
+                    ClearUnknownCache(poFromFolder)
                     'Report
                     RaiseEvent StatusLog("Success... Item was deleted, EntryID was: " & pstrEntryID)
                     ' Returning straight after Delete matters: continuing the 1-based loop would
@@ -234,16 +236,16 @@ Public Class oSharedCtl
             oFolder = oNameSpace.GetDefaultFolder(poFolder)
 
             RaiseEvent StatusLog("Getting Outlook item from cache EntryID is: " & pstrEntryID)
-            ' The cache is rebuilt only when the folder's item count differs from the cached
-            ' count. One delete followed by one add leaves the count unchanged, so the old cache
-            ' is served. An EntryID missing from it makes Collection.Item throw, which is reported
-            ' and gives Nothing.
+            ' The cache is rebuilt when the folder's item count differs from the cached count or
+            ' the EntryID is not in it, so an item added after a delete is found. An EntryID
+            ' missing after the rebuild makes Collection.Item throw, which is reported and gives
+            ' Nothing.
             Select Case poFolder
 
                 Case Is = Outlook.OlDefaultFolders.olFolderCalendar
 
                     'Refresh The list - not very efficient, but this is the best I could come up with...
-                    If oFolder.Items.Count <> mocolCalendar.Count Then
+                    If oFolder.Items.Count <> mocolCalendar.Count Or Not mocolCalendar.Contains(pstrEntryID) Then
                         ' A new collection is started rather than the old one being cleared, so
                         ' callers already holding the old one are not affected.
                         mocolCalendar = New Collection
@@ -267,7 +269,7 @@ Public Class oSharedCtl
                 Case Is = Outlook.OlDefaultFolders.olFolderContacts
 
                     'Refresh The list - not very efficient, but this is the best I could come up with...
-                    If oFolder.Items.Count <> mocolContacts.Count Then
+                    If oFolder.Items.Count <> mocolContacts.Count Or Not mocolContacts.Contains(pstrEntryID) Then
                         mocolContacts = New Collection
                         'Report
                         RaiseEvent StatusLog("Cache is out of date, updating it now.")
@@ -287,7 +289,7 @@ Public Class oSharedCtl
                 Case Is = Outlook.OlDefaultFolders.olFolderNotes
 
                     'Refresh The list - not very efficient, but this is the best I could come up with...
-                    If oFolder.Items.Count <> mocolNotes.Count Then
+                    If oFolder.Items.Count <> mocolNotes.Count Or Not mocolNotes.Contains(pstrEntryID) Then
                         mocolNotes = New Collection
                         'Report
                         RaiseEvent StatusLog("Cache is out of date, updating it now.")
@@ -307,7 +309,7 @@ Public Class oSharedCtl
                 Case Is = Outlook.OlDefaultFolders.olFolderTasks
 
                     'Refresh The list - not very efficient, but this is the best I could come up with...
-                    If oFolder.Items.Count <> mocolTasks.Count Then
+                    If oFolder.Items.Count <> mocolTasks.Count Or Not mocolTasks.Contains(pstrEntryID) Then
                         mocolTasks = New Collection
                         'Report
                         RaiseEvent StatusLog("Cache is out of date, updating it now.")

@@ -383,6 +383,11 @@ Namespace Microsoft.Office.Interop.Outlook
             If Pattern Is Nothing Then Pattern = New RecurrencePattern(Me)
             Return Pattern
         End Function
+
+        ''' <summary>Makes the appointment a single one again.</summary>
+        Public Sub ClearRecurrencePattern()
+            Pattern = Nothing
+        End Sub
     End Class
 
     Public Class RecurrencePattern

@@ -213,4 +213,47 @@ Imports Xunit
             Assert.Equal(New Object() {Outlook.OlRecurrenceType.olRecursMonthly, 2, 15, True}, New Object() {.RecurrenceType, .Interval, .DayOfMonth, .NoEndDate})
         End With
     End Sub
+
+    ''' <summary>A delete, through the control or in Outlook, and then an add keep the folder's count.</summary>
+    <Fact> Public Sub CachedLookupSeesADeleteFollowedByAnAdd()
+        mEnv.Reset()
+        Dim ctl As New oCalendarCtl(goApp)
+        Dim oOld As Outlook.AppointmentItem = NewOutlook("Old")
+        oOld.Save()
+        Dim oGone As Outlook.AppointmentItem = NewOutlook("Gone")
+        oGone.Save()
+        Assert.Same(oOld, ctl.GetItem(oOld.EntryID, True))
+        ctl.DelItem(oOld.EntryID)
+        NewOutlook("New").Save()
+        Assert.Null(ctl.GetItem(oOld.EntryID, True))
+
+        oGone.Delete()
+        Dim oLast As Outlook.AppointmentItem = NewOutlook("Last")
+        oLast.Save()
+        Assert.Same(oLast, ctl.GetItem(oLast.EntryID, True))
+    End Sub
+
+    ''' <summary>A server series made a single appointment is no longer a series in Outlook.</summary>
+    <Fact> Public Sub ServerSeriesMadeSingleEndsTheOutlookSeries()
+        mEnv.Reset()
+        Dim oWeekly As New welneZaRecurrence
+        oWeekly.DateType = welneZaRecurrence.RecurType.Weekly : oWeekly.Interval = 1 : oWeekly.DayPattern = 8
+        AddServer("Standup", oWeekly)
+        RunSync()
+        Assert.True(OutlookItems()("Standup").IsRecurring)
+        Threading.Thread.Sleep(1100)
+        Dim oItem As welneZaCalendar = ServerItems()("Standup")
+        oItem.Recurrence = New welneZaRecurrence
+        oItem.StartTime = #1/12/2030 2:00:00 PM# : oItem.EndTime = #1/12/2030 3:00:00 PM#
+        Dim ctl As New welneZaCalendarCtl
+        ctl.Login(gSettings.welneZaLoginInfo, gSettings.URL)
+        ctl.SubmitItem(oItem)
+        ctl.Logout()
+
+        RunSync()
+
+        With OutlookItems()("Standup")
+            Assert.Equal(New Object() {False, #1/12/2030 2:00:00 PM#, #1/12/2030 3:00:00 PM#}, New Object() {.IsRecurring, .Start, .End})
+        End With
+    End Sub
 End Class
