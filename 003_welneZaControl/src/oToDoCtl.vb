@@ -29,14 +29,14 @@ Public Class oToDoCtl
     ''' </summary>
     Public Function SubmitItem(ByVal peGWItem As welneZa.Items.welneZaInfoLog, Optional ByVal poEntryID As String = "") As Outlook.TaskItem
         Dim bolRetry As Boolean
-        Dim oItem As Outlook.TaskItem
+        Dim oItem As Outlook.TaskItem = Nothing
 
         ' At most two passes. If the first Save leaves no EntryID, a second pass runs. With an
-        ' empty poEntryID that pass creates a fresh item instead of reusing the failed one.
+        ' empty poEntryID that pass saves the item made in the first pass again.
         Do
             'New item or an existing one?
             If poEntryID = "" Then
-                oItem = CType(moApp.CreateItem(Outlook.OlItemType.olTaskItem), Outlook.TaskItem)
+                If oItem Is Nothing Then oItem = CType(moApp.CreateItem(Outlook.OlItemType.olTaskItem), Outlook.TaskItem)
             Else
                 ' poEntryID must name an existing task. If it is not found, GetItem returns
                 ' Nothing, and the assignments below throw because this method has no handler of
@@ -119,9 +119,10 @@ Public Class oToDoCtl
                 End Select
 
                 'Dates
-                If Not peGWItem.EndDate = Date.MinValue And Not peGWItem.StartDate = Date.MinValue Then
-                    .DueDate = peGWItem.EndDate
-                    .StartDate = peGWItem.StartDate
+                If Not (peGWItem.EndDate = Date.MinValue And peGWItem.StartDate = Date.MinValue) Then
+                    ' Only a date that is set is written, so a task with one date gets that one.
+                    If Not peGWItem.EndDate = Date.MinValue Then .DueDate = peGWItem.EndDate
+                    If Not peGWItem.StartDate = Date.MinValue Then .StartDate = peGWItem.StartDate
                 Else
                     .NoAging = True
                 End If

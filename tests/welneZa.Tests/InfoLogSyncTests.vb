@@ -258,4 +258,25 @@ Imports Xunit
         Assert.Equal(3, OutlookItems(Outlook.OlDefaultFolders.olFolderNotes).Count)
         Assert.Equal(3, SyncDB("NotesSync").Count)
     End Sub
+
+    ''' <summary>A server task with only an end or only a start date brings just that date to Outlook.</summary>
+    <Fact> Public Sub ToDoSyncCopiesAOneSidedDate()
+        mEnv.Reset()
+        Dim dueOnly = NewInfo(False, "Due only")
+        dueOnly.EndDate = #3/9/2024#
+        Dim startOnly = NewInfo(False, "Start only")
+        startOnly.StartDate = #3/1/2024#
+        OnServer(Sub(ctl)
+                     ctl.SubmitItem(dueOnly)
+                     ctl.SubmitItem(startOnly)
+                 End Sub)
+
+        goToDoSync.SyncAll()
+
+        Dim tasks = OutlookItems(Outlook.OlDefaultFolders.olFolderTasks)
+        Dim due As Outlook.TaskItem = tasks.Find(Function(t) t.Subject = "Due only")
+        Dim start As Outlook.TaskItem = tasks.Find(Function(t) t.Subject = "Start only")
+        Assert.Equal({#3/9/2024#, #1/1/4501#}, {due.DueDate, due.StartDate})
+        Assert.Equal({#1/1/4501#, #3/1/2024#}, {start.DueDate, start.StartDate})
+    End Sub
 End Class
