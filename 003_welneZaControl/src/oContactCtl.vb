@@ -33,11 +33,12 @@ Public Class oContactCtl
 
         Try
 
-' Jump target for the single retry. The whole create-or-fetch and field mapping runs again.
+' Jump target for the single retry. The fetch, or the Save of the contact already made, and the
+' field mapping run again.
 nearMissRetry:
             'we have a EntryID, and we try to get that Item, else we create a new one
             If poEntryID = "" Then
-                mItem = CType(moApp.CreateItem(Outlook.OlItemType.olContactItem), Outlook.ContactItem)
+                If mItem Is Nothing Then mItem = CType(moApp.CreateItem(Outlook.OlItemType.olContactItem), Outlook.ContactItem)
                 mItem.Save()
             Else
                 ' If this returns Nothing, the With block throws and the handlers below report it.
