@@ -438,8 +438,9 @@ Public Class welneZaConvert
                 Case welneZaRecurrence.RecurType.Yearly
                     .RecurrenceType = OL.OlRecurrenceType.olRecursYearly
                     If peGWrecur.Interval <> 0 Then
-                        .DayOfMonth = peGWrecur.DayOfMonth
+                        .Interval = peGWrecur.Interval
                     End If
+                    .DayOfMonth = peGWrecur.DayOfMonth
                     .MonthOfYear = peGWrecur.MonthOfYear
 
                 ' Returns before the start time, end time and end date are touched.

@@ -213,4 +213,17 @@ Imports Xunit
             Assert.Equal(New Object() {Outlook.OlRecurrenceType.olRecursMonthly, 2, 15, True}, New Object() {.RecurrenceType, .Interval, .DayOfMonth, .NoEndDate})
         End With
     End Sub
+
+    <Fact> Public Sub YearlyServerRulesKeepTheirIntervalAndDay()
+        mEnv.Reset()
+        Dim conv As New welneZaConvert(goApp)
+        For Each intInterval As Integer In {2, 0}
+            Dim oRecur As New welneZaRecurrence
+            oRecur.DateType = welneZaRecurrence.RecurType.Yearly : oRecur.Interval = intInterval
+            oRecur.PatStartDate = #3/15/2030# : oRecur.StartTime = #3/15/2030 8:00:00 AM# : oRecur.EndTime = #3/15/2030 9:00:00 AM#
+            With conv.ConvertRecurrence(oRecur, goApp.CreateItem(Outlook.OlItemType.olAppointmentItem)).GetRecurrencePattern()
+                Assert.Equal(New Object() {Outlook.OlRecurrenceType.olRecursYearly, Math.Max(intInterval, 1), 15, 3}, New Object() {.RecurrenceType, .Interval, .DayOfMonth, .MonthOfYear})
+            End With
+        Next
+    End Sub
 End Class
