@@ -39,9 +39,9 @@ Imports System.Xml.Serialization
 			End If
 
 			Dim x As XmlSerializer = New XmlSerializer(GetType(welneZaBaseCol))
-			Dim writer As StreamWriter = New StreamWriter(filename)
-			x.Serialize(writer, col)
-			writer.Close()
+			Using writer As StreamWriter = New StreamWriter(filename)
+				x.Serialize(writer, col)
+			End Using
 
 		Catch ex As InvalidOperationException
 			Throw New Exception("Check class cItem, all derrived classes must be listed with the [ XmlInclude(GetType(derrivedClass)) ] attribute!")
@@ -52,20 +52,22 @@ Imports System.Xml.Serialization
 		Try
 			' A missing file is not an error and yields an empty collection.
 			If File.Exists(filename) Then
-				Dim fs As FileStream = New FileStream(filename, FileMode.Open)
-				Dim x As XmlSerializer = New XmlSerializer(GetType(welneZaBaseCol))
-				Dim reader As System.Xml.XmlReader = New System.Xml.XmlTextReader(fs)
+				Using fs As FileStream = New FileStream(filename, FileMode.Open)
+					Dim x As XmlSerializer = New XmlSerializer(GetType(welneZaBaseCol))
+					Dim reader As System.Xml.XmlReader = New System.Xml.XmlTextReader(fs)
 
-				If x.CanDeserialize(reader) Then
-					Dim col As welneZaBaseCol = CType(x.Deserialize(reader), welneZaBaseCol)
-					fs.Close()
-					Return col
-				End If
+					If x.CanDeserialize(reader) Then
+						Dim col As welneZaBaseCol = CType(x.Deserialize(reader), welneZaBaseCol)
+						Return col
+					End If
+				End Using
+				Throw New InvalidOperationException(filename & " is not a sync database.")
 			Else
 				Return New welneZaBaseCol()
 			End If
 		Catch ex As InvalidOperationException
-			MsgBox(ex.ToString)
+			' A file that cannot be read reaches the caller as this exception, never as Nothing.
+			Throw
 		Catch ex As Exception
 			MsgBox(ex.ToString)
 			Throw ex

@@ -20,4 +20,18 @@ Public Class UtilsTests
         o.LastModOutlook = lastSync : g.LastModeGW = lastSync
         Assert.Equal(welneZaUtils.welneZaNewestItem.NoNewest, u.WitchIsNewest(o, g, lastSync))
     End Sub
+
+    ''' <summary>
+    ''' A sync database cut short in the middle, or holding an item type the serializer does not
+    ''' know, is refused with an exception instead of being loaded as Nothing.
+    ''' </summary>
+    <Fact> Public Sub UnreadableSyncDatabaseIsRefused()
+        Dim strPath As String = IO.Path.GetTempFileName()
+        Dim strHead As String = "<?xml version=""1.0""?><ArrayOfWelneZaBase xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"">"
+        For Each strBody As String In {"<welneZaBase><eGWID>1</eGW", "<welneZaBase xsi:type=""welneZaContact""><eGWID>1</eGWID></welneZaBase></ArrayOfWelneZaBase>"}
+            IO.File.WriteAllText(strPath, strHead & strBody)
+            Assert.ThrowsAny(Of InvalidOperationException)(Function() welneZaBaseCol.Deserialize(strPath))
+        Next
+        IO.File.Delete(strPath)
+    End Sub
 End Class
