@@ -118,12 +118,12 @@ Public Class welneZaCalendar
 		End Set
 	End Property
 	''' <summary>
-	''' Scale one below welneZaPriority: Low 1 gives 0, Normal 2 gives 1, High 3 gives 2. It reads the
-	''' field directly, so an unset priority reads -1. Sets of 3 or more are ignored.
+	''' Scale one below welneZaPriority: Low 1 gives 0, Normal 2 gives 1, High 3 gives 2. It reads
+	''' through welneZaPriority, so an unset priority reads as Normal, 1. Sets of 3 or more are ignored.
 	''' </summary>
 	Public Property oPriority() As Integer
 		Get
-			Return CInt(menuPriority) - 1
+			Return CInt(welneZaPriority) - 1
 		End Get
 		Set(ByVal hData As Integer)
 			If hData < 3 Then

@@ -69,9 +69,8 @@ Public Class welneZaContact
 	End Property
 
 	''' <summary>
-	''' Joins the non-empty parts with single spaces in prefix, given, middle, family, suffix order.
-	''' Without a prefix the result starts with a space, e.g. given "Ann" and family "Lee" give "
-	''' Ann Lee". With no parts it returns Nothing.
+	''' Joins the non-empty parts with single spaces in prefix, given, middle, family, suffix order,
+	''' e.g. given "Ann" and family "Lee" give "Ann Lee". With no parts it returns "".
 	''' </summary>
 	Public ReadOnly Property NameFull() As String
 		Get
@@ -81,7 +80,7 @@ Public Class welneZaContact
 			If mstrNameMiddle <> "" Then strResult = strResult & " " & mstrNameMiddle
 			If mstrNameFamily <> "" Then strResult = strResult & " " & mstrNameFamily
 			If mstrNameSuffix <> "" Then strResult = strResult & " " & mstrNameSuffix
-			Return strResult
+			Return LTrim(strResult)
 		End Get
 	End Property
 
@@ -211,10 +210,10 @@ Public Class welneZaContact
 	End Function
 
 	''' <summary>
-	''' Being public and read/write, these three are also written by XmlSerializer next to
+	''' XmlSerializer skips these three, so loading a saved contact keeps every line of
 	''' OrgAdrStreetFull.
 	''' </summary>
-	Public Property OrgAdrStreet1() As String
+	<System.Xml.Serialization.XmlIgnore()> Public Property OrgAdrStreet1() As String
 		Get
 			Return GetStreetLine(1)
 		End Get
@@ -223,7 +222,7 @@ Public Class welneZaContact
 		End Set
 	End Property
 
-	Public Property OrgAdrStreet2() As String
+	<System.Xml.Serialization.XmlIgnore()> Public Property OrgAdrStreet2() As String
 		Get
 			Return GetStreetLine(2)
 		End Get
@@ -232,7 +231,7 @@ Public Class welneZaContact
 		End Set
 	End Property
 
-	Public Property OrgAdrStreet3() As String
+	<System.Xml.Serialization.XmlIgnore()> Public Property OrgAdrStreet3() As String
 		Get
 			Return GetStreetLine(3)
 		End Get
