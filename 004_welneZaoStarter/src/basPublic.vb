@@ -300,7 +300,7 @@ Friend Module basPublic
             If lstrRemoteVer = "Current version:" Then
                 lstrRemoteVer = sr.ReadLine
 
-                If Application.ProductVersion < lstrRemoteVer Then
+                If New Version(Application.ProductVersion) < New Version(lstrRemoteVer) Then
                     'New version avilable
                     Dim l As MsgBoxResult
                     l = MsgBox("There is a new version of eGWOSync available, download it from www.syncsite.example. Go there now?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo, "New version available")
@@ -315,6 +315,9 @@ Friend Module basPublic
         Catch exp As WebException
             AddToLog("Checking for new version failed with message: " & exp.Message.ToString, LogLevel.Warning)
             Return False
+        Finally
+            If s IsNot Nothing Then s.Close()
+            c.Dispose()
         End Try
     End Function
 #End Region

@@ -61,14 +61,15 @@ Imports System.IO
     Public Shared Function Deserialize(ByVal filename As String) As clsSettings
         Try
             If File.Exists(filename) Then
-                Dim fs As New FileStream(filename, FileMode.Open)
-                Dim Serializer As New System.Xml.Serialization.XmlSerializer(GetType(clsSettings))
-                Dim xmlReader As Xml.XmlReader = New Xml.XmlTextReader(fs)
-                If Serializer.CanDeserialize(xmlReader) Then
-                    Dim item As clsSettings = CType(Serializer.Deserialize(xmlReader), clsSettings)
-                    fs.Close()
-                    Return item
-                End If
+                Using fs As New FileStream(filename, FileMode.Open)
+                    Dim Serializer As New System.Xml.Serialization.XmlSerializer(GetType(clsSettings))
+                    Dim xmlReader As Xml.XmlReader = New Xml.XmlTextReader(fs)
+                    If Serializer.CanDeserialize(xmlReader) Then
+                        Dim item As clsSettings = CType(Serializer.Deserialize(xmlReader), clsSettings)
+                        fs.Close()
+                        Return item
+                    End If
+                End Using
             Else
                 Dim item As New clsSettings
                 Return item

@@ -64,16 +64,16 @@ Friend Class clsUtils
             For liCounter = 0 To loColl1.Count - 1
                 lbInColl1 = False
                 lbInColl2 = False
-                For liCounter1 = 0 To loColl2.Count - 1
-                    ' The first eGWID match only sets lbInColl1. A second record with the same
-                    ' eGWID makes the current record a doublet, unless one with that eGWID is
-                    ' already listed. For records A(eGWID 1), B(eGWID 1) and C(eGWID 2), only
-                    ' A is listed, because B finds A's eGWID already in lcDoublet.
+                For liCounter1 = 0 To liCounter
+                    ' Each record is compared with the records before it and itself. The first
+                    ' eGWID match only sets lbInColl1, and a second one makes the current record
+                    ' a doublet, listed once. For records A(eGWID 1), B(eGWID 1), C(eGWID 1) and
+                    ' D(eGWID 2), B and C are listed and one record with eGWID 1 stays.
                     If loColl1(liCounter).eGWID = loColl2(liCounter1).eGWID Then
                         If lbInColl1 Then
                             lbInColl3 = False
                             For Each loTodo In lcDoublet
-                                If loTodo.eGWID = loColl1(liCounter).eGWID Then lbInColl3 = True
+                                If loTodo Is loColl1(liCounter) Then lbInColl3 = True
                             Next
                             If Not lbInColl3 Then lcDoublet.Add(loColl1(liCounter))
                         Else
@@ -82,7 +82,7 @@ Friend Class clsUtils
                     ElseIf loColl1(liCounter).EntryID = loColl2(liCounter1).EntryID Then
                         lbInColl3 = False
                         For Each loTodo In lcDoublet
-                            If loTodo.EntryID = loColl1(liCounter).EntryID Then lbInColl3 = True
+                            If loTodo Is loColl1(liCounter) Then lbInColl3 = True
                         Next
                         If Not lbInColl3 Then lcDoublet.Add(loColl1(liCounter))
                     End If
@@ -151,14 +151,14 @@ Friend Class clsUtils
             lcMoveCol = lcObjColItem
 
             ' lcMoveCol is the same Collection as lcObjColItem, so every item meets itself
-            ' once in the inner loop. The first match only sets lbInColl1, and a second match
-            ' marks the item as a doublet.
+            ' once in the inner loop, which ends there. The first match only sets lbInColl1,
+            ' and a second match marks the item as a doublet.
             For Each loFolderItemA In lcObjColItem
                 'check for dounlicates
                 AddToLog("Checking doublets for item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
                 lbInColl1 = False
-                ' Every item is compared with every item, so a folder of n items costs n times
-                ' n comparisons, each reading several COM properties.
+                ' Every item is compared with the items up to itself, so a folder of n items
+                ' costs about n times n / 2 comparisons, each reading several COM properties.
                 For Each loFolderItemB In lcMoveCol
                     'Search for dublicates
                     If loFolderItemA.Subject = loFolderItemB.Subject And loFolderItemA.Body = loFolderItemB.Body And _
@@ -167,14 +167,10 @@ Friend Class clsUtils
                         If lbInColl1 Then
                             lbInColl2 = False
                             For Each loFolderItemC In lcDoublet
-                                If loFolderItemA.Subject = loFolderItemC.Subject And loFolderItemA.Body = loFolderItemC.Body And _
-                                    loFolderItemA.Start = loFolderItemC.Start And loFolderItemA.End = loFolderItemC.End And _
-                                     loFolderItemA.Location = loFolderItemC.Location And loFolderItemA.Importance = loFolderItemC.Importance Then lbInColl2 = True
+                                If loFolderItemC Is loFolderItemA Then lbInColl2 = True
                             Next
-                            ' An item is queued only if no equal item is queued yet, so each
-                            ' group of equal items loses exactly one item per run. With three
-                            ' identical appointments, one is deleted and two are left until
-                            ' the check runs again.
+                            ' An item is queued once, so each group of equal items keeps its
+                            ' first item. With three identical appointments, two are deleted.
                             If Not lbInColl2 Then
                                 'Doublet found
                                 AddToLog("Doublets found! Schedule for deletion. It had ID: " & loFolderItemA.EntryID, LogLevel.Warning)
@@ -184,6 +180,7 @@ Friend Class clsUtils
                             lbInColl1 = True
                         End If
                     End If
+                    If loFolderItemB Is loFolderItemA Then Exit For
                 Next
             Next
 
@@ -226,7 +223,8 @@ Friend Class clsUtils
             lcObjColItem = New Collection
             'Copy Items form folder in Collection with EntryID as key
             For liCounter = 1 To loFolder.Items.Count
-                lcObjColItem.Add(loFolder.Items.Item(liCounter), loFolder.Items.Item(liCounter).EntryID)
+                ' The folder may also hold contact groups, which are not contacts.
+                If TypeOf loFolder.Items.Item(liCounter) Is Outlook.ContactItem Then lcObjColItem.Add(loFolder.Items.Item(liCounter), loFolder.Items.Item(liCounter).EntryID)
             Next
 
 
@@ -243,8 +241,7 @@ Friend Class clsUtils
                         If lbInColl1 Then
                             lbInColl2 = False
                             For Each loFolderItemC In lcDoublet
-                                If loFolderItemA.FullName = loFolderItemC.FullName And loFolderItemA.Email1Address = loFolderItemC.Email1Address And _
-                                    loFolderItemA.Title = loFolderItemC.Title And loFolderItemA.CompanyName = loFolderItemC.CompanyName Then lbInColl2 = True
+                                If loFolderItemC Is loFolderItemA Then lbInColl2 = True
                             Next
                             If Not lbInColl2 Then
                                 'Doublet found
@@ -255,6 +252,7 @@ Friend Class clsUtils
                             lbInColl1 = True
                         End If
                     End If
+                    If loFolderItemB Is loFolderItemA Then Exit For
                 Next
             Next
 
@@ -310,7 +308,7 @@ Friend Class clsUtils
                         If lbInColl1 Then
                             lbInColl2 = False
                             For Each loFolderItemC In lcDoublet
-                                If loFolderItemA.Body = loFolderItemC.Body And loFolderItemA.Subject = loFolderItemC.Subject Then lbInColl2 = True
+                                If loFolderItemC Is loFolderItemA Then lbInColl2 = True
                             Next
                             If Not lbInColl2 Then
                                 'Doublet found
@@ -321,6 +319,7 @@ Friend Class clsUtils
                             lbInColl1 = True
                         End If
                     End If
+                    If loFolderItemB Is loFolderItemA Then Exit For
                 Next
             Next
 
@@ -379,8 +378,7 @@ Friend Class clsUtils
                         If lbInColl1 Then
                             lbInColl2 = False
                             For Each loFolderItemC In lcDoublet
-                                If loFolderItemA.Subject = loFolderItemC.Subject And loFolderItemA.Status = loFolderItemC.Status And _
-                                    loFolderItemA.Body = loFolderItemC.Body And loFolderItemA.PercentComplete = loFolderItemC.PercentComplete Then lbInColl2 = True
+                                If loFolderItemC Is loFolderItemA Then lbInColl2 = True
                             Next
                             If Not lbInColl2 Then
                                 'Doublet found
@@ -391,6 +389,7 @@ Friend Class clsUtils
                             lbInColl1 = True
                         End If
                     End If
+                    If loFolderItemB Is loFolderItemA Then Exit For
                 Next
             Next
 

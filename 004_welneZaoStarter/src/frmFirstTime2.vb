@@ -70,10 +70,10 @@ Private Sub frmFirstTime2_Load(ByVal eventSender As System.Object, ByVal eventAr
     With basPublic.gSettings
 		txtURI.Text = .URI
 		txtHostname.Text = .Hostname
-		numPort.Text = CStr(.Port)
-		' Setting Checked raises CheckedChanged when the state changes, so a saved UseSSL of True
-		' replaces the port just loaded with 443.
+		' Setting Checked raises CheckedChanged when the state changes, which puts 443 or 80 in
+		' the port box, so the saved port is loaded after it.
 		chkUseSSL.Checked = .UseSSL
+		numPort.Value = .Port
 	End With
 End Sub
 
@@ -81,7 +81,7 @@ Private Sub frmFirstTime2_Closed(ByVal eventSender As Object, ByVal eventArgs As
 	With basPublic.gSettings
 		.URI = txtURI.Text
 		.Hostname = txtHostname.Text
-		.Port = CInt(numPort.Text)
+		.Port = CInt(numPort.Value)
 		.UseSSL = chkUseSSL.Checked
 		' The settings file is rewritten on every close, whichever way the user leaves.
 		clsSettings.Serialize(CStr(basPublic.gstrSettingsPath), basPublic.gSettings)

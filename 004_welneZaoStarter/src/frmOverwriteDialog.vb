@@ -59,6 +59,7 @@ Friend Class frmOverwriteDialog
 		Dim loItem As Outlook.ContactItem
 		
 		mbolSetForOverwrite = True
+		mbolSetForDel = False
 		
 		'Label
 		lblSelectLabel.Text = "Both eGroupware and Outlook has been updated since last sync. Please select witch item you want to overwrite"
@@ -135,7 +136,8 @@ Friend Class frmOverwriteDialog
 			' The call blocks until the form closes, and the click handlers set menuOverwrite
 			' before that. Enter and Escape both trigger cmdCancel, because it is both
 			' AcceptButton and CancelButton, so they give OverwriteNothing. Closing the window any
-			' other way leaves menuOverwrite as it was.
+			' other way gives OverwriteNothing as well, as set here.
+			menuOverwrite = clsUtils.genuOverwrite.OverwriteNothing
 			ShowDialog()
 			SetForContactOverwrite = menuOverwrite
 		End If
@@ -146,6 +148,7 @@ Friend Class frmOverwriteDialog
 		Dim loItem As Outlook.AppointmentItem
 		
 		mbolSetForOverwrite = True
+		mbolSetForDel = False
 		
 		'Label
 		lblSelectLabel.Text = "Both eGroupware and Outlook has been updated since last sync. Please select witch item you want to overwrite"
@@ -215,6 +218,7 @@ Friend Class frmOverwriteDialog
 			SetForCalendarOverwrite = clsUtils.genuOverwrite.OverwriteOutlook
 			
 		Else
+			menuOverwrite = clsUtils.genuOverwrite.OverwriteNothing
 			ShowDialog()
 			SetForCalendarOverwrite = menuOverwrite
 		End If
@@ -225,6 +229,7 @@ Friend Class frmOverwriteDialog
 		Dim loItem As Outlook.NoteItem
 		
 		mbolSetForOverwrite = True
+		mbolSetForDel = False
 		
 		'Label
 		lblSelectLabel.Text = "Both eGroupware and Outlook has been updated since last sync. Please select witch item you want to overwrite"
@@ -294,6 +299,7 @@ Friend Class frmOverwriteDialog
 			SetForNotesOverwrite = clsUtils.genuOverwrite.OverwriteOutlook
 			
 		Else
+			menuOverwrite = clsUtils.genuOverwrite.OverwriteNothing
 			ShowDialog()
 			SetForNotesOverwrite = menuOverwrite
 		End If
@@ -304,6 +310,7 @@ Friend Class frmOverwriteDialog
 		Dim loItem As Outlook.TaskItem
 		
 		mbolSetForOverwrite = True
+		mbolSetForDel = False
 		
 		'Label
 		lblSelectLabel.Text = "Both eGroupware and Outlook has been updated since last sync. Please select witch item you want to overwrite"
@@ -372,6 +379,7 @@ Friend Class frmOverwriteDialog
 			SetForToDoOverwrite = clsUtils.genuOverwrite.OverwriteOutlook
 			
 		Else
+			menuOverwrite = clsUtils.genuOverwrite.OverwriteNothing
 			ShowDialog()
 			SetForToDoOverwrite = menuOverwrite
 		End If
@@ -486,8 +494,8 @@ Friend Class frmOverwriteDialog
 		ElseIf opt3.Checked Then 
 			mbolKeepIt = True
 		Else
-			' Closing the window without pressing Delete or Keep returns mbolKeepIt unchanged. On
-			' the first call that value is False, which means delete.
+			' Closing the window without pressing Delete or Keep keeps the item.
+			mbolKeepIt = True
 			ShowDialog()
 		End If
 		
@@ -502,9 +510,8 @@ Friend Class frmOverwriteDialog
 	Private Sub frmOverwriteDialog_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
 		With gSettings
 			
-			' mbolSetForDel is tested first. This form never sets it back to False, so once a
-			' delete prompt has been shown on this instance, every later close writes the delete
-			' settings.
+			' mbolSetForDel is tested first. The overwrite functions set it back to False, so a
+			' close writes the settings of the prompt that was shown last.
 			If mbolSetForDel Then
 				.DeleteAskUser = opt1.Checked
 				.DeleteAllways = opt2.Checked

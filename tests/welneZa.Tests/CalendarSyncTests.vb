@@ -213,4 +213,29 @@ Imports Xunit
             Assert.Equal(New Object() {Outlook.OlRecurrenceType.olRecursMonthly, 2, 15, True}, New Object() {.RecurrenceType, .Interval, .DayOfMonth, .NoEndDate})
         End With
     End Sub
+
+    ''' <summary>
+    ''' The conflict and delete prompts on one dialog, as a reused dialog meets them: a button
+    ''' gives its own choice after a delete prompt, and the window's close box keeps the item and
+    ''' overwrites nothing. The dialog is closed from within as soon as it shows.
+    ''' </summary>
+    <Fact> Public Sub OverwriteDialogButtonsAndCloseBoxGiveTheirOwnChoice()
+        mEnv.Reset()
+        gSettings.DeleteAskUser = True
+        gSettings.OverwriteAskUser = True
+        Dim oItem As Outlook.AppointmentItem = NewOutlook("Both")
+        oItem.Save()
+        Dim oServer As New welneZaCalendar
+        oServer.Title = "Both"
+        Dim dlg As New frmOverwriteDialog
+        Dim act As Action = AddressOf dlg.Close
+        AddHandler dlg.VisibleChanged, Sub() If dlg.Visible Then dlg.BeginInvoke(act)
+
+        Assert.True(dlg.SetForDel("1"))
+        act = AddressOf dlg.cmdOverwriteeGW.PerformClick
+        Assert.Equal(clsUtils.genuOverwrite.OverwriteeGroupware, dlg.SetForCalendarOverwrite(oServer, oItem))
+        act = AddressOf dlg.Close
+        Assert.Equal(clsUtils.genuOverwrite.OverwriteNothing, dlg.SetForCalendarOverwrite(oServer, oItem))
+        dlg.Dispose()
+    End Sub
 End Class

@@ -54,4 +54,55 @@ Imports Xunit
         f.cmdCancel.PerformClick()
         Assert.Equal(lstrFile, File.ReadAllText(gstrSettingsPath))
     End Sub
+
+    ''' <summary>
+    ''' The guide's host page shows the saved port also when SSL is on, and closing it with the
+    ''' port box emptied still saves the settings, with the port the box last held.
+    ''' </summary>
+    <Fact> Public Sub GuideHostPageKeepsTheSavedPortAndSavesWithAnEmptiedPortBox()
+        mEnv.Reset()
+        File.Delete(gstrSettingsPath)
+        gSettings.UseSSL = True
+        gSettings.Port = 8443
+        Dim f As frmFirstTime2 = frmFirstTime2.DefInstance
+        f.Show()
+        Assert.Equal("8443", f.numPort.Text)
+        ' Emptied in its text box, as the user does; the port box's own Text turns it back.
+        f.numPort.Controls.OfType(Of Windows.Forms.TextBox)().Single().Text = ""
+        f.Close()
+        Dim s As clsSettings = clsSettings.Deserialize(gstrSettingsPath)
+        Assert.Equal(8443, s.Port)
+        Assert.True(s.UseSSL)
+    End Sub
+
+    ''' <summary>A file that is no settings file is let go, so the settings can be saved over it.</summary>
+    <Fact> Public Sub AFileThatIsNoSettingsFileCanBeSavedOver()
+        Dim lstrPath As String = Path.Combine(TestEnv.Dir, "notsettings.xml")
+        File.WriteAllText(lstrPath, "<other/>")
+        Assert.Null(clsSettings.Deserialize(lstrPath))
+        clsSettings.Serialize(lstrPath, New clsSettings)
+        Assert.Equal("demo", clsSettings.Deserialize(lstrPath).Username)
+    End Sub
+
+    ''' <summary>
+    ''' The Utilities tab's contacts folder check passes over an item in the folder that is no
+    ''' contact (Outlook's contact groups; the stand-in has none, so an appointment stands in).
+    ''' </summary>
+    <Fact> Public Sub UtilitiesContactsFolderCheckPassesOverItemsThatAreNoContacts()
+        mEnv.Reset()
+        File.WriteAllText(Path.Combine(TestEnv.Dir, "outlook.xml"), "<OutlookStandIn><Contacts>" &
+            "<ContactItem><EntryID>C1</EntryID><LastModificationTime>2026-01-01T10:00:00</LastModificationTime><FullName>Anna</FullName></ContactItem>" &
+            "<AppointmentItem><EntryID>G1</EntryID><LastModificationTime>2026-01-01T10:00:00</LastModificationTime><Subject>Team</Subject></AppointmentItem>" &
+            "</Contacts></OutlookStandIn>")
+        goApp = New Outlook.Application
+        frmLog.DefInstance.txtLog.Text = ""
+        Dim f As frmSettings = frmSettings.DefInstance
+        f.Show()
+        f.SSTab1.SelectedTab = f._SSTab1_TabPage4
+        f.chkEnableUtils.Checked = True
+        f.rdooContacts.Checked = True
+        f.cmdCheckFolder.PerformClick()
+        f.cmdCancel.PerformClick()
+        Assert.Contains("Check is finished", frmLog.DefInstance.txtLog.Text)
+    End Sub
 End Class
