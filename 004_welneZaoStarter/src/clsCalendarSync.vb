@@ -70,6 +70,8 @@ Public Class clsCalendarSync
             'welneZaConvert for converting items between Outlook and eGroupware
             meGWConv = New welneZaConvert(goApp)
             'Open the database file and read it into a collection
+            ' Nothing until the database is read, so the handlers below can tell a failed read.
+            mcolSyncedItems = Nothing
             mcolSyncedItems = welneZaBaseCol.Deserialize(xmlDataPath)
             'reset the cancel flag to false
             mbolCancel = False
@@ -350,8 +352,11 @@ nextBase:
         Catch exXml
             AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
             AddToLog("Error happend: " & exXml.Message.ToString, LogLevel.Debug)
-            gbolSyncRunning = False
-            SaveDB(True)
+            ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
+            If Not mcolSyncedItems Is Nothing Then
+                gbolSyncRunning = False
+                SaveDB(True)
+            End If
         Catch ex
             ' Cancellation is recognised only by this exact text, which CheckCancel throws. The
             ' two strings must stay identical, or a cancel is logged as a critical error.
@@ -362,8 +367,11 @@ nextBase:
                 AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
                 AddToLog("Error happend: " & ex.Message.ToString, LogLevel.Debug)
             End If
-            gbolSyncRunning = False
-            SaveDB(True)
+            ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
+            If Not mcolSyncedItems Is Nothing Then
+                gbolSyncRunning = False
+                SaveDB(True)
+            End If
         End Try
     End Sub
     ''' <summary>

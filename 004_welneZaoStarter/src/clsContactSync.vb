@@ -75,6 +75,8 @@ Public Class clsContactSync
             moCtl = New welneZa.Control.oContactCtl(goApp)
             meGWConv = New welneZa.Utils.welneZaConvert(goApp)
 
+            ' Nothing until the database is read, so the handlers below can tell a failed read.
+            mcolSyncedItems = Nothing
             mcolSyncedItems = welneZaBaseCol.Deserialize(xmlDataPath)
             mbolCancel = False
 
@@ -414,10 +416,13 @@ LABEL_Cont_02:
         Catch ex As System.Xml.XmlException
             AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
             AddToLog("Error happend: " & ex.Message.ToString, LogLevel.Debug)
-            gbolSyncRunning = False
-            ' The database is saved on failure too, so changes made before the error are kept for
-            ' the next run.
-            SaveDB(True)
+            ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
+            If Not mcolSyncedItems Is Nothing Then
+                gbolSyncRunning = False
+                ' The database is saved on failure too, so changes made before the error are kept for
+                ' the next run.
+                SaveDB(True)
+            End If
             Exit Sub
         Catch ex As Exception
             ' Cancellation is recognised only by this exact text. It must stay identical to the
@@ -428,8 +433,11 @@ LABEL_Cont_02:
                 AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
                 AddToLog("Error happend: " & ex.Message.ToString, LogLevel.Debug)
             End If
-            gbolSyncRunning = False
-            SaveDB(True)
+            ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
+            If Not mcolSyncedItems Is Nothing Then
+                gbolSyncRunning = False
+                SaveDB(True)
+            End If
             Exit Sub
         End Try
 

@@ -29,6 +29,8 @@ Public Class clsNoteSync
         Try
             moCtl = New oNoteCtl(goApp)
             meGWConv = New welneZaConvert(goApp)
+            ' Nothing until the database is read, so the handlers below can tell a failed read.
+            mcolSyncedItems = Nothing
             mcolSyncedItems = welneZaBaseCol.Deserialize(xmlDataPath)
             ' Cleared at start so a cancel left over from an earlier run does not stop this one.
             mbolCancel = False
@@ -297,8 +299,11 @@ Public Class clsNoteSync
         Catch exXML As XmlException
             AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
             AddToLog("Error happend: " & exXML.Message.ToString, LogLevel.Debug)
-            gbolSyncRunning = False
-            SaveDB(True)
+            ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
+            If Not mcolSyncedItems Is Nothing Then
+                gbolSyncRunning = False
+                SaveDB(True)
+            End If
         Catch exNotCh As Exception
             ' A cancel is recognised only by this exact text, which must stay identical to the
             ' message thrown in CheckCancel.
@@ -308,8 +313,11 @@ Public Class clsNoteSync
                 AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
                 AddToLog("Error happend: " & exNotCh.Message.ToString, LogLevel.Debug)
             End If
-            gbolSyncRunning = False
-            SaveDB(True)
+            ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
+            If Not mcolSyncedItems Is Nothing Then
+                gbolSyncRunning = False
+                SaveDB(True)
+            End If
         End Try
         Exit Sub
     End Sub

@@ -58,6 +58,8 @@ Public Class clsToDoSync
             ' Make an welneZaConvert object with reference to ourlook.
             meGWConv = New welneZa.Utils.welneZaConvert(basPublic.goApp)
 
+            ' Nothing until the database is read, so the handlers below can tell a failed read.
+            mcolSyncedItems = Nothing
             mcolSyncedItems = welneZaBaseCol.Deserialize(xmlDataPath)
             mbolCancel = False
 
@@ -358,8 +360,11 @@ Public Class clsToDoSync
             basPublic.AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", basPublic.LogLevel.Critical)
 
             basPublic.AddToLog("Error happend: " & oXmlError.Message.ToString, basPublic.LogLevel.Debug)
-            basPublic.gbolSyncRunning = False
-            SaveDB(True)
+            ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
+            If Not mcolSyncedItems Is Nothing Then
+                basPublic.gbolSyncRunning = False
+                SaveDB(True)
+            End If
 
         Catch ex As System.Exception
 
@@ -374,8 +379,11 @@ Public Class clsToDoSync
 
                 basPublic.AddToLog("Error happend: " & oException.Message.ToString, basPublic.LogLevel.Debug)
             End If
-            basPublic.gbolSyncRunning = False
-            SaveDB(True)
+            ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
+            If Not mcolSyncedItems Is Nothing Then
+                basPublic.gbolSyncRunning = False
+                SaveDB(True)
+            End If
 
         End Try
 

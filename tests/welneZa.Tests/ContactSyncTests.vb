@@ -174,4 +174,23 @@ Imports Xunit
         Assert.Equal("Real note", ctl.GetItem(c.eGWID).Note)
         ctl.Logout()
     End Sub
+
+    ''' <summary>
+    ''' A sync database cut short stops the sync; the file is left as it is and the running flag
+    ''' is free again.
+    ''' </summary>
+    <Fact> Public Sub UnreadableDatabaseStopsTheSyncAndIsLeftAsItIs()
+        AddOutlookContact("Ann", "Lee")
+        goContactSync.SyncAll()
+        Dim strPath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\eGWOSync\ContactSync.xml"
+        Dim strCut = IO.File.ReadAllText(strPath).Substring(0, 200)
+        IO.File.WriteAllText(strPath, strCut)
+        frmLog.DefInstance.txtLog.Text = ""
+
+        goContactSync.SyncAll()
+
+        Assert.Contains("sync aborted", frmLog.DefInstance.txtLog.Text)
+        Assert.Equal(strCut, IO.File.ReadAllText(strPath))
+        Assert.False(gbolSyncRunning)
+    End Sub
 End Class
