@@ -45,9 +45,9 @@ Friend Module basPublic
     Public gstrSettingsPath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\eGWOSync\settings.xml"
     ''' <summary>
     ''' Module fields are initialised in declaration order, so gstrSettingsPath must stay above this
-    ''' line or Deserialize would get Nothing.
+    ''' line or Deserialize would get Nothing. A file that is not a settings file gives fresh settings.
     ''' </summary>
-    Public gSettings As clsSettings = clsSettings.Deserialize(gstrSettingsPath)
+    Public gSettings As clsSettings = If(clsSettings.Deserialize(gstrSettingsPath), New clsSettings)
 
 #End Region
 
