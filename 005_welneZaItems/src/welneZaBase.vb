@@ -60,14 +60,14 @@ Imports System
 	''' chars repeats characters, e.g. 25 chars give 20 + 0 + 10 = 30.
 	''' </summary>
 	Private Function GetStoreIDShort(ByVal pstrStoreID As String) As String
-		Dim pstrStoreIDShort, pstrShort As String
+		Dim pstrLast, pstrMiddle As String
 		Dim pstrFirst As String = Strings.Left(pstrStoreID, 20)
 
-		pstrShort = Strings.Mid(pstrStoreID, 150, 9)
+		pstrMiddle = Strings.Mid(pstrStoreID, 150, 9)
 
-		pstrStoreIDShort = Strings.Right(pstrStoreID, 10)
+		pstrLast = Strings.Right(pstrStoreID, 10)
 
-		Return pstrFirst & pstrShort & pstrStoreIDShort
+		Return pstrFirst & pstrMiddle & pstrLast
 	End Function
 
 	Public Property StoreID() As String
