@@ -57,8 +57,7 @@ Imports System.Xml.Serialization
 					Dim reader As System.Xml.XmlReader = New System.Xml.XmlTextReader(fs)
 
 					If x.CanDeserialize(reader) Then
-						Dim col As welneZaBaseCol = CType(x.Deserialize(reader), welneZaBaseCol)
-						Return col
+						Return CType(x.Deserialize(reader), welneZaBaseCol)
 					End If
 				End Using
 				Throw New InvalidOperationException(filename & " is not a sync database.")
