@@ -8,7 +8,7 @@ Public Class oCalendarCtl
     ''' </summary>
     Private WithEvents meGWConv As Utils.welneZaConvert
 
-    'Constructor (initializes moOCalendar and moApp)
+    'Constructor (initializes meGWConv and moApp)
     Public Sub New(ByVal Application As Outlook.Application)
         MyBase.new(Application)
         ' Runs after the base constructor, so the converter gets the Application held in moApp.

@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Public Class oContactCtl
     Inherits oSharedCtl
 
-    'Constructor (initializes moOContacts and moApp)
+    'Constructor (initializes moApp)
     Public Sub New(ByVal Application As Outlook.Application)
         MyBase.New(Application)
     End Sub
