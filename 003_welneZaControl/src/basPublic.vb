@@ -5,7 +5,7 @@ Option Strict On
 ''' </summary>
 Module basPublic
 
-#Region "moItem status Messages"
+#Region "Item status Messages"
    Public Const gstrDelItemStart As String = "Deleting item from Outlook with EntryID: "
    Public Const gstrDelItemCancel As String = "User canceled, delete aborted."
    Public Const gstrDelItemEnd As String = "Success... Item was deleted, EntryID was: "
@@ -15,12 +15,12 @@ Public Const gstrGetItemEnd As String = "Success... Item was found."
 Public Const gstrGetItemFailed As String = "Failed, Item was NOT found!"
 #End Region
 
-#Region "moOBase Status Messages"
+#Region "oBase Status Messages"
    Public Const gstrGetBasesStart As String = "Getting Outlook item bases now"
    Public Const gstrGetBasesEnd As String = "Got all Outlook base items, total count is: "
 #End Region
 
-#Region "mstrStoreID status Messages"
+#Region "StoreID status Messages"
    Public Const gstrGetStoreIDStart As String = "Getting Outlook Store ID for store: "
    Public Const gstrGetStoreIDEnd As String = "Got store ID, it is: "
 #End Region
