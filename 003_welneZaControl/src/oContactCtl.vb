@@ -35,7 +35,7 @@ Public Class oContactCtl
 
 ' Jump target for the single retry. The fetch, or the Save of the contact already made, and the
 ' field mapping run again.
-nearMissRetry:
+Retry:
             'we have a EntryID, and we try to get that Item, else we create a new one
             If poEntryID = "" Then
                 If mItem Is Nothing Then mItem = CType(moApp.CreateItem(Outlook.OlItemType.olContactItem), Outlook.ContactItem)
@@ -92,7 +92,7 @@ nearMissRetry:
 			' loop.
 			If (mItem.EntryID = "" And mbolRetry = False) Then
 				mbolRetry = True
-				GoTo nearMissRetry
+				GoTo Retry
 			End If
 			If mbolRetry Then
 				If mItem.EntryID = "" Then
