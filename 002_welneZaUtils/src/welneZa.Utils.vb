@@ -169,7 +169,7 @@ Public Class welneZaConvert
     End Sub
 
     ''' <summary>
-    ''' Raised with a text from basContants. The conversion continues after the event, so the
+    ''' Raised with a text from basConstants. The conversion continues after the event, so the
     ''' caller still gets an item back.
     ''' </summary>
     Public Event WarningErr(ByVal strWarning As String)
