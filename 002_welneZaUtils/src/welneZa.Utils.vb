@@ -8,7 +8,7 @@ Imports OL = Microsoft.Office.Interop.Outlook
 ''' </summary>
 Public Class welneZaUtils
     ''' <summary>
-    ''' Result of WitchIsNewest. BothNewest means both sides changed since the last sync, so
+    ''' Result of WhichIsNewest. BothNewest means both sides changed since the last sync, so
     ''' neither copy can simply overwrite the other.
     ''' </summary>
     Public Enum welneZaNewestItem
@@ -77,7 +77,7 @@ Public Class welneZaUtils
     ''' both at 10:00 gives NoNewest. The four branches cover every combination of the two sides
     ''' being before or after the sync, so one of them always returns.
     ''' </summary>
-    Public Function WitchIsNewest(ByVal poItem As welneZaBase, ByVal peGWItem As welneZaBase, ByVal pdatLastSync As Date) As welneZaNewestItem
+    Public Function WhichIsNewest(ByVal poItem As welneZaBase, ByVal peGWItem As welneZaBase, ByVal pdatLastSync As Date) As welneZaNewestItem
         With poItem
             If .LastModOutlook > pdatLastSync And .LastModOutlook > peGWItem.LastModeGW And peGWItem.LastModeGW <= pdatLastSync Then
                 Return welneZaNewestItem.OutlookNewest
@@ -97,7 +97,7 @@ Public Class welneZaUtils
     ''' Same rule as the welneZaBase overload, but the Outlook time is read from the live item. An
     ''' edit not yet copied into an welneZaBase is still seen.
     ''' </summary>
-    Public Function WitchIsNewest(ByVal poItem As OL.AppointmentItem, ByVal peGWItem As welneZaCalendar, ByVal pdatLastSync As Date) As welneZaNewestItem
+    Public Function WhichIsNewest(ByVal poItem As OL.AppointmentItem, ByVal peGWItem As welneZaCalendar, ByVal pdatLastSync As Date) As welneZaNewestItem
         With poItem
             If .LastModificationTime > pdatLastSync And .LastModificationTime > peGWItem.LastModeGW And peGWItem.LastModeGW <= pdatLastSync Then
                 Return welneZaNewestItem.OutlookNewest
@@ -111,7 +111,7 @@ Public Class welneZaUtils
         End With
     End Function
 
-    Public Function WitchIsNewest(ByVal poItem As OL.ContactItem, ByVal peGWItem As welneZaContact, ByVal pdatLastSync As Date) As welneZaNewestItem
+    Public Function WhichIsNewest(ByVal poItem As OL.ContactItem, ByVal peGWItem As welneZaContact, ByVal pdatLastSync As Date) As welneZaNewestItem
         With poItem
             If .LastModificationTime > pdatLastSync And .LastModificationTime > peGWItem.LastModeGW And peGWItem.LastModeGW <= pdatLastSync Then
                 Return welneZaNewestItem.OutlookNewest
@@ -129,7 +129,7 @@ Public Class welneZaUtils
     ''' Tasks and notes both pair with welneZaInfoLog, so each has its own overload with the same
     ''' rule.
     ''' </summary>
-    Public Function WitchIsNewest(ByVal poItem As OL.TaskItem, ByVal peGWItem As welneZaInfoLog, ByVal pdatLastSync As Date) As welneZaNewestItem
+    Public Function WhichIsNewest(ByVal poItem As OL.TaskItem, ByVal peGWItem As welneZaInfoLog, ByVal pdatLastSync As Date) As welneZaNewestItem
         With poItem
             If .LastModificationTime > pdatLastSync And .LastModificationTime > peGWItem.LastModeGW And peGWItem.LastModeGW <= pdatLastSync Then
                 Return welneZaNewestItem.OutlookNewest
@@ -143,7 +143,7 @@ Public Class welneZaUtils
         End With
     End Function
 
-    Public Function WitchIsNewest(ByVal poItem As OL.NoteItem, ByVal peGWItem As welneZaInfoLog, ByVal pdatLastSync As Date) As welneZaNewestItem
+    Public Function WhichIsNewest(ByVal poItem As OL.NoteItem, ByVal peGWItem As welneZaInfoLog, ByVal pdatLastSync As Date) As welneZaNewestItem
         With poItem
             If .LastModificationTime > pdatLastSync And .LastModificationTime > peGWItem.LastModeGW And peGWItem.LastModeGW <= pdatLastSync Then
                 Return welneZaNewestItem.OutlookNewest
@@ -189,7 +189,7 @@ Public Class welneZaConvert
             ' Outlook importance is stored as is, not mapped the way task importance is.
             .oPriority = poCalendar.Importance
             .EntryID = poCalendar.EntryID
-            ' Keeps the Outlook modification time so a later WitchIsNewest on the welneZaBase can
+            ' Keeps the Outlook modification time so a later WhichIsNewest on the welneZaBase can
             ' compare it with the server time.
             .LastModOutlook = poCalendar.LastModificationTime
         End With

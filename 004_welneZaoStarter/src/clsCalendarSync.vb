@@ -267,7 +267,7 @@ nextintCount:
                 Else
                     'If both items are there we should test if some update has happend
                     'we use the function below to find the newest item
-                    enuOverwrite = meGWUtil.WitchIsNewest(oTmpBase, oTmpBase2, oBase.LastSync)
+                    enuOverwrite = meGWUtil.WhichIsNewest(oTmpBase, oTmpBase2, oBase.LastSync)
 
                     Select Case enuOverwrite
                         Case welneZaUtils.welneZaNewestItem.OutlookNewest

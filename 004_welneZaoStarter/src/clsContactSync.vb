@@ -296,7 +296,7 @@ LABEL_Cont_01:
 
                         ' Do update check
 
-                        Select Case meGWUtil.WitchIsNewest(oTmpoItem, oTmpeGWItem, oSyncedItem.LastSync)
+                        Select Case meGWUtil.WhichIsNewest(oTmpoItem, oTmpeGWItem, oSyncedItem.LastSync)
                             Case welneZaUtils.welneZaNewestItem.OutlookNewest
                                 'Update welneZa
                                 UpdateeGW(moCtl.GetItem(oTmpoItem.EntryID, True))

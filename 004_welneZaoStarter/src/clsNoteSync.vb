@@ -214,7 +214,7 @@ Public Class clsNoteSync
                         Dim wItem As welneZaUtils.welneZaNewestItem
                         ' Both modification times are judged against this pair's LastSync to
                         ' decide which side changed.
-                        wItem = meGWUtil.WitchIsNewest(oItem, oBase, welneZaBase.LastSync)
+                        wItem = meGWUtil.WhichIsNewest(oItem, oBase, welneZaBase.LastSync)
                         Select Case wItem
                             Case welneZaUtils.welneZaNewestItem.OutlookNewest
                                 UpdateeGW(moCtl.GetItem(oItem.EntryID, True))

@@ -267,7 +267,7 @@ Public Class clsToDoSync
 
                     Else
                         'Get the most current part, Outlook or eGroupware
-                        struct = meGWUtil.WitchIsNewest(oOutlookItem0, oeGWItem0, oBase.LastSync)
+                        struct = meGWUtil.WhichIsNewest(oOutlookItem0, oeGWItem0, oBase.LastSync)
                         Select Case struct
                             Case welneZaUtils.welneZaNewestItem.OutlookNewest
                                 UpdateeGW(moCtl.GetItem(oOutlookItem0.EntryID, True))

@@ -7,18 +7,18 @@ Public Class UtilsTests
     ''' The four outcomes the sync classes act on: a side counts as changed only when it is later
     ''' than the last sync.
     ''' </summary>
-    <Fact> Public Sub WitchIsNewestDecidesBySyncTime()
+    <Fact> Public Sub WhichIsNewestDecidesBySyncTime()
         Dim lastSync As Date = #1/1/2026 10:00:00 AM#
         Dim u As New welneZaUtils
         Dim o As New welneZaBase, g As New welneZaBase
         o.LastModOutlook = lastSync.AddMinutes(5) : g.LastModeGW = lastSync.AddMinutes(-10)
-        Assert.Equal(welneZaUtils.welneZaNewestItem.OutlookNewest, u.WitchIsNewest(o, g, lastSync))
+        Assert.Equal(welneZaUtils.welneZaNewestItem.OutlookNewest, u.WhichIsNewest(o, g, lastSync))
         o.LastModOutlook = lastSync : g.LastModeGW = lastSync.AddMinutes(1)
-        Assert.Equal(welneZaUtils.welneZaNewestItem.eGroupwareNewest, u.WitchIsNewest(o, g, lastSync))
+        Assert.Equal(welneZaUtils.welneZaNewestItem.eGroupwareNewest, u.WhichIsNewest(o, g, lastSync))
         o.LastModOutlook = lastSync.AddMinutes(5) : g.LastModeGW = lastSync.AddMinutes(10)
-        Assert.Equal(welneZaUtils.welneZaNewestItem.BothNewest, u.WitchIsNewest(o, g, lastSync))
+        Assert.Equal(welneZaUtils.welneZaNewestItem.BothNewest, u.WhichIsNewest(o, g, lastSync))
         o.LastModOutlook = lastSync : g.LastModeGW = lastSync
-        Assert.Equal(welneZaUtils.welneZaNewestItem.NoNewest, u.WitchIsNewest(o, g, lastSync))
+        Assert.Equal(welneZaUtils.welneZaNewestItem.NoNewest, u.WhichIsNewest(o, g, lastSync))
     End Sub
 
     ''' <summary>
