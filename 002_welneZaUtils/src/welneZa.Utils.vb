@@ -394,8 +394,7 @@ Public Class welneZaConvert
     ''' even when the rule is None. Nothing is saved in this method.
     ''' </summary>
     Public Function ConvertRecurrence(ByVal pegwRecur As welneZaRecurrence, ByVal poItem As OL.AppointmentItem) As OL.AppointmentItem
-        poItem = ConvRecur(poItem.GetRecurrencePattern, pegwRecur).Parent
-        Return poItem
+        Return ConvRecur(poItem.GetRecurrencePattern, pegwRecur).Parent
     End Function
 
     ''' <summary>
