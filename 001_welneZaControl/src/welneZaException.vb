@@ -1,10 +1,10 @@
 ''' <summary>
-''' Class welneZaExecption
+''' Class welneZaException
 ''' </summary>
 ''' <remarks>
 ''' Is thrown if one of the controls encounters an error.
 ''' </remarks>
-Public Class welneZaExecption
+Public Class welneZaException
     Inherits System.ApplicationException
     Dim mintErrorCode As Integer = 0
     Dim mstrErrorString As String = ""
