@@ -23,10 +23,10 @@ Imports System.Text
     Public Event WarningErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String)
     ''' <summary>
     ''' The id is the request's RequestID, so a listener can pair each RequestedXML with its
-    ''' ReponseXML.
+    ''' ResponseXML.
     ''' </summary>
     Public Event RequestedXML(ByVal pstrXML As String, ByVal pstrID As String)
-    Public Event ReponseXML(ByVal pstrXML As String, ByVal pstrID As String)
+    Public Event ResponseXML(ByVal pstrXML As String, ByVal pstrID As String)
     Public Event CriticalErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String)
     Private menuEncoding As Encoding = Encoding.UTF8
     Private mbolUseSimpleDate As Boolean = False
@@ -786,15 +786,15 @@ Imports System.Text
             ' reports UTF-16.
             xmlDoc.Save(xmlWriter)
 
-            RaiseEvent ReponseXML(buffer.ToString(), args.RequestID.ToString)
+            RaiseEvent ResponseXML(buffer.ToString(), args.RequestID.ToString)
 
         Catch eXML As XmlException
-            RaiseEvent ReponseXML(strTMP, args.RequestID.ToString)
+            RaiseEvent ResponseXML(strTMP, args.RequestID.ToString)
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/ResponseEvent")
             RaiseEvent CriticalErr(0, eXML.Message)
 
         Catch ex As Exception
-            RaiseEvent ReponseXML(strTMP, args.RequestID.ToString)
+            RaiseEvent ResponseXML(strTMP, args.RequestID.ToString)
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/ResponseEvent")
             RaiseEvent CriticalErr(0, ex.Message)
         End Try

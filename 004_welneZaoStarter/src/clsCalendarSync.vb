@@ -554,7 +554,7 @@ nextBase:
         If gSettings.SaveXMLLog Then WriteXMLLog(pstrXML)
     End Sub
 
-    Private Sub welneZaCtl_ReponseXML(ByVal pstrXML As String, ByVal pstrID As String) Handles meGWCtl.ReponseXML
+    Private Sub welneZaCtl_ResponseXML(ByVal pstrXML As String, ByVal pstrID As String) Handles meGWCtl.ResponseXML
         If gSettings.SaveXMLLog Then WriteXMLLog(pstrXML)
     End Sub
 

@@ -44,9 +44,9 @@ Public Class clsLogin
         End If
     End Function
 
-    Private Sub welneZaSysCtl_ReponseXML(ByVal pstrXML As String, _
+    Private Sub welneZaSysCtl_ResponseXML(ByVal pstrXML As String, _
                                      ByVal pstrID As String) _
-                                     Handles welneZaSysCtl.ReponseXML
+                                     Handles welneZaSysCtl.ResponseXML
 
         ' The setting is checked on every event, so changing it affects later messages at once.
         If gSettings.SaveXMLLog = True Then _

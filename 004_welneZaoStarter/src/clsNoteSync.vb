@@ -498,7 +498,7 @@ Public Class clsNoteSync
         End If
     End Sub
 
-    Private Sub welneZaCtl_ReponseXML(ByVal pstrXML As String, ByVal pstrID As String) Handles meGWCtl.ReponseXML
+    Private Sub welneZaCtl_ResponseXML(ByVal pstrXML As String, ByVal pstrID As String) Handles meGWCtl.ResponseXML
         If gSettings.SaveXMLLog Then
             WriteXMLLog(pstrXML)
         End If

@@ -621,7 +621,7 @@ Public Class clsToDoSync
         End If
     End Sub
 
-    Private Sub welneZaCtl_ReponseXML(ByVal pstrXML As String, ByVal pstrID As String) Handles meGWCtl.ReponseXML
+    Private Sub welneZaCtl_ResponseXML(ByVal pstrXML As String, ByVal pstrID As String) Handles meGWCtl.ResponseXML
 
         If basPublic.gSettings.SaveXMLLog Then
             basPublic.WriteXMLLog(pstrXML)

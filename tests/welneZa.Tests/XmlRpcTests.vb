@@ -25,7 +25,7 @@ Imports Xunit
         Dim requests As New List(Of String)
         Dim responses As New List(Of String)
         AddHandler ctl.RequestedXML, Sub(x, id) requests.Add(id & x)
-        AddHandler ctl.ReponseXML, Sub(x, id) responses.Add(id & x)
+        AddHandler ctl.ResponseXML, Sub(x, id) responses.Add(id & x)
 
         Dim reply = ctl.Login(LoginInfo("guest"), mEnv.Url)
         Assert.True(ctl.IsloggedIn)
