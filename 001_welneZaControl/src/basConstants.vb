@@ -23,7 +23,7 @@ Friend Module basConstants
 	Public Const gstrDeleteItemStart As String = "Starting to delete item from eGroupware, ID is: "
 	Public Const gstrDeleteItemCanceled As String = "User as canceled deletion of item from eGroupware with ID: "
 	Public Const gstrDeleteItemEnd As String = "Success.. Item has been deleted from eGroupware, ID was: "
-	Public Const gstrDeleteÍtemFailed As String = "Deletion failed... Sorry..."
+	Public Const gstrDeleteItemFailed As String = "Deletion failed... Sorry..."
 	Public Const gstrDeleteItemNoStatus As String = "No status has been returned from server, I guess that the item was deleted."
 	Public Const gstrTimeDiffDates As String = "Localtime and servertime is in two different dates. Please check your clock!"
 	Public Const gstrErrNoRouteToHost As String = "(Host could not be reached! Is it online??)"

@@ -375,7 +375,7 @@ Public Class welneZaCalendarCtl : Inherits welneZaSystemCtl
 				RaiseEvent StatusLog(gstrDeleteItemEnd & CType(pinteGWID, String))
 				Return True
 			Else
-				RaiseEvent StatusLog(gstrDeleteÍtemFailed)
+				RaiseEvent StatusLog(gstrDeleteItemFailed)
 				Return False
 			End If
 
