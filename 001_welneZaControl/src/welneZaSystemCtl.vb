@@ -60,7 +60,7 @@ Imports System.Text
             ' XmlRpcStruct derives from Hashtable, so the order of its entries is not defined. A
             ' GOAWAY entry ends the login wherever it appears, even after sessionid and kp3 have
             ' been read.
-            Dim enu As IDictionaryEnumerator = DirectCast(xmlresult, Hashtable).GetEnumerator()
+            Dim enu As IDictionaryEnumerator = xmlresult.GetEnumerator()
             While (enu.MoveNext())
                 xmlDict = enu.Current
                 Select Case xmlDict.Key
@@ -136,7 +136,7 @@ Imports System.Text
 
                 xmlresult = Me.Invoke("Logout", New Object() {welneZaAuth})
 
-                Dim enu As IDictionaryEnumerator = DirectCast(xmlresult, Hashtable).GetEnumerator()
+                Dim enu As IDictionaryEnumerator = xmlresult.GetEnumerator()
                 While (enu.MoveNext())
                     xmlDict = enu.Current
 
@@ -585,7 +585,7 @@ Imports System.Text
 
         If Not IsNothing(pxmlData) Then
 
-            Dim enu As IDictionaryEnumerator = DirectCast(pxmlData, Hashtable).GetEnumerator()
+            Dim enu As IDictionaryEnumerator = pxmlData.GetEnumerator()
             While (enu.MoveNext())
                 xmlDict = enu.Current
 
