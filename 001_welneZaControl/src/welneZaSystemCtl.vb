@@ -172,11 +172,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("system.phpgw_api_version")> _
     Public Function welneZaVersion() As String
-        Dim xmlResult As String
-
         Try
-            xmlResult = Me.Invoke("welneZaVersion")
-            Return xmlResult
+            Return Me.Invoke("welneZaVersion")
 
         Catch welneZa As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/SystemVersion")
@@ -196,11 +193,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("system.time")> _
     Public Function SystemTime() As XmlRpcStruct
-        Dim xmlresult As XmlRpcStruct
-
         Try
-            xmlresult = Me.Invoke("SystemTime")
-            Return (xmlresult)
+            Return Me.Invoke("SystemTime")
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/SystemTime")
@@ -220,11 +214,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("calendar.bocalendar.read")> _
     Public Function CalendarRead(ByVal pinteGWID As Integer) As XmlRpcStruct
-        Dim xmlresult As XmlRpcStruct
-
         Try
-            xmlresult = Me.Invoke("CalendarRead", New Object() {pinteGWID})
-            Return (xmlresult)
+            Return Me.Invoke("CalendarRead", New Object() {pinteGWID})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/CalendarRead")
@@ -244,11 +235,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("calendar.bocalendar.search")> _
     Public Function CalendarSearch(ByVal pxmlParms As XmlRpcStruct) As Object
-        Dim xmlResult As Object
-
         Try
-            xmlResult = Me.Invoke("CalendarSearch", New Object() {pxmlParms})
-            Return (xmlResult)
+            Return Me.Invoke("CalendarSearch", New Object() {pxmlParms})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/CalendarSearch")
@@ -278,11 +266,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("calendar.bocalendar.write")> _
     Public Function CalendarWrite(ByVal xmlStruct As XmlRpcStruct) As Object
-        Dim xmlresult As Object
-
         Try
-            xmlresult = Me.Invoke("CalendarWrite", New Object() {xmlStruct})
-            Return (xmlresult)
+            Return Me.Invoke("CalendarWrite", New Object() {xmlStruct})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/CalendarWrite")
@@ -302,11 +287,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("calendar.bocalendar.delete")> _
     Public Function CalendarDelete(ByVal pintID As Integer) As Object
-        Dim xmlresult As Object
-
         Try
-            xmlresult = Me.Invoke("CalendarDelete", New Object() {pintID})
-            Return (xmlresult)
+            Return Me.Invoke("CalendarDelete", New Object() {pintID})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/CalendarDelete")
@@ -326,11 +308,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("addressbook.boaddressbook.search")> _
     Public Function ContactSearch(ByVal xmlStruct As XmlRpcStruct) As Object
-        Dim xmlresult As Object
-
         Try
-            xmlresult = Me.Invoke("ContactSearch", New Object() {xmlStruct})
-            Return (xmlresult)
+            Return Me.Invoke("ContactSearch", New Object() {xmlStruct})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/ContactSearch")
@@ -350,11 +329,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("addressbook.boaddressbook.read")> _
     Public Function ContactRead(ByVal xmlStruct As XmlRpcStruct) As Array
-        Dim xmlresult As Array
-
         Try
-            xmlresult = Me.Invoke("ContactRead", New Object() {xmlStruct})
-            Return (xmlresult)
+            Return Me.Invoke("ContactRead", New Object() {xmlStruct})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/ContactRead")
@@ -374,11 +350,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("addressbook.boaddressbook.write")> _
     Public Function ContactWrite(ByVal xmlStruct As XmlRpcStruct) As Object
-        Dim xmlresult As Object
-
         Try
-            xmlresult = Me.Invoke("ContactWrite", New Object() {xmlStruct})
-            Return (xmlresult)
+            Return Me.Invoke("ContactWrite", New Object() {xmlStruct})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/ContactWrite")
@@ -398,13 +371,10 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("addressbook.boaddressbook.delete")> _
     Public Function ContactDelete(ByVal pintID As Integer) As Object
-        Dim xmlresult As Object
-
         Try
             ' The id is sent as an XML-RPC string, not an int. Passing the Integer itself would
             ' change the type on the wire.
-            xmlresult = Me.Invoke("ContactDelete", New Object() {CStr(pintID)})
-            Return xmlresult
+            Return Me.Invoke("ContactDelete", New Object() {CStr(pintID)})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/ContactDelete")
@@ -424,11 +394,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("infolog.boinfolog.search")> _
     Public Function InfoLogSearch(ByVal xmlStruct As XmlRpcStruct) As Array
-        Dim xmlresult As Array
-
         Try
-            xmlresult = Me.Invoke("InfoLogSearch", New Object() {xmlStruct})
-            Return xmlresult
+            Return Me.Invoke("InfoLogSearch", New Object() {xmlStruct})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/InfoLogSearch")
@@ -448,11 +415,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("infolog.boinfolog.read")> _
     Public Function InfoLogRead(ByVal pintID As Integer) As Object
-        Dim xmlresult As Object
-
         Try
-            xmlresult = Me.Invoke("InfoLogRead", New Object() {pintID})
-            Return xmlresult
+            Return Me.Invoke("InfoLogRead", New Object() {pintID})
 
         Catch welneZaErr As XmlRpcFaultException
             ' Only CriticalErr is raised here, so listeners on WarningErr get nothing from this
@@ -471,11 +435,8 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("infolog.boinfolog.write")> _
     Public Function InfoLogWrite(ByVal xmlStruct As XmlRpcStruct) As Object
-        Dim xmlresult As Object
-
         Try
-            xmlresult = Me.Invoke("InfoLogWrite", New Object() {xmlStruct})
-            Return xmlresult
+            Return Me.Invoke("InfoLogWrite", New Object() {xmlStruct})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/InfoLogWrite")
@@ -495,12 +456,9 @@ Imports System.Text
 
     <XmlRpcMethodAttribute("infolog.boinfolog.delete")> _
     Public Function InfoLogDelete(ByVal pintID As Integer) As Boolean
-        Dim xmlresult As Boolean
-
         Try
             ' A failed call returns False, the same value as a False reply.
-            xmlresult = Me.Invoke("InfoLogDelete", New Object() {pintID})
-            Return xmlresult
+            Return Me.Invoke("InfoLogDelete", New Object() {pintID})
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/InfoLogDelete")
@@ -519,15 +477,10 @@ Imports System.Text
     End Function
 
     Public Function GetServerTime() As welneZaTime
-        Dim xmlData As XmlRpcStruct
-        Dim xmlTime As welneZaTime
-
         Try
             ' SystemTime catches its own errors, raises its events and returns Nothing.
             ' AssembleTime still builds a result from that, holding only the local times.
-            xmlData = Me.SystemTime
-            xmlTime = AssembleTime(xmlData)
-            Return xmlTime
+            Return AssembleTime(Me.SystemTime)
 
         Catch welneZaErr As XmlRpcFaultException
             RaiseEvent WarningErr(0, "Error in Source/function: welneZaSystemCtl/InfoLogDelete")
