@@ -718,14 +718,12 @@ Imports System.Text
         Dim buffer As New StringBuilder
         Dim sr As StreamReader
         Dim strTMP As String
-        Dim sw As StringReader
 
         'Add XML to documet
         Try
             sr = New StreamReader(args.ResponseStream)
             strTMP = sr.ReadToEnd
-            sw = New StringReader(strTMP)
-            xmlRdr = New XmlTextReader(sw)
+            xmlRdr = New XmlTextReader(New StringReader(strTMP))
             ' The response is parsed again so it can be re-indented. If it is not well-formed XML,
             ' the catch blocks pass on the raw text instead.
             xmlDoc.Load(xmlRdr)
