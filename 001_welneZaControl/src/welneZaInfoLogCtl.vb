@@ -22,7 +22,6 @@ Public Class welneZaInfoLogCtl
     ''' <returns>Collection of welneZa.Items.welneZaBase items</returns>
     Public Function GetAllBase(ByVal peGWType As welneZa.Items.welneZaBase.welneZaItemType, Optional ByVal pstrFields() As String = Nothing) As Collection
         Dim xmlPara As New CookComputing.XmlRpc.XmlRpcStruct
-        Dim arrResponse As Array
         Dim colReturn As New Collection
         Try
             ' Fields are only sent when given; otherwise the search parameter struct stays empty.
@@ -33,12 +32,10 @@ Public Class welneZaInfoLogCtl
             ' Any other type returns an empty collection.
             Select Case peGWType
                 Case welneZaBase.welneZaItemType.welneZaNote
-                    arrResponse = InfoLogSearch(xmlPara)
-                    colReturn = AssembleCollection(arrResponse, welneZaBase.welneZaItemType.welneZaNote, True)
+                    colReturn = AssembleCollection(InfoLogSearch(xmlPara), welneZaBase.welneZaItemType.welneZaNote, True)
 
                 Case welneZaBase.welneZaItemType.welneZaToDo
-                    arrResponse = InfoLogSearch(xmlPara)
-                    colReturn = AssembleCollection(arrResponse, welneZaBase.welneZaItemType.welneZaToDo, True)
+                    colReturn = AssembleCollection(InfoLogSearch(xmlPara), welneZaBase.welneZaItemType.welneZaToDo, True)
 
             End Select
             Return colReturn
@@ -115,7 +112,6 @@ Public Class welneZaInfoLogCtl
 
         Try
             Dim de As DictionaryEntry
-            Dim value As Object
             ' Keys with empty cases and keys not listed are read but not stored on the item.
             For Each de In pxmlStruct
                 With welneZaInfoLog
@@ -169,10 +165,9 @@ Public Class welneZaInfoLogCtl
                             ' member is still stored.
                             .Priority = CType(de.Value, welneZa.Items.welneZaInfoLog.InfoLogPriority)
                         Case "type"
-                            value = de.Value
                             ' A type other than note, task or phone leaves the item type
                             ' unchanged. A phone entry discards every field already read.
-                            Select Case value
+                            Select Case de.Value
                                 Case "note"
                                     .SetAsNote()
                                 Case "task"
@@ -197,7 +192,6 @@ Public Class welneZaInfoLogCtl
     Public Function SubmitItem(ByVal peGWItem As welneZaInfoLog) As welneZaInfoLog
         Dim xmlResponse As Object
         Dim xmlPara As New CookComputing.XmlRpc.XmlRpcStruct
-        Dim dtmNewDate As Date
 
 
         Try
@@ -266,10 +260,9 @@ Public Class welneZaInfoLogCtl
             'the time needs to be corrected because the time update for an itemp two hours in the past won't work on a connected server
             'when a connected server is available again.
             'unfortunately the write xmlrpc import functions does not accept a modification date
-            dtmNewDate = Now
             ' Uses the local clock, not the server offset applied in AssembleItem.
-            peGWItem.LastModeGW = dtmNewDate.AddMilliseconds(-200)
-            ' Read after dtmNewDate, so LastSync is always at least 200 ms later than LastModeGW.
+            peGWItem.LastModeGW = Now.AddMilliseconds(-200)
+            ' Read after the Now above, so LastSync is always at least 200 ms later than LastModeGW.
             peGWItem.LastSync = Now
             Return peGWItem
 
