@@ -136,10 +136,7 @@ Public Class welneZaContactCtl
     ''' reported and the function returns Nothing.
     ''' </summary>
     Public Function GetAllBase(Optional ByVal parrFields() As String = Nothing) As Collection
-        Dim intCounter As Integer
-
         Dim welneZaStruct As New XmlRpcStruct
-        Dim sColl As New Collection
 
         Dim Result As Object
 
@@ -158,7 +155,7 @@ Public Class welneZaContactCtl
             If TypeOf Result Is String Then
                 RaiseEvent StatusLog("Nothing seems to have been returned from eGroupware!!")
 
-                GetAllBase = sColl
+                GetAllBase = New Collection
                 Exit Function
             End If
 
@@ -381,15 +378,12 @@ Public Class welneZaContactCtl
     ''' LastModeGW. A False reply returns Nothing and leaves the item untouched.
     ''' </summary>
     Public Function SubmitItem(ByRef peGWItem As welneZaContact) As welneZaContact
-        Dim welneZaStruct As New XmlRpcStruct
         Dim objResult As Object
 
         Try
             RaiseEvent StatusLog("Sending item to eGroupware, ID is: " & CStr(peGWItem.eGWID))
 
-            welneZaStruct = SetFields(peGWItem)
-
-            objResult = ContactWrite(welneZaStruct)
+            objResult = ContactWrite(SetFields(peGWItem))
 
             ' A True reply carries no ID, so the existing eGWID is kept.
             If TypeOf objResult Is Boolean Then
