@@ -5,7 +5,7 @@ Imports System.Xml.Serialization
 ''' <summary>
 ''' The Class contains the needed methods and logic for doing a update of the Outlook Contact data
 ''' </summary>
-''' <remarks>welneZa.oStarter, Class ClassContactSync: Contains the needed methods and logic for doing a update of the Outlook Contact data</remarks>
+''' <remarks>welneZa.oStarter, Class clsContactSync: Contains the needed methods and logic for doing a update of the Outlook Contact data</remarks>
 Public Class clsContactSync
 
     Private WithEvents moCtl As welneZa.Control.oContactCtl
@@ -24,7 +24,7 @@ Public Class clsContactSync
     ''' <summary>
     ''' A New instance of the eGWOContact control is Created
     ''' </summary>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, Method New: A New instance of the eGWOContact control is Created</remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, Method New: A New instance of the eGWOContact control is Created</remarks>
     Public Sub New()
 
         meGWCtl = New welneZa.Control.welneZaContactCtl
@@ -37,7 +37,7 @@ Public Class clsContactSync
     ''' <summary>
     ''' Sync Method, Its here that all the logic for doing the deleting, addeind and updating goes on
     ''' </summary>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, Public Method SyncAll: Sync Method, Its here that all the logic for doing the deleting, addeind and updating goes on</remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, Public Method SyncAll: Sync Method, Its here that all the logic for doing the deleting, addeind and updating goes on</remarks>
     Public Sub SyncAll()
 
         ' ****************************************************************************************************
@@ -449,7 +449,7 @@ LABEL_Cont_02:
     ''' </summary>
     ''' <param name="pintID">There are two overloaded methods available to delete eGroupware objects, one that will cancel the delete as no ID is provied and one that deletes the entry without asking as the ID is provided</param>
     ''' <returns>Returns True if the Object has been succesfully deleted and False if not</returns>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, private Method DelFromeGW: Method for deleting objects from eGroupware</remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, private Method DelFromeGW: Method for deleting objects from eGroupware</remarks>
     Private Function DelFromeGW(ByVal pintID As Integer) As Boolean
 
         ' Every add, update and delete starts with CheckCancel. A cancel therefore takes effect
@@ -489,7 +489,7 @@ LABEL_Cont_02:
     ''' </summary>
     ''' <param name="pstrEntryID">There are two overloaded methods available to delete Outlook objects, one that will cancel the delete as no EntryID is provied and one that deletes the entry without asking as the EntryID is provided</param>
     ''' <returns>Returns True if the Object has been succesfully deleted and False if not</returns>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, private Method DelFromOutlook: Method for deleting Outlook objects</remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, private Method DelFromOutlook: Method for deleting Outlook objects</remarks>
     Private Function DelFromOutlook(ByVal pstrEntryID As String) As Boolean
 
         CheckCancel()
@@ -520,7 +520,7 @@ LABEL_Cont_02:
     ''' </summary>
     ''' <param name="poItem">Outlook item that has been updated and should be used for the update of the eGroupware object</param>
     ''' <returns>Returns a boolen True if the update completed successfully or False if not</returns>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, private Method UpdateeGW: Method for updating eGroupware objects with new data</remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, private Method UpdateeGW: Method for updating eGroupware objects with new data</remarks>
     Private Function UpdateeGW(ByVal poItem As Outlook.ContactItem) As Boolean
 
         CheckCancel()
@@ -576,7 +576,7 @@ LABEL_ContNo_01:
     ''' </summary>
     ''' <param name="peGWItem">eGroupware item that has been updated and should be used for the update of the Outlook object</param>
     ''' <returns>Returns a boolen True if the update completed successfully or False if not</returns>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, private Method UpdateOutlook: Method for updating Outlook objects with new data</remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, private Method UpdateOutlook: Method for updating Outlook objects with new data</remarks>
     Private Function UpdateOutlook(ByVal peGWItem As welneZa.Items.welneZaContact) As Boolean
 
         CheckCancel()
@@ -625,7 +625,7 @@ LABEL_ContNo_02:
     ''' </summary>
     ''' <param name="poItem">Outlook item that should be added to the eGroupware database</param>
     ''' <returns>Returns a boolen True if the object is added successfully or False if not</returns>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, private Method AddNewToeGW: Method for adding new eGroupware objects</remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, private Method AddNewToeGW: Method for adding new eGroupware objects</remarks>
     Private Function AddNewToeGW(ByVal poItem As Outlook.ContactItem) As Boolean
 
         CheckCancel()
@@ -677,7 +677,7 @@ LABEL_ContNo_02:
     ''' </summary>
     ''' <param name="peGWItem">eGroupware item that should be added to oUtlook</param>
     ''' <returns>Returns a boolen True if the object is added successfully or False if not</returns>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, public Method AddNewToOutlook: Method for adding new Outlook objects </remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, public Method AddNewToOutlook: Method for adding new Outlook objects </remarks>
     Private Function AddNewToOutlook(ByVal peGWItem As welneZa.Items.welneZaContact) As Boolean
 
         Dim oItem As Outlook.ContactItem
@@ -728,7 +728,7 @@ LABEL_ContNo_02:
     ''' Method used to modify info in the base class (Ex. Then the welneZa in the eGWOSycn bases grow)
     ''' </summary>
     ''' <param name="peGWBase">welneZaBase instance that as been updated</param>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, private Method ModeGWBase: Method used to modify info in the base class</remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, private Method ModeGWBase: Method used to modify info in the base class</remarks>
     Private Sub ModeGWBase(ByVal peGWBase As welneZa.Items.welneZaBase)
 
         Dim oItem As welneZa.Items.welneZaBase
@@ -861,7 +861,7 @@ LABEL_ContNo_02:
     ''' If set To True  the sync will be canceled at next possible interval
     ''' </summary>
     ''' <value></value>
-    ''' <remarks>welneZa.oStarter, Class ClassContactSync, Bool CancelSync:If set To True  the sync will be canceled at next possible interval</remarks>
+    ''' <remarks>welneZa.oStarter, Class clsContactSync, Bool CancelSync:If set To True  the sync will be canceled at next possible interval</remarks>
     WriteOnly Property CancelSync() As Boolean
 
         Set(ByVal value As Boolean)
