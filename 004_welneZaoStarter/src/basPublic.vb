@@ -305,7 +305,7 @@ Friend Module basPublic
                     Dim l As MsgBoxResult
                     l = MsgBox("There is a new version of eGWOSync available, download it from www.syncsite.example. Go there now?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo, "New version available")
                     If l = MsgBoxResult.Yes Then
-                        ShellExecute("http://egwosync.syncsite.example", 1)
+                        ShellExecute("http://egwosync.syncsite.example", WIN_NORMAL)
                     End If
                     Return True
                 End If

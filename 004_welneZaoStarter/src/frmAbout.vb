@@ -65,7 +65,6 @@ Friend Class frmAbout
 
     Private Sub llblwww_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llblwww.LinkClicked
         Dim webaddress As String = "http://www.synctool.example/"
-        Const SW_NORMAL As Int32 = 1
-        ShellExecute(webaddress, SW_NORMAL)
+        ShellExecute(webaddress, WIN_NORMAL)
     End Sub
 End Class

@@ -106,13 +106,13 @@ Partial Friend Class frmMain
 		Call mOnlineFAQ_Click(eventSender, eventArgs)
 	End Sub
 	Public Sub mOnlineFAQ_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mOnlineFAQ.Click
-		Call basPublic.ShellExecute("http://www.groupsync.example/index.php?option=com_content&task=category&sectionid=3&id=24&Itemid=57", 1)
+		Call basPublic.ShellExecute("http://www.groupsync.example/index.php?option=com_content&task=category&sectionid=3&id=24&Itemid=57", WIN_NORMAL)
 	End Sub
 	Public Sub mOnlineManual_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mOnlineManual.Popup
 		Call mOnlineManual_Click(eventSender, eventArgs)
 	End Sub
 	Public Sub mOnlineManual_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mOnlineManual.Click
-        Call basPublic.ShellExecute("http://www.groupsync.example/index.php?option=com_content&task=view&id=29&Itemid=41", 1)
+        Call basPublic.ShellExecute("http://www.groupsync.example/index.php?option=com_content&task=view&id=29&Itemid=41", WIN_NORMAL)
 	End Sub
 	Public Sub mSettings_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mSettings.Popup
 		Call mSettings_Click(eventSender, eventArgs)
