@@ -24,7 +24,7 @@ Imports System.IO
     Private mstrXMLLogFile As String = "c:\egwosyncxml.log"
     Private mcolForms As New clsFormPlaceAndSizeCol
     Private meGWLoginInfo As New welneZa.Control.welneZaSystemCtl.welneZaLoginInfo
-    Private mintLogLevel As Int32 = 3
+    Private mintLogLevel As Int32 = basPublic.LogLevel.Info
     Private mbolCheckTime As Boolean = False
     Private mbolSaveDB As Boolean = False
     Private mbolCheckeGWOSyncVer As Boolean = True
