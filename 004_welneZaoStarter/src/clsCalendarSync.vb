@@ -76,19 +76,19 @@ Public Class clsCalendarSync
             'reset the cancel flag to false
             mbolCancel = False
             If gbolSyncRunning Then
-                MsgBox("Another sync is already running, you will have to wait until it has finished!", MsgBoxStyle.Exclamation)
+                MsgBox(gstrSyncAlreadyRunning, MsgBoxStyle.Exclamation)
                 Exit Sub
             Else
                 'Sync den is not running already, we set the flag at start so noone can run a seccond at the same time
                 gbolSyncRunning = True
             End If
             'And start logging
-            AddToLog("Starting Calendar Sync Now!", LogLevel.Info)
+            AddToLog(gstrCalStartSync, LogLevel.Info)
             'And we then clear the cache in the ctl
             moCtl.ClearCache()
 
             'Reading in the eGroupware items from the database
-            AddToLog("Getting previous sync items from database", LogLevel.Info)
+            AddToLog(gstrGettingPreviousSyncItems, LogLevel.Info)
             For Each oBase In mcolSyncedItems
                 ' Records with ID 0 are skipped because the ID is the key used to match server
                 ' items.
@@ -97,25 +97,25 @@ Public Class clsCalendarSync
                     ' eGWID in the database raises an error, and that ends the sync through the
                     ' general handler.
                     colCurrentPrevItems.Add(oBase, oBase.eGWID)
-                    AddToLog("Added previous synced item with ID: " & oBase.eGWID, LogLevel.Debug)
+                    AddToLog(gstrAddedSyncedItem & oBase.eGWID, LogLevel.Debug)
                 Else
-                    AddToLog("Loaded item from sync database has ID 0, that should not happen. Item is ignored!", LogLevel.Warning)
+                    AddToLog(gstrBaseErrorIDIs0, LogLevel.Warning)
                 End If
             Next
 
             'Login to eGroupware.
-            AddToLog("Logging in...", LogLevel.Info)
+            AddToLog(gstrLoginStart, LogLevel.Info)
             meGWCtl.Login(gSettings.welneZaLoginInfo, gSettings.URL)
 
             'Return if the login failed
             If Not meGWCtl.IsloggedIn Then
-                AddToLog("Login NOT sucessfull... Stopping here..", LogLevel.Warning)
+                AddToLog(gstrLoginNotSuccess, LogLevel.Warning)
                 ' Exit Sub skips the end of the Try block, so the running flag has to be cleared
                 ' here.
                 gbolSyncRunning = False
                 Exit Sub
             Else
-                AddToLog("Login sucessfull...", LogLevel.Info)
+                AddToLog(gstrLoginSuccess, LogLevel.Info)
             End If
 
             'Check the version, if it is older than the required version then we should not work
@@ -123,24 +123,24 @@ Public Class clsCalendarSync
                 strGWVersion = meGWCtl.welneZaVersion
                 ' The versions are compared part by part as numbers, so "1.10" comes after "1.2".
                 If New Version(strGWVersion) < New Version(gstrRequiredeGWVer) Then
-                    AddToLog("Running on eGroupware version: " & strGWVersion, LogLevel.Info)
-                    AddToLog("Sorry but your eGroupware install is simply too old to use with this version of eGWOSync, please upgrade it!", LogLevel.Critical)
-                    AddToLog("Sync was aborted!", LogLevel.Critical)
+                    AddToLog(gstrVereGW & strGWVersion, LogLevel.Info)
+                    AddToLog(gstrVereGWTooOld, LogLevel.Critical)
+                    AddToLog(gstrSyncAborted, LogLevel.Critical)
                     meGWCtl.Logout()
                     gbolSyncRunning = False
                     Exit Sub
                 Else
-                    AddToLog("Running on eGroupware version: " & strGWVersion, LogLevel.Info)
+                    AddToLog(gstrVereGW & strGWVersion, LogLevel.Info)
                 End If
             End If
 
             If gSettings.CheckServerTime Then
                 'Check time on the server and see if its in sync with the local time
-                AddToLog("Checking the server time...", LogLevel.Info)
+                AddToLog(gstrTimeCheck, LogLevel.Info)
                 geGWTime = meGWCtl.GetServerTime()
-                AddToLog("Time on remote server was (GMT): " & geGWTime.ServerTimeGMT.ToString, LogLevel.Info)
-                AddToLog("Time on local machine was (GMT): " & geGWTime.LocalTimeGMT.ToString, LogLevel.Info)
-                AddToLog("The local and server time is out of sync by minutes: " & geGWTime.ServerOffset.TotalMinutes, LogLevel.Info)
+                AddToLog(gstrTimeServer & geGWTime.ServerTimeGMT.ToString, LogLevel.Info)
+                AddToLog(gstrTimeLocal & geGWTime.LocalTimeGMT.ToString, LogLevel.Info)
+                AddToLog(gstrTimeOutOfSync & geGWTime.ServerOffset.TotalMinutes, LogLevel.Info)
                 ' The offset is stored in whole minutes. CInt rounds half to even, so 2.5 minutes
                 ' becomes 2.
                 If gSettings.UseServerTimeOffset Then meGWCtl.ServerTimeOffset = CInt(geGWTime.ServerOffset.TotalMinutes)
@@ -149,20 +149,20 @@ Public Class clsCalendarSync
             'We only need the ID for deleting items from the DB if they are not in outlook
             'and the modification date on items in both places so we can sort out if we need to update
 
-            AddToLog("Getting items ID's, and dates from eGroupware, this could be a while", LogLevel.Info)
+            AddToLog(gstrBaseGetFromeGW, LogLevel.Info)
             mcolOrgeGWItems = meGWCtl.GetAllBase(strMetaInfo)
             'Assing to new collection vailable for sync
             colCurrenteGWItems = mcolOrgeGWItems
 
             'And we find out what's in Outlook
-            AddToLog("Getting EntryID's from Outlook", LogLevel.Info)
+            AddToLog(gstrBaseGetFromOutlook, LogLevel.Info)
             colCurrentOullookItems = moCtl.GetoBases()
 
             'I use the If..End If routine to determine if any of the collections are empty
             'first the one from eGWroupw, it means the user has delete everything, and therefore
             'we should delete everything in Outlook
             If colCurrenteGWItems.Count = 0 Then
-                AddToLog("No eGroupware items was found, wonder if it's a empty calendar?", LogLevel.Warning)
+                AddToLog(gstrCalNoeGWItemsFound, LogLevel.Warning)
                 For Each oTmpBase In colCurrentOullookItems
                     'We really only need to check the previous items to see if we need to delete
                     'the Outlook item, or add it.
@@ -170,7 +170,7 @@ Public Class clsCalendarSync
                         For Each oBase In colCurrentPrevItems
                             'We already have the item so it's been syncd
                             If oTmpBase.EntryID = oBase.EntryID Then
-                                AddToLog("Deleting item from Outlook with EntryID: " & oTmpBase.EntryID, LogLevel.Info)
+                                AddToLog(gstrDelItemOutlook & oTmpBase.EntryID, LogLevel.Info)
                                 If DelFromOutlook(oTmpBase.EntryID) Then colCurrentOullookItems.Remove(oTmpBase.EntryID)
                                 'We have found the item in the list and therefore  we can go on
                                 GoTo nextoTmpBase
@@ -194,7 +194,7 @@ nextoTmpBase:
             'Then the Outlook one, the user has delete everything and we should
             'therefore delete everything from eGroupware
             If colCurrentOullookItems.Count = 0 Then
-                AddToLog("No Outlook items was found, wonder if it's a empty calendar?", LogLevel.Warning)
+                AddToLog(gstrCalNoOutlookItemsFound, LogLevel.Warning)
                 'We actually know the index in this so we just go the easy way..
                 For intRemoveCount = colCurrenteGWItems.Count To 1 Step -1
                     'Ofcourse we need to check if we actually has some items, if not
@@ -228,7 +228,7 @@ nextintCount:
 
             'We start from the point of, if we have synced it before we go on
             'if not we wait and get it on the add new item event
-            AddToLog("Checking for current items updates now...", LogLevel.Info)
+            AddToLog(gstrCheckForUpdates, LogLevel.Info)
 
             ' For each earlier synced item there are four cases. If it is gone from both sides,
             ' drop the record. If it is gone from Outlook only, delete it on the server. If it is
@@ -254,7 +254,7 @@ nextintCount:
                 Next
                 'If it's not found in both lists then remove it from the sync database
                 If IsNothing(oTmpBase) And IsNothing(oTmpBase2) Then
-                    AddToLog("Removeing dead item from Sync database with ID: " & oBase.eGWID, LogLevel.Info)
+                    AddToLog(gstrBaseDelDeadItemID & oBase.eGWID, LogLevel.Info)
                     mcolSyncedItems.Remove(oBase.eGWID)
                 ElseIf IsNothing(oTmpBase) Then
                     'Both not there, ignore it.. then If only item from Outlook is missing
@@ -262,7 +262,7 @@ nextintCount:
                     DelFromeGW(oBase.eGWID)
                 ElseIf IsNothing(oTmpBase2) Then
                     'And only item from eGroupware is missing? just than we delete it from Outlook
-                    AddToLog("Deleting item from Outlook with EntryID: " & oBase.EntryID, LogLevel.Info)
+                    AddToLog(gstrDelItemOutlook & oBase.EntryID, LogLevel.Info)
                     DelFromOutlook(oBase.EntryID)
                 Else
                     'If both items are there we should test if some update has happend
@@ -276,7 +276,7 @@ nextintCount:
                             UpdateOutlook(meGWCtl.GetItem(oTmpBase2.eGWID))
                         Case welneZaUtils.welneZaNewestItem.BothNewest
                             'Both has been modetified
-                            AddToLog("Both items has been updated since last sync, user has to decide what to do. ID: " & oTmpBase2.eGWID, LogLevel.Info)
+                            AddToLog(gstrUpdateBoth & oTmpBase2.eGWID, LogLevel.Info)
                             oOverwrite = New frmOverwriteDialog
                             oGWCalander = meGWCtl.GetItem(oTmpBase2.eGWID)
                             oItem = moCtl.GetItem(oTmpBase.EntryID, True)
@@ -289,17 +289,17 @@ nextintCount:
                                     UpdateOutlook(oGWCalander)
                                 ' No change is made, and the record keeps its old times.
                                 Case clsUtils.genuOverwrite.OverwriteNothing
-                                    AddToLog("User as decided not to update anything, leaving eGroupware and Outlook out of sync!", LogLevel.Info)
+                                    AddToLog(gstrUpdateNone, LogLevel.Info)
                             End Select
                         Case welneZaUtils.welneZaNewestItem.NoNewest
-                            AddToLog("No update necessary for item with ID: " & oTmpBase2.eGWID, LogLevel.Info)
+                            AddToLog(gstrNoUpdate & oTmpBase2.eGWID, LogLevel.Info)
                     End Select
                 End If
 nextBase:
             Next
 
             'Now we go over to see if there is any new items in eGroupware
-            AddToLog("Checking for new eGroupware items", LogLevel.Info)
+            AddToLog(gstrCheckNewItemeGW, LogLevel.Info)
             ' Same reference as before, so any item deleted from eGroupware earlier in this run is
             ' already gone and is not recreated in Outlook.
             colCurrenteGWItems = mcolOrgeGWItems
@@ -319,7 +319,7 @@ nextBase:
                 End If
             Next
             'Same but to check if there is any new items in Outlook
-            AddToLog("Cheking for new Outlook items", LogLevel.Info)
+            AddToLog(gstrCheckNewItemOutlook, LogLevel.Info)
             ' colCurrentOullookItems was read before any adds. Items just created in Outlook by
             ' the loop above are therefore not in it and are not pushed back to eGroupware.
             For Each oPrevItem In colCurrentOullookItems
@@ -335,23 +335,23 @@ nextBase:
                 End If
             Next
             'So we are done pr time to log out
-            AddToLog("Logging out...", LogLevel.Info)
+            AddToLog(gstrLogOutStart, LogLevel.Info)
             ' Logging out happens before the save, so a logout failure is only logged and does not
             ' stop the database from being written.
             meGWCtl.Logout()
             If meGWCtl.IsloggedIn Then
-                AddToLog("Logging out failed...", LogLevel.Warning)
+                AddToLog(gstrLogOutFailed, LogLevel.Warning)
             Else
-                AddToLog("Logged out...", LogLevel.Info)
+                AddToLog(gstrLogOutSuccess, LogLevel.Info)
             End If
             'Lets save the database
             SaveDB(True)
             'At last we inform the user that the sync was completed without any errors
-            AddToLog("Sync completed successfull... :-)", LogLevel.Info)
+            AddToLog(gstrSyncSuccess, LogLevel.Info)
             gbolSyncRunning = False
         Catch exXml
-            AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
-            AddToLog("Error happend: " & exXml.Message.ToString, LogLevel.Debug)
+            AddToLog(gstrCriticalErr, LogLevel.Critical)
+            AddToLog(gstrCriticalErrDebug & exXml.Message.ToString, LogLevel.Debug)
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
                 gbolSyncRunning = False
@@ -360,12 +360,12 @@ nextBase:
         Catch ex
             ' Cancellation is recognised only by this exact text, which CheckCancel throws. The
             ' two strings must stay identical, or a cancel is logged as a critical error.
-            If ex.Message = "User has canceled the sync, stopping..." Then
+            If ex.Message = gstrUserCanceled Then
                 'This was just the user canceling the sync, we handle that one differently
-                AddToLog("User has canceled the sync, stopping...", LogLevel.Warning)
+                AddToLog(gstrUserCanceled, LogLevel.Warning)
             Else
-                AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
-                AddToLog("Error happend: " & ex.Message.ToString, LogLevel.Debug)
+                AddToLog(gstrCriticalErr, LogLevel.Critical)
+                AddToLog(gstrCriticalErrDebug & ex.Message.ToString, LogLevel.Debug)
             End If
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
@@ -382,16 +382,16 @@ nextBase:
         CheckCancel()
         'The Delete from eGroupware routine
         Dim bolOutlook As Boolean
-        AddToLog("Deleting item from eGroupware with ID: " & pintID, LogLevel.Info)
+        AddToLog(gstrDelItemeGW & pintID, LogLevel.Info)
         bolOutlook = meGWCtl.DelItem(pintID)
         If bolOutlook Then
-            AddToLog("Deleting above item from Sync database", LogLevel.Info)
+            AddToLog(gstrBaseDelDeadItem, LogLevel.Info)
             mcolSyncedItems.Remove(pintID)
             ' ToString matters here. A Collection given an Integer removes by position, while a
             ' String removes by key, and the server items are keyed by their ID.
             mcolOrgeGWItems.Remove(pintID.ToString)
         Else
-            AddToLog("Item was not deleted, did you cancel it?", LogLevel.Warning)
+            AddToLog(gstrDeleteError, LogLevel.Warning)
         End If
         If gSettings.SaveDB Then SaveDB(False)
         Return bolOutlook
@@ -402,10 +402,10 @@ nextBase:
         Dim bolOutlook As Boolean
         bolOutlook = moCtl.DelItem(pstrEntryID)
         If bolOutlook Then
-            AddToLog("Deleting above item from Sync database", LogLevel.Info)
+            AddToLog(gstrBaseDelDeadItem, LogLevel.Info)
             mcolSyncedItems.Remove(pstrEntryID)
         Else
-            AddToLog("Item was not deleted, did you cancel it?", LogLevel.Warning)
+            AddToLog(gstrDeleteError, LogLevel.Warning)
         End If
         If gSettings.SaveDB Then SaveDB(False)
         Return bolOutlook
@@ -426,10 +426,10 @@ nextBase:
         ' A For loop that runs to the end leaves its counter at Count, so this means no record
         ' matched.
         If intID >= mcolSyncedItems.Count Then
-            AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
+            AddToLog(gstrBaseItemNotFound, LogLevel.Critical)
             Return False
         End If
-        AddToLog("Updating eGroupware item, with ID: " & mcolSyncedItems(intID).eGWID, LogLevel.Info)
+        AddToLog(gstrUpdateeGW & mcolSyncedItems(intID).eGWID, LogLevel.Info)
         tmpeGW = meGWConv.ConvertToeGW(poItem)
         tmpeGW.eGWID = mcolSyncedItems(intID).eGWID
         ' The item returned by the server supplies the ID and modification time stored in the
@@ -459,10 +459,10 @@ nextBase:
         Next
         'Something went wrong, means that it was not found
         If intID >= mcolSyncedItems.Count Then
-            AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
+            AddToLog(gstrBaseItemNotFound, LogLevel.Critical)
             Return False
         End If
-        AddToLog("Updating Outlook item, with ID: " & mcolSyncedItems(intID).eGWID, LogLevel.Info)
+        AddToLog(gstrUpdateOutlook & mcolSyncedItems(intID).eGWID, LogLevel.Info)
         oBase = mcolSyncedItems(intID)
         ' The stored EntryID tells SubmitItem which Outlook item to write. AddNewToOutlook passes
         ' "" here instead.
@@ -486,17 +486,17 @@ nextBase:
         Dim tmpItem As welneZaCalendar
         Dim tmpReturnItem As welneZaCalendar
         Dim oBase As welneZaBase
-        AddToLog("Adding item to eGroupware with ID: " & poItem.EntryID, LogLevel.Info)
+        AddToLog(gstrAddItemToeGW & poItem.EntryID, LogLevel.Info)
 
         tmpReturnItem = meGWCtl.SubmitItem(meGWConv.ConvertToeGW(poItem))
         If tmpReturnItem.eGWID = -1 Then
             'When we get -1 then that denotes that no Title, start or end date was found in Outlook
-            AddToLog("Outlook item was not added to eGroupware, missing title, start or end date.", LogLevel.Warning)
+            AddToLog(gstrCaloItemNotAdded, LogLevel.Warning)
             Return False
         End If
         If tmpReturnItem.eGWID = 0 Then
             'That should not be possible, but just to be sure we check..
-            AddToLog("ID returned from eGroupware as 0. That should not happen, item is ignored!", LogLevel.Critical)
+            AddToLog(gstrItemFromeGWHasID0, LogLevel.Critical)
             ' Aborting here keeps a record with ID 0 out of the database, where the loader would
             ' ignore it and the item would be pushed again next run.
             Throw New Exception
@@ -518,7 +518,7 @@ nextBase:
         Dim oBase As New welneZaBase
         Dim oatmp As Outlook.AppointmentItem
         CheckCancel()
-        AddToLog("Adding item to Outlook with ID: " & peGWItem.eGWID, LogLevel.Info)
+        AddToLog(gstrAddItemToOutlook & peGWItem.eGWID, LogLevel.Info)
         oBase = meGWUtil.GetBase(peGWItem)
         oatmp = moCtl.SubmitItem(peGWItem, "")
         oBase.EntryID = oatmp.EntryID
@@ -604,7 +604,7 @@ nextBase:
     ''' </summary>
     Private Sub SaveDB(ByVal pbolClearNewFlag As Boolean)
         'We want to save the XML each time we delete a item to make sure that if we crash we have up to date db
-        AddToLog("Saving new Sync database now... ", LogLevel.Info)
+        AddToLog(gstrBaseSaveCollection, LogLevel.Info)
         welneZaBaseCol.Serialize(xmlDataPath, mcolSyncedItems, pbolClearNewFlag)
     End Sub
 
@@ -614,7 +614,7 @@ nextBase:
     ''' </summary>
     Private Sub meGWCtl_CriticalErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String) Handles meGWCtl.CriticalErr
         'On critical error we just stop, to avoid duplicates and such
-        AddToLog("Error returned from eGWOSync engine. Code/Message: " & pintErrorCode & " - " & pstrErrorString, LogLevel.Critical)
+        AddToLog(gstrCriticalErrFromeGW & pintErrorCode & " - " & pstrErrorString, LogLevel.Critical)
         Throw New Exception
     End Sub
     ''' <summary>
@@ -623,7 +623,7 @@ nextBase:
     ''' </summary>
     Private Sub CheckCancel()
         'Check if the cancel flag is set
-        If mbolCancel Then Throw New Exception("User has canceled the sync, stopping...")
+        If mbolCancel Then Throw New Exception(gstrUserCanceled)
     End Sub
     ''' <summary>
     ''' Set from outside while a sync runs. SyncAll resets the flag to False at the start of each
@@ -641,16 +641,16 @@ nextBase:
     ''' </summary>
     Private Sub moCtl_CriticalErr(ByVal pintErrCode As Integer, ByVal pstrErrString As String) Handles moCtl.CriticalErr
         'Gahh did Outlook die
-        AddToLog("Error returned from Outlook engine. Code/Message: " & pintErrCode & " - " & pstrErrString, LogLevel.Critical)
+        AddToLog(gstrCriticalErrFromOutlook & pintErrCode & " - " & pstrErrString, LogLevel.Critical)
         Throw New Exception("Outlook died!")
     End Sub
 
     Private Sub moCtl_WarningErr(ByVal pintErrCode As Integer, ByVal pstrErrString As String) Handles moCtl.WarningErr
-        AddToLog("Warning returned from Outlook. Code/Message: " & pintErrCode & " - " & pstrErrString, LogLevel.Warning)
+        AddToLog(gstrWarningFromOutlook & pintErrCode & " - " & pstrErrString, LogLevel.Warning)
     End Sub
 
     Private Sub meGWCtl_WarningErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String) Handles meGWCtl.WarningErr
-        AddToLog("Warning Returned from eGWOSync eGroupware engine. Code/Message: " & pintErrorCode & " - " & pstrErrorString, LogLevel.Warning)
+        AddToLog(gstrWarningFromeGW & pintErrorCode & " - " & pstrErrorString, LogLevel.Warning)
     End Sub
 
     Private Sub meGWConv_WarningErr(ByVal pstrWarning As String) Handles meGWConv.WarningErr
