@@ -83,7 +83,7 @@ Public Class clsContactSync
             ' gbolSyncRunning is shared by all sync classes. Every path out of this method must
             ' set it back to False, or every later sync is refused as already running.
             If gbolSyncRunning = True Then
-                MsgBox("Another sync is already running, you will have to wait until it has finished!", MsgBoxStyle.Exclamation)
+                MsgBox(gstrSyncAlreadyRunning, MsgBoxStyle.Exclamation)
                 Exit Sub
             Else
                 gbolSyncRunning = True
@@ -91,11 +91,11 @@ Public Class clsContactSync
 
             ' Next lets start the sync by login in to eGroupware and share the status in the log
 
-            AddToLog("Starting Contact Sync Now!", LogLevel.Info)
+            AddToLog(gstrContactStartSync, LogLevel.Info)
             moCtl.ClearCache()
 
             ' This is the first thing we need to do! If we load something late it might already have been updated since the sync started
-            AddToLog("Getting previous sync items from database", LogLevel.Info)
+            AddToLog(gstrGettingPreviousSyncItems, LogLevel.Info)
 
             ' This snapshot of the previous run's sync database is what steps 2 and 3 compare
             ' against. Items added to mcolSyncedItems later in this run do not appear in it unless
@@ -105,18 +105,18 @@ Public Class clsContactSync
                     ' The key is eGWID as text. Collection.Add throws on a duplicate key, so a
                     ' repeated eGWID in the XML file ends the run through the generic Catch.
                     mcolTmpSyncItems.Add(oSyncedItem, oSyncedItem.eGWID)
-                    AddToLog("Added previous synced item with ID: " & oSyncedItem.eGWID, LogLevel.Debug)
+                    AddToLog(gstrAddedSyncedItem & oSyncedItem.eGWID, LogLevel.Debug)
                 End With
             Next
 
-            AddToLog("Logging in...", LogLevel.Info)
+            AddToLog(gstrLoginStart, LogLevel.Info)
 
             meGWCtl.Login(gSettings.welneZaLoginInfo, gSettings.URL)
 
             If meGWCtl.IsloggedIn Then
-                AddToLog("Login sucessfull...", LogLevel.Info)
+                AddToLog(gstrLoginSuccess, LogLevel.Info)
             Else
-                AddToLog("Login NOT sucessfull... Stopping here..", LogLevel.Warning)
+                AddToLog(gstrLoginNotSuccess, LogLevel.Warning)
                 gbolSyncRunning = False
                 Exit Sub
             End If
@@ -130,28 +130,28 @@ Public Class clsContactSync
                 ' server version is older than the required one; an equal or later version continues.
                 If New Version(mstrVersion) < New Version(gstrRequiredeGWVer) Then
 
-                    AddToLog("Running on eGroupware version: " & mstrVersion, LogLevel.Info)
-                    AddToLog("Sorry but your eGroupware install is simply too old to use with this version of eGWOSync, please upgrade it!", LogLevel.Critical)
-                    AddToLog("Sync was aborted!", LogLevel.Critical)
+                    AddToLog(gstrVereGW & mstrVersion, LogLevel.Info)
+                    AddToLog(gstrVereGWTooOld, LogLevel.Critical)
+                    AddToLog(gstrSyncAborted, LogLevel.Critical)
 
                     meGWCtl.Logout()
                     gbolSyncRunning = False
                     Exit Sub
 
                 Else
-                    AddToLog("Running on eGroupware version: " & mstrVersion, LogLevel.Info)
+                    AddToLog(gstrVereGW & mstrVersion, LogLevel.Info)
                 End If
             End If
 
             ' Next check if we need to correct all actions for timeoffset
             If gSettings.CheckServerTime Then
-                AddToLog("Checking the server time...", LogLevel.Info)
+                AddToLog(gstrTimeCheck, LogLevel.Info)
 
                 geGWTime = meGWCtl.GetServerTime()
 
-                AddToLog("Time on remote server was (GMT): " & geGWTime.ServerTimeGMT.ToString(), LogLevel.Info)
-                AddToLog("Time on local machine was (GMT): " & geGWTime.LocalTimeGMT.ToString(), LogLevel.Info)
-                AddToLog("The local and server time is out of sync by minutes: " & geGWTime.ServerOffset.TotalMinutes, LogLevel.Info)
+                AddToLog(gstrTimeServer & geGWTime.ServerTimeGMT.ToString(), LogLevel.Info)
+                AddToLog(gstrTimeLocal & geGWTime.LocalTimeGMT.ToString(), LogLevel.Info)
+                AddToLog(gstrTimeOutOfSync & geGWTime.ServerOffset.TotalMinutes, LogLevel.Info)
 
                 ' Should we use the ofset times for all updating ?
                 If gSettings.UseServerTimeOffset Then
@@ -163,7 +163,7 @@ Public Class clsContactSync
 
             ' Next get all the objects from both sides (Outlook and eGroupware)
 
-            AddToLog("Getting items ID's, and dates from eGroupware, this could be a while", LogLevel.Info)
+            AddToLog(gstrBaseGetFromeGW, LogLevel.Info)
             ' Only id, uid and modtime are fetched here. Full contacts are loaded one at a time
             ' with GetItem, and only for items that are added or updated.
             mcolOrgeGWItems = meGWCtl.GetAllBase(welneZaUpdateArray)
@@ -172,13 +172,13 @@ Public Class clsContactSync
             ' the same Collection, so keys removed in DelFromeGW disappear from both.
             mcolOeGWItems = mcolOrgeGWItems
 
-            AddToLog("Getting EntryID's from Outlook", LogLevel.Info)
+            AddToLog(gstrBaseGetFromOutlook, LogLevel.Info)
             mcolOoItems = moCtl.GetoBases
 
             'Before we start comparing anything, lets see if one of them is empty of items ...
 
             If mcolOeGWItems.Count = 0 Then
-                AddToLog("No eGroupware items was found, wonder if it's a empty Contact book?", LogLevel.Warning)
+                AddToLog(gstrContactNoeGWItemsFound, LogLevel.Warning)
 
                 For Each oItem In mcolOoItems
 
@@ -187,7 +187,7 @@ Public Class clsContactSync
                             ' A matching EntryID means the contact was synced before. Its absence
                             ' on the server is then treated as a delete made on the server side.
                             If StrComp(oItem.EntryID, oSyncedItem.EntryID) = 0 Then
-                                AddToLog("Deleting item from Outlook with EntryID: " & oItem.EntryID, LogLevel.Info)
+                                AddToLog(gstrDelItemOutlook & oItem.EntryID, LogLevel.Info)
                                 If DelFromOutlook(oItem.EntryID) Then mcolOoItems.Remove(oItem.EntryID)
                                 GoTo LABEL_Cont_00
                             End If
@@ -211,7 +211,7 @@ LABEL_Cont_00:
             End If
 
             If mcolOoItems.Count = 0 Then
-                AddToLog("No Outlook items was found, wonder if it's a empty Contact book?", LogLevel.Warning)
+                AddToLog(gstrContactNoOutlookItemsFound, LogLevel.Warning)
                 ' This counts down from Count to 1 because Collection is 1-based. DelFromeGW
                 ' removes the current item from this same collection, and going backwards keeps
                 ' the positions still to be visited valid.
@@ -248,7 +248,7 @@ LABEL_Cont_01:
             ' Step #2
             ' Check that both items is still there, if not, delete the object from either side.
 
-            AddToLog("Checking for current items updates now...", LogLevel.Info)
+            AddToLog(gstrCheckForUpdates, LogLevel.Info)
 
             For Each oSyncedItem In mcolTmpSyncItems
 
@@ -281,7 +281,7 @@ LABEL_Cont_01:
 
                     If IsNothing(oTmpoItem) And IsNothing(oTmpeGWItem) Then
                         ' If both items were missing, do notheng but clean al trace of them from our db
-                        AddToLog("Removeing dead item from Sync database with ID: " & oSyncedItem.eGWID, LogLevel.Info)
+                        AddToLog(gstrBaseDelDeadItemID & oSyncedItem.eGWID, LogLevel.Info)
                         mcolSyncedItems.Remove(oSyncedItem.eGWID)
 
                     ElseIf IsNothing(oTmpoItem) Then
@@ -290,7 +290,7 @@ LABEL_Cont_01:
 
                     ElseIf IsNothing(oTmpeGWItem) Then
                         'Delete the item from Outlook
-                        AddToLog("Deleting item from Outlook with EntryID: " & oSyncedItem.EntryID, LogLevel.Info)
+                        AddToLog(gstrDelItemOutlook & oSyncedItem.EntryID, LogLevel.Info)
                         DelFromOutlook(oSyncedItem.EntryID)
                     Else
 
@@ -307,7 +307,7 @@ LABEL_Cont_01:
 
                             Case welneZaUtils.welneZaNewestItem.BothNewest
                                 'Don't update anything, just log it!
-                                AddToLog("Both items has been updated since last sync, user has to decide what to do. ID: " & oTmpeGWItem.eGWID, LogLevel.Info)
+                                AddToLog(gstrUpdateBoth & oTmpeGWItem.eGWID, LogLevel.Info)
 
                                 Dim frmOvD As New frmOverwriteDialog
                                 Dim ocItem As welneZa.Items.welneZaContact = meGWCtl.GetItem(oTmpeGWItem.eGWID)
@@ -324,13 +324,13 @@ LABEL_Cont_01:
                                         Exit Select
                                     Case clsUtils.genuOverwrite.OverwriteNothing
                                         'User as decided not to update anything this time
-                                        AddToLog("User as decided not to update anything, leaving eGroupware and Outlook out of sync!", LogLevel.Info)
+                                        AddToLog(gstrUpdateNone, LogLevel.Info)
                                         Exit Select
                                 End Select
 
                             Case welneZaUtils.welneZaNewestItem.NoNewest
                                 'Don't update anything, a sync is not needed either way
-                                AddToLog("No update necessary for item with ID: " & oTmpeGWItem.eGWID, LogLevel.Info)
+                                AddToLog(gstrNoUpdate & oTmpeGWItem.eGWID, LogLevel.Info)
                         End Select
 
                     End If
@@ -349,7 +349,7 @@ LABEL_Cont_02:
 
             ' First do eGroupware objs into Outlook
 
-            AddToLog("Checking for new eGroupware items", LogLevel.Info)
+            AddToLog(gstrCheckNewItemeGW, LogLevel.Info)
 
             ' This is the same collection object again, now without the server items deleted
             ' above, so step 3 does not re-add them to Outlook.
@@ -376,7 +376,7 @@ LABEL_Cont_02:
             Next
 
             ' Next Do Outlook Objs into eGroupware
-            AddToLog("Cheking for new Outlook items", LogLevel.Info)
+            AddToLog(gstrCheckNewItemOutlook, LogLevel.Info)
             For Each oItem In mcolOoItems
 
                 mbolIsNew = True
@@ -396,26 +396,26 @@ LABEL_Cont_02:
             Next
 
             ' Tell eGroupware we are done here and that it should just drop all saved sessions, we are done here
-            AddToLog("Logging out...", LogLevel.Info)
+            AddToLog(gstrLogOutStart, LogLevel.Info)
             meGWCtl.Logout()
 
             If meGWCtl.IsloggedIn Then
                 ' Log out was not completed...
-                AddToLog("Logging out failed...", LogLevel.Warning)
+                AddToLog(gstrLogOutFailed, LogLevel.Warning)
             Else
-                AddToLog("Logged out...", LogLevel.Info)
+                AddToLog(gstrLogOutSuccess, LogLevel.Info)
             End If
 
             ' SaveDB(True) is the end-of-run save; unlike the per-change saves, it passes the flag
             ' that clears NewItem.
             SaveDB(True)
 
-            AddToLog("Sync completed successfull... :-)", LogLevel.Info)
+            AddToLog(gstrSyncSuccess, LogLevel.Info)
             gbolSyncRunning = False
             Exit Sub
         Catch ex As System.Xml.XmlException
-            AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
-            AddToLog("Error happend: " & ex.Message.ToString, LogLevel.Debug)
+            AddToLog(gstrCriticalErr, LogLevel.Critical)
+            AddToLog(gstrCriticalErrDebug & ex.Message.ToString, LogLevel.Debug)
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
                 gbolSyncRunning = False
@@ -427,11 +427,11 @@ LABEL_Cont_02:
         Catch ex As Exception
             ' Cancellation is recognised only by this exact text. It must stay identical to the
             ' message thrown in CheckCancel.
-            If ex.Message = "User has canceled the sync, stopping..." Then
-                AddToLog("User has canceled the sync, stopping...", LogLevel.Warning)
+            If ex.Message = gstrUserCanceled Then
+                AddToLog(gstrUserCanceled, LogLevel.Warning)
             Else
-                AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
-                AddToLog("Error happend: " & ex.Message.ToString, LogLevel.Debug)
+                AddToLog(gstrCriticalErr, LogLevel.Critical)
+                AddToLog(gstrCriticalErrDebug & ex.Message.ToString, LogLevel.Debug)
             End If
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
@@ -459,19 +459,19 @@ LABEL_Cont_02:
         Dim bolReturn As Boolean
         bolReturn = False
 
-        AddToLog("Deleting item from eGroupware with ID: " & pintID, LogLevel.Info)
+        AddToLog(gstrDelItemeGW & pintID, LogLevel.Info)
 
         bolReturn = meGWCtl.DelItem(pintID)
 
         If bolReturn Then
-            AddToLog("Deleting above item from Sync database", LogLevel.Info)
+            AddToLog(gstrBaseDelDeadItem, LogLevel.Info)
             mcolSyncedItems.Remove(pintID)
             ' ToString makes Collection.Remove look up the key instead of a 1-based position. A
             ' key that is not present makes Remove throw.
             mcolOrgeGWItems.Remove(pintID.ToString)
 
         Else
-            AddToLog("Item was not deleted, did you cancel it?", LogLevel.Warning)
+            AddToLog(gstrDeleteError, LogLevel.Warning)
         End If
 
         ' Saving after each change keeps the file matching both sides if the run is aborted later.
@@ -500,11 +500,11 @@ LABEL_Cont_02:
         bolReturn = moCtl.DelItem(pstrEntryID)
 
         If bolReturn Then
-            AddToLog("Deleting above item from Sync database", LogLevel.Info)
+            AddToLog(gstrBaseDelDeadItem, LogLevel.Info)
             mcolSyncedItems.Remove(pstrEntryID)
 
         Else
-            AddToLog("Item was not deleted, did you cancel it?", LogLevel.Warning)
+            AddToLog(gstrDeleteError, LogLevel.Warning)
         End If
 
         If gSettings.SaveDB Then
@@ -537,12 +537,12 @@ LABEL_Cont_02:
         Next
 
         ' If we get here there is a problem
-        AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
+        AddToLog(gstrBaseItemNotFound, LogLevel.Critical)
         Return False
 
 LABEL_ContNo_01:
         ' Convert and update object with Outlook infos
-        AddToLog("Updating eGroupware item, with ID: " & mcolSyncedItems.Item(intIndexNo).eGWID, LogLevel.Info)
+        AddToLog(gstrUpdateeGW & mcolSyncedItems.Item(intIndexNo).eGWID, LogLevel.Info)
         penGWItem = meGWConv.ConvertToeGW(poItem)
         ' The submitted contact carries the server ID from the sync database, linking it to the
         ' existing server entry for this Outlook item.
@@ -592,12 +592,12 @@ LABEL_ContNo_01:
         Next
 
         ' If we get here there is a problem
-        AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
+        AddToLog(gstrBaseItemNotFound, LogLevel.Critical)
         Return False
 
 LABEL_ContNo_02:
         ' Convert and update object with eGroupware infos
-        AddToLog("Updating Outlook item, with ID: " & mcolSyncedItems.Item(intIndexNo).eGWID, LogLevel.Info)
+        AddToLog(gstrUpdateOutlook & mcolSyncedItems.Item(intIndexNo).eGWID, LogLevel.Info)
         oTmpBase = mcolSyncedItems.Item(intIndexNo)
         oItem = moCtl.SubmitItem(peGWItem, mcolSyncedItems.Item(intIndexNo).EntryID)
 
@@ -630,7 +630,7 @@ LABEL_ContNo_02:
 
         CheckCancel()
 
-        AddToLog("Adding item to eGroupware with ID: " & poItem.EntryID, LogLevel.Info)
+        AddToLog(gstrAddItemToeGW & poItem.EntryID, LogLevel.Info)
 
         Dim oeGWItem As welneZa.Items.welneZaContact
         Dim oBase As welneZa.Items.welneZaBase
@@ -641,7 +641,7 @@ LABEL_ContNo_02:
         ' check if the returned Item is valid (Come up with a ID), if it does not, do not put it in our DB - It's BAD!
         If oeGWItem.eGWID = 0 Then
             ' If the returned item is not valid then don't bother saving it in th DB, just notice the user and continue
-            AddToLog("ID returned from eGroupware as 0. That should not happen, item is ignored!", LogLevel.Warning)
+            AddToLog(gstrItemFromeGWHasID0, LogLevel.Warning)
             Return False
         End If
 
@@ -686,7 +686,7 @@ LABEL_ContNo_02:
         ' Cancel if user has requested it
         CheckCancel()
 
-        AddToLog("Adding item to Outlook with ID: " & peGWItem.eGWID, LogLevel.Info)
+        AddToLog(gstrAddItemToOutlook & peGWItem.eGWID, LogLevel.Info)
 
         ' First create the Base object for this new item
         oBase = meGWUtil.GetBase(peGWItem)
@@ -830,7 +830,7 @@ LABEL_ContNo_02:
     Private Sub SaveDB(ByVal pbolClearNewFlag As Boolean)
 
         ' Save database
-        AddToLog("Saving new Sync database now... ", LogLevel.Info)
+        AddToLog(gstrBaseSaveCollection, LogLevel.Info)
 
         ' Save all recent changes to DB
         welneZaBaseCol.Serialize(xmlDataPath, mcolSyncedItems, pbolClearNewFlag)
@@ -839,7 +839,7 @@ LABEL_ContNo_02:
 
     Private Sub meGWCtl_CriticalErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String) Handles meGWCtl.CriticalErr
 
-        AddToLog("Error returned from eGWOSync engine. Code/Message: " & pintErrorCode & " - " & pstrErrorString, LogLevel.Critical)
+        AddToLog(gstrCriticalErrFromeGW & pintErrorCode & " - " & pstrErrorString, LogLevel.Critical)
         ' The thrown message is not the cancel text. If this reaches SyncAll's Catch, it is logged
         ' as a critical error rather than as a cancel.
         Throw New Exception
@@ -852,7 +852,7 @@ LABEL_ContNo_02:
         ' SyncAll's Catch.
         If mbolCancel = True Then
             ' User have clicked cancel, report that to eGWOSync that the Sync should not be allowed to continue
-            Throw New Exception("User has canceled the sync, stopping...")
+            Throw New Exception(gstrUserCanceled)
         End If
 
     End Sub
@@ -879,7 +879,7 @@ LABEL_ContNo_02:
     ''' <param name="pstrErrString"></param>
     ''' <remarks>eGWOSync.oStarter, Class clsContactSync, method moCtl_CriticalErr: Handle moCtl Critical errors</remarks>
     Private Sub moCtl_CriticalErr(ByVal pintErrCode As Integer, ByVal pstrErrString As String) Handles moCtl.CriticalErr
-        AddToLog("Error returned from Outlook engine. Code/Message: " & pintErrCode & " - " & pstrErrString, LogLevel.Critical)
+        AddToLog(gstrCriticalErrFromOutlook & pintErrCode & " - " & pstrErrString, LogLevel.Critical)
         ' The message is "Outlook died!", not the cancel text. If this reaches SyncAll's Catch, it
         ' is logged as a critical error.
         Throw New Exception("Outlook died!")
@@ -892,7 +892,7 @@ LABEL_ContNo_02:
     ''' <param name="pstrErrString"></param>
     ''' <remarks>eGWOSync.oStarter, Class clsContactSync, method moCtl_WarningErr: Handle moCtl warning errors</remarks>
     Private Sub moCtl_WarningErr(ByVal pintErrCode As Integer, ByVal pstrErrString As String) Handles moCtl.WarningErr
-        AddToLog("Warning returned from Outlook. Code/Message: " & pintErrCode & " - " & pstrErrString, LogLevel.Warning)
+        AddToLog(gstrWarningFromOutlook & pintErrCode & " - " & pstrErrString, LogLevel.Warning)
     End Sub
 
     ''' <summary>
@@ -902,7 +902,7 @@ LABEL_ContNo_02:
     ''' <param name="pstrErrorString"></param>
     ''' <remarks>eGWOSync.oStarter, Class clsContactSync, method meGWCtl_WarningErr: Handle warning errors in meGWCtl</remarks>
     Private Sub meGWCtl_WarningErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String) Handles meGWCtl.WarningErr
-        AddToLog("Warning Returned from eGWOSync eGroupware engine. Code/Message: " & pintErrorCode & " - " & pstrErrorString, LogLevel.Warning)
+        AddToLog(gstrWarningFromeGW & pintErrorCode & " - " & pstrErrorString, LogLevel.Warning)
     End Sub
 
 End Class
