@@ -37,7 +37,7 @@ Public Class clsNoteSync
             ' Only one sync may run at a time. Every exit after this point must set
             ' gbolSyncRunning back to False, or every later sync is refused.
             If gbolSyncRunning Then
-                MsgBox("Another sync is already running, you will have to wait until it has finished!", MsgBoxStyle.Exclamation)
+                MsgBox(gstrSyncAlreadyRunning, MsgBoxStyle.Exclamation)
                 Exit Sub
             Else
                 gbolSyncRunning = True
@@ -52,24 +52,24 @@ Public Class clsNoteSync
 
             'Get the eGBase items we alrready have in the syncdatabase:
 
-            AddToLog("Getting previous sync items from database", LogLevel.Info)
+            AddToLog(gstrGettingPreviousSyncItems, LogLevel.Info)
             For Each welneZaBase In mcolSyncedItems
                 ' Entries are keyed by their eGWID as text. A Collection rejects a duplicate key,
                 ' and ID 0 is never a valid server ID, so such entries are skipped.
                 If Not welneZaBase.eGWID = 0 Then
                     colSyncedItems.Add(welneZaBase, CStr(welneZaBase.eGWID))
-                    AddToLog("Added previous synced item with ID: " & welneZaBase.eGWID, LogLevel.Debug)
+                    AddToLog(gstrAddedSyncedItem & welneZaBase.eGWID, LogLevel.Debug)
                 Else
-                    AddToLog("Loaded item from sync database has ID 0, that should not happen. Item is ignored!", LogLevel.Warning)
+                    AddToLog(gstrBaseErrorIDIs0, LogLevel.Warning)
                 End If
             Next
 
-            AddToLog("Logging in...", LogLevel.Info)
+            AddToLog(gstrLoginStart, LogLevel.Info)
             meGWCtl.Login(gSettings.welneZaLoginInfo, gSettings.URL)
             If meGWCtl.IsloggedIn Then
-                AddToLog("Login sucessfull...", LogLevel.Info)
+                AddToLog(gstrLoginSuccess, LogLevel.Info)
             Else
-                AddToLog("Login NOT sucessfull... Stopping here..", LogLevel.Warning)
+                AddToLog(gstrLoginNotSuccess, LogLevel.Warning)
                 gbolSyncRunning = False
                 Exit Sub
             End If
@@ -78,23 +78,23 @@ Public Class clsNoteSync
                 Dim strVer As String
                 strVer = meGWCtl.welneZaVersion
                 If New Version(strVer) < New Version(gstrRequiredeGWVer) Then
-                    AddToLog("Running on eGroupware version: " & strVer, LogLevel.Info)
-                    AddToLog("Sorry but your eGroupware install is simply too old to use with this version of eGWOSync, please upgrade it!", LogLevel.Critical)
-                    AddToLog("Sync was aborted!", LogLevel.Critical)
+                    AddToLog(gstrVereGW & strVer, LogLevel.Info)
+                    AddToLog(gstrVereGWTooOld, LogLevel.Critical)
+                    AddToLog(gstrSyncAborted, LogLevel.Critical)
                     meGWCtl.Logout()
                     gbolSyncRunning = False
                     Exit Sub
                 Else
-                    AddToLog("Running on eGroupware version: " & strVer, LogLevel.Info)
+                    AddToLog(gstrVereGW & strVer, LogLevel.Info)
                 End If
             End If
 
             If gSettings.CheckServerTime Then
-                AddToLog("Checking the server time...", LogLevel.Info)
+                AddToLog(gstrTimeCheck, LogLevel.Info)
                 geGWTime = meGWCtl.GetServerTime
-                AddToLog("Time on remote server was (GMT): " & geGWTime.ServerTimeGMT.ToString, LogLevel.Info)
-                AddToLog("Time on local machine was (GMT): " & geGWTime.LocalTimeGMT.ToString, LogLevel.Info)
-                AddToLog("The local and server time is out of sync by minutes: " & geGWTime.ServerOffset.TotalMinutes, LogLevel.Info)
+                AddToLog(gstrTimeServer & geGWTime.ServerTimeGMT.ToString, LogLevel.Info)
+                AddToLog(gstrTimeLocal & geGWTime.LocalTimeGMT.ToString, LogLevel.Info)
+                AddToLog(gstrTimeOutOfSync & geGWTime.ServerOffset.TotalMinutes, LogLevel.Info)
                 If gSettings.UseServerTimeOffset Then
                     ' CInt rounds to whole minutes with halves going to even: 1.5 minutes gives 2
                     ' and 2.5 minutes gives 2.
@@ -103,14 +103,14 @@ Public Class clsNoteSync
             End If
 
             'We get all to see wich is removed, and wich is new.
-            AddToLog("Getting items ID's, and dates from eGroupware, this could be a while", LogLevel.Info)
+            AddToLog(gstrBaseGetFromeGW, LogLevel.Info)
             ' Only id, uid and modtime are fetched, which is enough to find additions, removals
             ' and changes without loading every full note.
             mcolOrgeGWItems = meGWCtl.GetAllBase(welneZaBase.welneZaItemType.welneZaNote, uudID)
             ' colItems and mcolOrgeGWItems are the same Collection object, so removals made by
             ' DelFromeGW also show up in colItems.
             colItems = mcolOrgeGWItems
-            AddToLog("Getting EntryID's from Outlook", LogLevel.Info)
+            AddToLog(gstrBaseGetFromOutlook, LogLevel.Info)
             colOItems = moCtl.GetoBases
 
             'First check for no items and check for items removed
@@ -123,7 +123,7 @@ Public Class clsNoteSync
                         bolFound = False
                         For Each welneZaBase In colSyncedItems
                             If oItem.EntryID = welneZaBase.EntryID Then
-                                AddToLog("Deleting item from Outlook with EntryID: " & oItem.EntryID, LogLevel.Info)
+                                AddToLog(gstrDelItemOutlook & oItem.EntryID, LogLevel.Info)
                                 If DelFromOutlook(oItem.EntryID) Then colOItems.Remove(oItem.EntryID)
                                 bolFound = True
                                 Exit For
@@ -174,7 +174,7 @@ Public Class clsNoteSync
             End If
 
 
-            AddToLog("Checking for current items updates now...", LogLevel.Info)
+            AddToLog(gstrCheckForUpdates, LogLevel.Info)
             'First we check for item already in there that might need updates:
             For Each welneZaBase In colSyncedItems
                 'If newly copied or gone wild, whatever, dont touch
@@ -200,12 +200,12 @@ Public Class clsNoteSync
                     ''************************************'
                     'First we should check if the item is gone:
                     If IsNothing(oItem) And IsNothing(oBase) Then
-                        AddToLog("Removeing dead item from Sync database with ID: " & welneZaBase.eGWID, LogLevel.Info)
+                        AddToLog(gstrBaseDelDeadItemID & welneZaBase.eGWID, LogLevel.Info)
                         mcolSyncedItems.Remove(welneZaBase.eGWID)
                     ElseIf IsNothing(oItem) Then 'GoneWild
                         DelFromeGW(welneZaBase.eGWID)
                     ElseIf IsNothing(oBase) Then 'GoneWild
-                        AddToLog("Deleting item from Outlook with EntryID: " & welneZaBase.EntryID, LogLevel.Info)
+                        AddToLog(gstrDelItemOutlook & welneZaBase.EntryID, LogLevel.Info)
                         DelFromOutlook(welneZaBase.EntryID)
                     Else
                         ''************************************'
@@ -221,7 +221,7 @@ Public Class clsNoteSync
                             Case welneZaUtils.welneZaNewestItem.eGroupwareNewest
                                 UpdateOutlook(meGWCtl.GetItem(oBase.eGWID, Nothing))
                             Case welneZaUtils.welneZaNewestItem.BothNewest
-                                AddToLog("Both items has been updated since last sync, user has to decide what to do. ID: " & oBase.eGWID, LogLevel.Info)
+                                AddToLog(gstrUpdateBoth & oBase.eGWID, LogLevel.Info)
                                 Dim frmDial As New frmOverwriteDialog
                                 Dim welneZaItem As welneZaInfoLog
                                 Dim outItem As Outlook.NoteItem
@@ -235,10 +235,10 @@ Public Class clsNoteSync
                                     ' Nothing is written and LastSync is unchanged, so the same
                                     ' conflict is offered again on the next sync.
                                     Case clsUtils.genuOverwrite.OverwriteNothing
-                                        AddToLog("User as decided not to update anything, leaving eGroupware and Outlook out of sync!", LogLevel.Info)
+                                        AddToLog(gstrUpdateNone, LogLevel.Info)
                                 End Select
                             Case welneZaUtils.welneZaNewestItem.NoNewest
-                                AddToLog("No update necessary for item with ID: " & oBase.eGWID, LogLevel.Info)
+                                AddToLog(gstrNoUpdate & oBase.eGWID, LogLevel.Info)
                         End Select
                     End If
                 End If
@@ -247,7 +247,7 @@ Public Class clsNoteSync
             'Now we (ever so hopefully) only have items changed outside
             'eGWOSync left in the two collections. So first we look for items that
             'are present in eGroupware, but not in our collection of already synced items:
-            AddToLog("Checking for new eGroupware items", LogLevel.Info)
+            AddToLog(gstrCheckNewItemeGW, LogLevel.Info)
             ' By now DelFromeGW has removed deleted IDs from this collection, so notes just
             ' deleted are not copied back to Outlook as new.
             colItems = mcolOrgeGWItems
@@ -267,7 +267,7 @@ Public Class clsNoteSync
             Next
 
 
-            AddToLog("Cheking for new Outlook items", LogLevel.Info)
+            AddToLog(gstrCheckNewItemOutlook, LogLevel.Info)
             For Each oItem In colOItems
                 bolNew = True
                 ' Any Outlook EntryID without a pair in the database counts as created in Outlook
@@ -283,22 +283,22 @@ Public Class clsNoteSync
                 End If
             Next
 
-            AddToLog("Logging out...", LogLevel.Info)
+            AddToLog(gstrLogOutStart, LogLevel.Info)
             meGWCtl.Logout()
             If meGWCtl.IsloggedIn Then
-                AddToLog("Logging out failed...", LogLevel.Warning)
+                AddToLog(gstrLogOutFailed, LogLevel.Warning)
             Else
-                AddToLog("Logged out...", LogLevel.Info)
+                AddToLog(gstrLogOutSuccess, LogLevel.Info)
             End If
 
             ' True clears the NewItem flags, so next run these pairs are checked for updates like
             ' any other.
             SaveDB(True)
-            AddToLog("Sync completed successfull... :-)", LogLevel.Info)
+            AddToLog(gstrSyncSuccess, LogLevel.Info)
             gbolSyncRunning = False
         Catch exXML As XmlException
-            AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
-            AddToLog("Error happend: " & exXML.Message.ToString, LogLevel.Debug)
+            AddToLog(gstrCriticalErr, LogLevel.Critical)
+            AddToLog(gstrCriticalErrDebug & exXML.Message.ToString, LogLevel.Debug)
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
                 gbolSyncRunning = False
@@ -307,11 +307,11 @@ Public Class clsNoteSync
         Catch exNotCh As Exception
             ' A cancel is recognised only by this exact text, which must stay identical to the
             ' message thrown in CheckCancel.
-            If exNotCh.Message = "User has canceled the sync, stopping..." Then
-                AddToLog("User has canceled the sync, stopping...", LogLevel.Warning)
+            If exNotCh.Message = gstrUserCanceled Then
+                AddToLog(gstrUserCanceled, LogLevel.Warning)
             Else
-                AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", LogLevel.Critical)
-                AddToLog("Error happend: " & exNotCh.Message.ToString, LogLevel.Debug)
+                AddToLog(gstrCriticalErr, LogLevel.Critical)
+                AddToLog(gstrCriticalErrDebug & exNotCh.Message.ToString, LogLevel.Debug)
             End If
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
@@ -328,16 +328,16 @@ Public Class clsNoteSync
         ' Checked before each change, so a cancel takes effect between items rather than part way
         ' through one.
         CheckCancel()
-        AddToLog("Deleting item from eGroupware with ID: " & pintID, LogLevel.Info)
+        AddToLog(gstrDelItemeGW & pintID, LogLevel.Info)
         DelFromeGW = meGWCtl.DelItem(pintID)
         ' On False the pair stays in the database and the server note is kept.
         If DelFromeGW Then
-            AddToLog("Deleting above item from Sync database", LogLevel.Info)
+            AddToLog(gstrBaseDelDeadItem, LogLevel.Info)
             mcolSyncedItems.Remove(pintID)
             ' Removed by its ID text so the new-item scan does not bring this note back.
             mcolOrgeGWItems.Remove(pintID.ToString)
         Else
-            AddToLog("Item was not deleted, did you cancel it?", LogLevel.Warning)
+            AddToLog(gstrDeleteError, LogLevel.Warning)
         End If
         ' With SaveDB enabled the database is written after each change with NewItem kept, so
         ' progress survives an abort part way through.
@@ -348,10 +348,10 @@ Public Class clsNoteSync
         CheckCancel()
         DelFromOutlook = moCtl.DelItem(pstrEntryID)
         If DelFromOutlook Then
-            AddToLog("Deleting above item from Sync database", LogLevel.Info)
+            AddToLog(gstrBaseDelDeadItem, LogLevel.Info)
             mcolSyncedItems.Remove(pstrEntryID)
         Else
-            AddToLog("Item was not deleted, did you cancel it?", LogLevel.Warning)
+            AddToLog(gstrDeleteError, LogLevel.Warning)
         End If
         If gSettings.SaveDB Then SaveDB(False)
     End Function
@@ -371,11 +371,11 @@ Public Class clsNoteSync
             End If
         Next
         If bintID >= mcolSyncedItems.Count Then
-            AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
+            AddToLog(gstrBaseItemNotFound, LogLevel.Critical)
             Return False
         End If
 
-        AddToLog("Updating eGroupware item, with ID: " & mcolSyncedItems.Item(bintID).eGWID, LogLevel.Info)
+        AddToLog(gstrUpdateeGW & mcolSyncedItems.Item(bintID).eGWID, LogLevel.Info)
         welneZaInfo = meGWConv.ConvertToeGW(poItem)
         welneZaInfo.eGWID = mcolSyncedItems.Item(bintID).eGWID
         welneZaInfo = meGWCtl.SubmitItem(welneZaInfo)
@@ -408,10 +408,10 @@ Public Class clsNoteSync
             End If
         Next
         If bintID >= mcolSyncedItems.Count Then
-            AddToLog("The base item was not found! Item not updated!", LogLevel.Critical)
+            AddToLog(gstrBaseItemNotFound, LogLevel.Critical)
             Return False
         End If
-        AddToLog("Updating Outlook item, with ID: " & mcolSyncedItems.Item(bintID).eGWID, LogLevel.Info)
+        AddToLog(gstrUpdateOutlook & mcolSyncedItems.Item(bintID).eGWID, LogLevel.Info)
         welneZaBase = mcolSyncedItems.Item(bintID)
         ' The returned note's EntryID is stored back, so the pair follows whatever note SubmitItem
         ' hands back.
@@ -428,7 +428,7 @@ Public Class clsNoteSync
 
     Private Function AddNewToeGW(ByVal poItem As Outlook.NoteItem) As Boolean
         CheckCancel()
-        AddToLog("Adding item to eGroupware with ID: " & poItem.EntryID, LogLevel.Info)
+        AddToLog(gstrAddItemToeGW & poItem.EntryID, LogLevel.Info)
         Dim welneZaInfo As welneZaInfoLog
         Dim welneZaBase As New welneZaBase
         welneZaInfo = meGWCtl.SubmitItem(meGWConv.ConvertToeGW(poItem))
@@ -436,11 +436,11 @@ Public Class clsNoteSync
         ' keyed into the sync database.
         If Not IsNothing(welneZaInfo) Then
             If welneZaInfo.eGWID = 0 Then
-                AddToLog("ID returned from eGroupware as 0. That should not happen, item is ignored!", LogLevel.Critical)
+                AddToLog(gstrItemFromeGWHasID0, LogLevel.Critical)
                 Throw New Exception
             End If
         Else
-            AddToLog("Nothing returned from eGWOSync/eGroupware communication engine, this is bad. Ignoring item!", LogLevel.Critical)
+            AddToLog(gstrNothingReturned, LogLevel.Critical)
             Throw New Exception
         End If
         'Item updated... So we add the stuff to the Syncdatabase:
@@ -459,7 +459,7 @@ Public Class clsNoteSync
         Dim welneZaBase As New welneZaBase
         Dim oItem As Outlook.NoteItem
         CheckCancel()
-        AddToLog("Adding item to Outlook with ID: " & peGWItem.eGWID, LogLevel.Info)
+        AddToLog(gstrAddItemToOutlook & peGWItem.eGWID, LogLevel.Info)
         welneZaBase = meGWUtil.GetBase(peGWItem)
         ' An empty EntryID makes SubmitItem create a new note rather than update one.
         oItem = moCtl.SubmitItem(peGWItem, "")
@@ -538,18 +538,18 @@ Public Class clsNoteSync
         AddToLog(pstrLog, LogLevel.Debug)
     End Sub
     Private Sub SaveDB(ByVal pbolClearNewFlag As Boolean)
-        AddToLog("Saving new Sync database now... ", LogLevel.Info)
+        AddToLog(gstrBaseSaveCollection, LogLevel.Info)
         welneZaBaseCol.Serialize(xmlDataPath, mcolSyncedItems, pbolClearNewFlag)
     End Sub
     Private Sub meGWCtl_CriticalErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String) Handles meGWCtl.CriticalErr
-        AddToLog("Error returned from eGWOSync engine. Code/Message: " & pintErrorCode & " - " & pstrErrorString, LogLevel.Critical)
+        AddToLog(gstrCriticalErrFromeGW & pintErrorCode & " - " & pstrErrorString, LogLevel.Critical)
         ' The plain message is not the cancel text, so if this reaches SyncAll it is logged as a
         ' critical abort.
         Throw New Exception
     End Sub
     Private Sub CheckCancel()
         ' This text is compared word for word in SyncAll's handler to tell a cancel from an error.
-        If mbolCancel Then Throw New Exception("User has canceled the sync, stopping...")
+        If mbolCancel Then Throw New Exception(gstrUserCanceled)
     End Sub
     ''' <summary>
     ''' Only sets a flag; the sync stops at the next CheckCancel, not during a call already in
@@ -561,17 +561,17 @@ Public Class clsNoteSync
         End Set
     End Property
     Private Sub moCtl_CriticalErr(ByVal pintErrCode As Integer, ByVal pstrErrString As String) Handles moCtl.CriticalErr
-        AddToLog("Error returned from Outlook engine. Code/Message: " & pintErrCode & " - " & pstrErrString, LogLevel.Critical)
+        AddToLog(gstrCriticalErrFromOutlook & pintErrCode & " - " & pstrErrString, LogLevel.Critical)
         ' Not the cancel text, so SyncAll treats it as a critical abort rather than a user cancel.
         Throw New Exception("Outlook died!")
     End Sub
 
     Private Sub moCtl_WarningErr(ByVal pintErrCode As Integer, ByVal pstrErrString As String) Handles moCtl.WarningErr
-        AddToLog("Warning returned from Outlook. Code/Message: " & pintErrCode & " - " & pstrErrString, LogLevel.Warning)
+        AddToLog(gstrWarningFromOutlook & pintErrCode & " - " & pstrErrString, LogLevel.Warning)
     End Sub
 
     Private Sub meGWCtl_WarningErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String) Handles meGWCtl.WarningErr
-        AddToLog("Warning Returned from eGWOSync eGroupware engine. Code/Message: " & pintErrorCode & " - " & pstrErrorString, LogLevel.Warning)
+        AddToLog(gstrWarningFromeGW & pintErrorCode & " - " & pstrErrorString, LogLevel.Warning)
     End Sub
 #End Region
 End Class
