@@ -66,7 +66,7 @@ Public Class clsToDoSync
             ' Every exit after this point sets gbolSyncRunning back to False. A new early exit
             ' must do the same, or every later sync is refused.
             If basPublic.gbolSyncRunning = True Then
-                MsgBox("Another sync is already running, you will have to wait until it has finished!", MsgBoxStyle.Exclamation)
+                MsgBox(gstrSyncAlreadyRunning, MsgBoxStyle.Exclamation)
                 Exit Sub
             Else
                 'We need to set the Running flag first. If this is done later
@@ -80,29 +80,29 @@ Public Class clsToDoSync
             moCtl.ClearCache()
 
             'load the .xml file
-            basPublic.AddToLog("Getting previous sync items from database", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrGettingPreviousSyncItems, basPublic.LogLevel.Info)
 
             For Each oSyncedItem As welneZaBase In mcolSyncedItems
                 ' Entries with eGWID 0 take no part in this run but stay in mcolSyncedItems and
                 ' are saved again.
                 If oSyncedItem.eGWID = 0 Then
-                    basPublic.AddToLog("Loaded item from sync database has ID 0, that should not happen. Item is ignored!", basPublic.LogLevel.Warning)
+                    basPublic.AddToLog(gstrBaseErrorIDIs0, basPublic.LogLevel.Warning)
                 Else
                     'Add all the original items to a collection used to compare with, add the eGWID as the collections index
                     colSyncedItemsEG.Add(oSyncedItem, oSyncedItem.eGWID)
-                    basPublic.AddToLog("Added previous synced item with ID: " & oSyncedItem.eGWID, basPublic.LogLevel.Debug)
+                    basPublic.AddToLog(gstrAddedSyncedItem & oSyncedItem.eGWID, basPublic.LogLevel.Debug)
                 End If
             Next
 
-            basPublic.AddToLog("Logging in...", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrLoginStart, basPublic.LogLevel.Info)
 
             ' Login
             meGWCtl.Login(basPublic.gSettings.welneZaLoginInfo, basPublic.gSettings.URL)
 
             If meGWCtl.IsloggedIn Then
-                basPublic.AddToLog("Login sucessfull...", basPublic.LogLevel.Info)
+                basPublic.AddToLog(gstrLoginSuccess, basPublic.LogLevel.Info)
             Else
-                basPublic.AddToLog("Login NOT sucessfull... Stopping here..", basPublic.LogLevel.Warning)
+                basPublic.AddToLog(gstrLoginNotSuccess, basPublic.LogLevel.Warning)
                 basPublic.gbolSyncRunning = False
                 Exit Sub
             End If
@@ -110,26 +110,26 @@ Public Class clsToDoSync
             If basPublic.gSettings.CheckeGWVersion = True Then
                 strVersion = meGWCtl.welneZaVersion
                 If New Version(strVersion) < New Version(basPublic.gstrRequiredeGWVer) Then
-                    basPublic.AddToLog("Running on eGroupware version: " & strVersion, basPublic.LogLevel.Info)
-                    basPublic.AddToLog("Sorry but your eGroupware install is simply too old to use with this version of eGWOSync, please upgrade it!", basPublic.LogLevel.Critical)
-                    basPublic.AddToLog("Sync was aborted!", basPublic.LogLevel.Critical)
+                    basPublic.AddToLog(gstrVereGW & strVersion, basPublic.LogLevel.Info)
+                    basPublic.AddToLog(gstrVereGWTooOld, basPublic.LogLevel.Critical)
+                    basPublic.AddToLog(gstrSyncAborted, basPublic.LogLevel.Critical)
                     meGWCtl.Logout()
                     basPublic.gbolSyncRunning = False
                     Exit Sub
                 Else
-                    basPublic.AddToLog("Running on eGroupware version: " & strVersion, basPublic.LogLevel.Info)
+                    basPublic.AddToLog(gstrVereGW & strVersion, basPublic.LogLevel.Info)
                 End If
             End If
 
             If basPublic.gSettings.CheckServerTime = True Then
                 'Get the server time and check if the difference between local and server time.
-                basPublic.AddToLog("Checking the server time...", basPublic.LogLevel.Info)
+                basPublic.AddToLog(gstrTimeCheck, basPublic.LogLevel.Info)
                 basPublic.geGWTime = meGWCtl.GetServerTime()
-                basPublic.AddToLog("Time on remote server was (GMT): " & _
+                basPublic.AddToLog(gstrTimeServer & _
                     basPublic.geGWTime.ServerTimeGMT.ToString, basPublic.LogLevel.Info)
-                basPublic.AddToLog("Time on local machine was (GMT): " & _
+                basPublic.AddToLog(gstrTimeLocal & _
                    basPublic.geGWTime.LocalTimeGMT.ToString, basPublic.LogLevel.Info)
-                basPublic.AddToLog("The local and server time is out of sync by minutes: " & basPublic.geGWTime.ServerOffset.TotalMinutes, basPublic.LogLevel.Info)
+                basPublic.AddToLog(gstrTimeOutOfSync & basPublic.geGWTime.ServerOffset.TotalMinutes, basPublic.LogLevel.Info)
 
                 If basPublic.gSettings.UseServerTimeOffset = True Then
                     ' CInt rounds to the nearest whole minute, with halves going to the even
@@ -139,7 +139,7 @@ Public Class clsToDoSync
             End If
 
 
-            basPublic.AddToLog("Getting items ID's, and dates from eGroupware, this could be a while", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrBaseGetFromeGW, basPublic.LogLevel.Info)
             ' Only id, uid and modtime are fetched here. Full items are fetched one at a time
             ' through GetItem, and only when they are needed.
             mcolOrgeGWItems = meGWCtl.GetAllBase(welneZa.Items.welneZaBase.welneZaItemType.welneZaToDo, strAttrList)
@@ -147,7 +147,7 @@ Public Class clsToDoSync
             ' up here too.
             colOrgeGWItems = mcolOrgeGWItems
 
-            basPublic.AddToLog("Getting EntryID's from Outlook", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrBaseGetFromOutlook, basPublic.LogLevel.Info)
             colOrgOutlookItems = moCtl.GetoBases()
 
             ' With no server tasks, an Outlook task already in the database must have been deleted
@@ -160,7 +160,7 @@ Public Class clsToDoSync
                         blnFound = False
                         For Each oeGWSyncedItem As welneZaBase In colSyncedItemsEG
                             If oBase.EntryID = oeGWSyncedItem.EntryID Then
-                                basPublic.AddToLog("Deleting item from Outlook with EntryID: " & oBase.EntryID, basPublic.LogLevel.Info)
+                                basPublic.AddToLog(gstrDelItemOutlook & oBase.EntryID, basPublic.LogLevel.Info)
                                 If DelFromOutlook(oBase.EntryID) Then colOrgOutlookItems.Remove(oBase.EntryID)
                                 blnFound = True
                                 Exit For
@@ -221,7 +221,7 @@ Public Class clsToDoSync
                 Next
             End If
 
-            basPublic.AddToLog("Checking for current items updates now...", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrCheckForUpdates, basPublic.LogLevel.Info)
             'Do this until all current welneZa events are done with.
             For Each oBase As welneZaBase In colSyncedItemsEG
                 'update calendar items that were already syncd
@@ -248,7 +248,7 @@ Public Class clsToDoSync
                     'Remove old (empty) dead items from the collection of synced items
                     If IsNothing(oOutlookItem0) And IsNothing(oeGWItem0) Then
 
-                        basPublic.AddToLog("Removeing dead item from Sync database with ID: " & _
+                        basPublic.AddToLog(gstrBaseDelDeadItemID & _
                         oBase.eGWID, basPublic.LogLevel.Info)
                         mcolSyncedItems.Remove(oBase.eGWID)
 
@@ -261,7 +261,7 @@ Public Class clsToDoSync
 
                         'If the eGroupware item is missing delete the Outlook item
                     ElseIf IsNothing(oeGWItem0) Then
-                        basPublic.AddToLog("Deleting item from Outlook with EntryID: " & oBase.EntryID, basPublic.LogLevel.Info)
+                        basPublic.AddToLog(gstrDelItemOutlook & oBase.EntryID, basPublic.LogLevel.Info)
 
                         DelFromOutlook(oBase.EntryID)
 
@@ -274,7 +274,7 @@ Public Class clsToDoSync
                             Case welneZaUtils.welneZaNewestItem.eGroupwareNewest
                                 UpdateOutlook(meGWCtl.GetItem(oeGWItem0.eGWID))
                             Case welneZaUtils.welneZaNewestItem.BothNewest
-                                basPublic.AddToLog("Both items has been updated since last sync, user has to decide what to do. ID: " & _
+                                basPublic.AddToLog(gstrUpdateBoth & _
                                 oeGWItem0.eGWID, basPublic.LogLevel.Info)
                                 objeGWToDoOverwriteCtl = New frmOverwriteDialog()
                                 ' Full items are fetched only for a conflict, so the dialog can
@@ -289,17 +289,17 @@ Public Class clsToDoSync
                                         UpdateOutlook(oeGWInfoLog)
                                     ' The database entry is left untouched, LastSync included.
                                     Case clsUtils.genuOverwrite.OverwriteNothing
-                                        basPublic.AddToLog("User as decided not to update anything, leaving eGroupware and Outlook out of sync!", basPublic.LogLevel.Info)
+                                        basPublic.AddToLog(gstrUpdateNone, basPublic.LogLevel.Info)
                                 End Select
                             Case welneZaUtils.welneZaNewestItem.NoNewest
-                                basPublic.AddToLog("No update necessary for item with ID: " & oeGWItem0.eGWID, basPublic.LogLevel.Info)
+                                basPublic.AddToLog(gstrNoUpdate & oeGWItem0.eGWID, basPublic.LogLevel.Info)
                         End Select
                     End If
 
                 End If
             Next
             'Check for new welneZa items
-            basPublic.AddToLog("Checking for new eGroupware items", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrCheckNewItemeGW, basPublic.LogLevel.Info)
             colOrgeGWItems = mcolOrgeGWItems
             ' A server task counts as new when its eGWID is not in colSyncedItemsEG. That snapshot
             ' was taken before the update pass, so entries added since then are not in it.
@@ -317,7 +317,7 @@ Public Class clsToDoSync
                 End If
             Next
             'Check for new Outlook events
-            basPublic.AddToLog("Cheking for new Outlook items", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrCheckNewItemOutlook, basPublic.LogLevel.Info)
             ' colOrgOutlookItems was read before any tasks were added, so tasks just created in
             ' Outlook from server items are not found here and are not sent back as new.
             For Each obaseO As welneZaBase In colOrgOutlookItems
@@ -334,22 +334,22 @@ Public Class clsToDoSync
                 End If
             Next
 
-            basPublic.AddToLog("Logging out...", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrLogOutStart, basPublic.LogLevel.Info)
 
             ' Logout
             meGWCtl.Logout()
 
             If meGWCtl.IsloggedIn Then
-                basPublic.AddToLog("Logging out failed...", basPublic.LogLevel.Warning)
+                basPublic.AddToLog(gstrLogOutFailed, basPublic.LogLevel.Warning)
             Else
-                basPublic.AddToLog("Logged out...", basPublic.LogLevel.Info)
+                basPublic.AddToLog(gstrLogOutSuccess, basPublic.LogLevel.Info)
             End If
 
             ' The database is also saved on both error paths, so changes already made on either
             ' side are recorded.
             SaveDB(True)
 
-            basPublic.AddToLog("Sync completed successfull... :-)", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrSyncSuccess, basPublic.LogLevel.Info)
             basPublic.gbolSyncRunning = False
 
         Catch oExceptionXml As System.Xml.XmlException
@@ -357,9 +357,9 @@ Public Class clsToDoSync
             ' A XML error has occured.
             oXmlError = oExceptionXml
 
-            basPublic.AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", basPublic.LogLevel.Critical)
+            basPublic.AddToLog(gstrCriticalErr, basPublic.LogLevel.Critical)
 
-            basPublic.AddToLog("Error happend: " & oXmlError.Message.ToString, basPublic.LogLevel.Debug)
+            basPublic.AddToLog(gstrCriticalErrDebug & oXmlError.Message.ToString, basPublic.LogLevel.Debug)
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
                 basPublic.gbolSyncRunning = False
@@ -372,12 +372,12 @@ Public Class clsToDoSync
             oException = ex
             ' Cancel is recognised only by this exact text, so it must stay identical to the
             ' message thrown in CheckCancel. Any other text is logged as a critical error.
-            If oException.Message = "User has canceled the sync, stopping..." Then
-                basPublic.AddToLog("User has canceled the sync, stopping...", basPublic.LogLevel.Warning)
+            If oException.Message = gstrUserCanceled Then
+                basPublic.AddToLog(gstrUserCanceled, basPublic.LogLevel.Warning)
             Else
-                basPublic.AddToLog("A Critical error has happend, sync aborted! Turn up log level to debug for more information.", basPublic.LogLevel.Critical)
+                basPublic.AddToLog(gstrCriticalErr, basPublic.LogLevel.Critical)
 
-                basPublic.AddToLog("Error happend: " & oException.Message.ToString, basPublic.LogLevel.Debug)
+                basPublic.AddToLog(gstrCriticalErrDebug & oException.Message.ToString, basPublic.LogLevel.Debug)
             End If
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
@@ -400,15 +400,15 @@ Public Class clsToDoSync
 
         'Check if the deletion is to be canceled....
         CheckCancel()
-        basPublic.AddToLog("Deleting item from eGroupware with ID: " & pintID, basPublic.LogLevel.Info)
+        basPublic.AddToLog(gstrDelItemeGW & pintID, basPublic.LogLevel.Info)
         Dim blnRes As Boolean = meGWCtl.DelItem(pintID)
 
         If blnRes = True Then
-            basPublic.AddToLog("Deleting above item from Sync database", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrBaseDelDeadItem, basPublic.LogLevel.Info)
             mcolSyncedItems.Remove(pintID)
             mcolOrgeGWItems.Remove(pintID.ToString)
         Else
-            basPublic.AddToLog("Item was not deleted, did you cancel it?", basPublic.LogLevel.Warning)
+            basPublic.AddToLog(gstrDeleteError, basPublic.LogLevel.Warning)
         End If
 
         If basPublic.gSettings.SaveDB Then
@@ -426,11 +426,11 @@ Public Class clsToDoSync
         Dim blnRes As Boolean = moCtl.DelItem(pstrEntryID)
 
         If blnRes = True Then
-            basPublic.AddToLog("Deleting above item from Sync database", basPublic.LogLevel.Info)
+            basPublic.AddToLog(gstrBaseDelDeadItem, basPublic.LogLevel.Info)
             mcolSyncedItems.Remove(pstrEntryID)
 
         Else
-            basPublic.AddToLog("Item was not deleted, did you cancel it?", basPublic.LogLevel.Warning)
+            basPublic.AddToLog(gstrDeleteError, basPublic.LogLevel.Warning)
         End If
 
         If basPublic.gSettings.SaveDB Then
@@ -455,11 +455,11 @@ Public Class clsToDoSync
         Next
 
         If i >= mcolSyncedItems.Count Then
-            basPublic.AddToLog("The base item was not found! Item not updated!", basPublic.LogLevel.Critical)
+            basPublic.AddToLog(gstrBaseItemNotFound, basPublic.LogLevel.Critical)
             Return False
         End If
 
-        basPublic.AddToLog("Updating eGroupware item, with ID: " & mcolSyncedItems.Item(i).eGWID, basPublic.LogLevel.Info)
+        basPublic.AddToLog(gstrUpdateeGW & mcolSyncedItems.Item(i).eGWID, basPublic.LogLevel.Info)
         oeGWInfoLog = meGWConv.ConvertToeGW(poItem)
 
         'Add the private information to oItem before submit
@@ -496,11 +496,11 @@ Public Class clsToDoSync
         Next
 
         If i >= mcolSyncedItems.Count Then
-            basPublic.AddToLog("The base item was not found! Item not updated!", basPublic.LogLevel.Critical)
+            basPublic.AddToLog(gstrBaseItemNotFound, basPublic.LogLevel.Critical)
             Return False
         End If
 
-        basPublic.AddToLog("Updating Outlook item, with ID: " & mcolSyncedItems.Item(i).eGWID, basPublic.LogLevel.Info)
+        basPublic.AddToLog(gstrUpdateOutlook & mcolSyncedItems.Item(i).eGWID, basPublic.LogLevel.Info)
         Dim oItem As Outlook.TaskItem
         With mcolSyncedItems.Item(i)
 
@@ -529,16 +529,16 @@ Public Class clsToDoSync
 
         'Check if the update is to be canceled....
         CheckCancel()
-        basPublic.AddToLog("Adding item to eGroupware with ID: " & poItem.EntryID, basPublic.LogLevel.Info)
+        basPublic.AddToLog(gstrAddItemToeGW & poItem.EntryID, basPublic.LogLevel.Info)
         Dim oeGWInfoLog As welneZaInfoLog
         oeGWInfoLog = meGWCtl.SubmitItem(meGWConv.ConvertToeGW(poItem))
         If oeGWInfoLog IsNot Nothing Then
             If oeGWInfoLog.eGWID = 0 Then
-                basPublic.AddToLog("ID returned from eGroupware as 0. That should not happen, item is ignored!", basPublic.LogLevel.Critical)
+                basPublic.AddToLog(gstrItemFromeGWHasID0, basPublic.LogLevel.Critical)
                 Throw New Exception()
             End If
         Else
-            basPublic.AddToLog("Nothing returned from eGWOSync/eGroupware communication engine, this is bad. Ignoring item!", basPublic.LogLevel.Critical)
+            basPublic.AddToLog(gstrNothingReturned, basPublic.LogLevel.Critical)
             Throw New Exception()
         End If
         Dim oBase As New welneZaBase()
@@ -569,7 +569,7 @@ Public Class clsToDoSync
         Dim obSync As New welneZaBase
         'Check if the update is to be canceled....
         CheckCancel()
-        basPublic.AddToLog("Adding item to Outlook with ID: " & peGWItem.eGWID, basPublic.LogLevel.Info)
+        basPublic.AddToLog(gstrAddItemToOutlook & peGWItem.eGWID, basPublic.LogLevel.Info)
         obSync = meGWUtil.GetBase(peGWItem)
 
         Dim oOutlookItem As Outlook.TaskItem
@@ -691,7 +691,7 @@ Public Class clsToDoSync
     ''' </summary>
     Private Sub SaveDB(Optional ByVal pbolClearNewFlag As Boolean = False)
 
-        basPublic.AddToLog("Saving new Sync database now... ", basPublic.LogLevel.Info)
+        basPublic.AddToLog(gstrBaseSaveCollection, basPublic.LogLevel.Info)
         'Save the db
         welneZaBaseCol.Serialize(xmlDataPath, mcolSyncedItems, pbolClearNewFlag)
 
@@ -703,7 +703,7 @@ Public Class clsToDoSync
     ''' </summary>
     Private Sub meGWCtl_CriticalErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String) Handles meGWCtl.CriticalErr
 
-        basPublic.AddToLog("Error returned from eGWOSync engine. Code/Message: " & pintErrorCode & " - " & pstrErrorString, basPublic.LogLevel.Critical)
+        basPublic.AddToLog(gstrCriticalErrFromeGW & pintErrorCode & " - " & pstrErrorString, basPublic.LogLevel.Critical)
         Throw New System.Exception()
 
     End Sub
@@ -713,7 +713,7 @@ Public Class clsToDoSync
     Private Sub CheckCancel()
 
         If mbolCancel Then
-            Throw New System.Exception("User has canceled the sync, stopping...")
+            Throw New System.Exception(gstrUserCanceled)
         End If
 
     End Sub
@@ -737,18 +737,18 @@ Public Class clsToDoSync
     ''' </summary>
     Private Sub moCtl_CriticalErr(ByVal pintErrCode As Integer, ByVal pstrErrString As String) Handles moCtl.CriticalErr
 
-        basPublic.AddToLog("Error returned from Outlook engine. Code/Message: " & pintErrCode & " - " & pstrErrString, basPublic.LogLevel.Critical)
+        basPublic.AddToLog(gstrCriticalErrFromOutlook & pintErrCode & " - " & pstrErrString, basPublic.LogLevel.Critical)
         Throw New System.Exception("Outlook died!")
 
     End Sub
 
     Private Sub moCtl_WarningErr(ByVal pintErrCode As Integer, ByVal pstrErrString As String) Handles moCtl.WarningErr
-        basPublic.AddToLog("Warning returned from Outlook. Code/Message: " & pintErrCode & " - " & pstrErrString, basPublic.LogLevel.Warning)
+        basPublic.AddToLog(gstrWarningFromOutlook & pintErrCode & " - " & pstrErrString, basPublic.LogLevel.Warning)
 
     End Sub
 
     Private Sub meGWCtl_WarningErr(ByVal pintErrorCode As Integer, ByVal pstrErrorString As String) Handles meGWCtl.WarningErr
-        basPublic.AddToLog("Warning Returned from eGWOSync eGroupware engine. Code/Message: " & pintErrorCode & " - " & pstrErrorString, basPublic.LogLevel.Warning)
+        basPublic.AddToLog(gstrWarningFromeGW & pintErrorCode & " - " & pstrErrorString, basPublic.LogLevel.Warning)
 
     End Sub
 
