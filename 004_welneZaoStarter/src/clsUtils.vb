@@ -93,7 +93,7 @@ Friend Class clsUtils
             If lcDoublet.Count <> 0 Then
 
                 ' The user is asked only when at least one doublet was found.
-                MsgBoxResult = MsgBox("There was found dublicates/errors in your database, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Errors found")
+                MsgBoxResult = MsgBox(gstrUtilsDBCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsDBCheckFixTitle)
                 If MsgBoxResult = MsgBoxResult.Yes Then
                     For Each loNote In lcDoublet
                         ' Records are removed by eGWID, not by position, so the key of each
@@ -132,7 +132,7 @@ Friend Class clsUtils
         Dim liCounter As Integer
 
         'Check if folders are empty
-        AddToLog("Starting check of Calendar folder", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckStartingCal, LogLevel.Info)
         ' An empty folder skips the whole check, but the finish message is still logged.
         If loFolder.Items.Count = 0 Then
             'There is no entries in the Calendar folder
@@ -155,7 +155,7 @@ Friend Class clsUtils
             ' and a second match marks the item as a doublet.
             For Each loFolderItemA In lcObjColItem
                 'check for dounlicates
-                AddToLog("Checking doublets for item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                AddToLog(gstrUtilsoCheckCheckingItem & loFolderItemA.EntryID, LogLevel.Info)
                 lbInColl1 = False
                 ' Every item is compared with the items up to itself, so a folder of n items
                 ' costs about n times n / 2 comparisons, each reading several COM properties.
@@ -173,7 +173,7 @@ Friend Class clsUtils
                             ' first item. With three identical appointments, two are deleted.
                             If Not lbInColl2 Then
                                 'Doublet found
-                                AddToLog("Doublets found! Schedule for deletion. It had ID: " & loFolderItemA.EntryID, LogLevel.Warning)
+                                AddToLog(gstrUtilsoCheckDoubletsFound & loFolderItemA.EntryID, LogLevel.Warning)
                                 lcDoublet.Add(loFolderItemA)
                             End If
                         Else
@@ -186,12 +186,12 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox("There was found dublicates in your Outlook folder, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Doublets found")
+                CounterResult = MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle)
                 ' Nothing in Outlook is changed unless the user answers Yes. The result starts
                 ' as No.
                 If CounterResult = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
-                        AddToLog("Now deleting item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                        AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The queued item objects are not deleted directly. The deletion goes
                         ' through the calendar controller by EntryID.
                         lcCalendarCtl.DelItem(loFolderItemA.EntryID)
@@ -199,7 +199,7 @@ Friend Class clsUtils
                 End If
             End If
         End If
-        AddToLog("Check is finished", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckDone, LogLevel.Info)
     End Sub
 
     Public Sub oContactsCheck()
@@ -215,7 +215,7 @@ Friend Class clsUtils
         Dim liCounter As Integer
 
         'Check if folders are empty
-        AddToLog("Starting check of Contacts folder", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckStartingCon, LogLevel.Info)
         If loFolder.Items.Count = 0 Then
             'There is no entries in the Contacts folder
         Else
@@ -232,7 +232,7 @@ Friend Class clsUtils
 
             For Each loFolderItemA In lcObjColItem
                 'check for dounlicates
-                AddToLog("Checking doublets for item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                AddToLog(gstrUtilsoCheckCheckingItem & loFolderItemA.EntryID, LogLevel.Info)
                 lbInColl1 = False
                 For Each loFolderItemB In lcMoveCol
                     'Search for dublicates
@@ -245,7 +245,7 @@ Friend Class clsUtils
                             Next
                             If Not lbInColl2 Then
                                 'Doublet found
-                                AddToLog("Doublets found! Schedule for deletion. It had ID: " & loFolderItemA.EntryID, LogLevel.Warning)
+                                AddToLog(gstrUtilsoCheckDoubletsFound & loFolderItemA.EntryID, LogLevel.Warning)
                                 lcDoublet.Add(loFolderItemA)
                             End If
                         Else
@@ -258,17 +258,17 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox("There was found dublicates in your Outlook folder, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Doublets found")
+                CounterResult = MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle)
                 If CounterResult = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
-                        AddToLog("Now deleting item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                        AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The contact controller removes each queued duplicate by its EntryID.
                         lcCalendarCtl.DelItem(loFolderItemA.EntryID)
                     Next
                 End If
             End If
         End If
-        AddToLog("Check is finished", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckDone, LogLevel.Info)
     End Sub
 
     Public Sub oNotesCheck()
@@ -284,7 +284,7 @@ Friend Class clsUtils
         Dim liCounter As Integer
 
         'Check if folders are empty
-        AddToLog("Starting check of Notes folder", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckStartingNote, LogLevel.Info)
         If loFolder.Items.Count = 0 Then
             'There is no entries in the Notes folder
         Else
@@ -300,7 +300,7 @@ Friend Class clsUtils
 
             For Each loFolderItemA In lcObjColItem
                 'check for dounlicates
-                AddToLog("Checking doublets for item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                AddToLog(gstrUtilsoCheckCheckingItem & loFolderItemA.EntryID, LogLevel.Info)
                 lbInColl1 = False
                 For Each loFolderItemB In lcMoveCol
                     'Search for dublicates
@@ -312,7 +312,7 @@ Friend Class clsUtils
                             Next
                             If Not lbInColl2 Then
                                 'Doublet found
-                                AddToLog("Doublets found! Schedule for deletion. It had ID: " & loFolderItemA.EntryID, LogLevel.Warning)
+                                AddToLog(gstrUtilsoCheckDoubletsFound & loFolderItemA.EntryID, LogLevel.Warning)
                                 lcDoublet.Add(loFolderItemA)
                             End If
                         Else
@@ -325,17 +325,17 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox("There was found dublicates in your Outlook folder, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Doublets found")
+                CounterResult = MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle)
                 If CounterResult = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
-                        AddToLog("Now deleting item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                        AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The note controller removes each queued duplicate by its EntryID.
                         lcCalendarCtl.DelItem(loFolderItemA.EntryID)
                     Next
                 End If
             End If
         End If
-        AddToLog("Check is finished", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckDone, LogLevel.Info)
 
     End Sub
 
@@ -353,7 +353,7 @@ Friend Class clsUtils
         Dim liCounter As Integer
 
         'Check if folders are empty
-        AddToLog("Starting check of Todo's folder", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckStartingToDo, LogLevel.Info)
         If loFolder.Items.Count = 0 Then
             'There is no entries in the Todo's folder
         Else
@@ -369,7 +369,7 @@ Friend Class clsUtils
 
             For Each loFolderItemA In lcObjColItem
                 'check for dounlicates
-                AddToLog("Checking doublets for item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                AddToLog(gstrUtilsoCheckCheckingItem & loFolderItemA.EntryID, LogLevel.Info)
                 lbInColl1 = False
                 For Each loFolderItemB In lcMoveCol
                     'Search for dublicates
@@ -382,7 +382,7 @@ Friend Class clsUtils
                             Next
                             If Not lbInColl2 Then
                                 'Doublet found
-                                AddToLog("Doublets found! Schedule for deletion. It had ID: " & loFolderItemA.EntryID, LogLevel.Warning)
+                                AddToLog(gstrUtilsoCheckDoubletsFound & loFolderItemA.EntryID, LogLevel.Warning)
                                 lcDoublet.Add(loFolderItemA)
                             End If
                         Else
@@ -395,17 +395,17 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox("There was found dublicates in your Outlook folder, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Doublets found")
+                CounterResult = MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle)
                 If CounterResult = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
-                        AddToLog("Now deleting item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                        AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The task controller removes each queued duplicate by its EntryID.
                         lcCalendarCtl.DelItem(loFolderItemA.EntryID)
                     Next
                 End If
             End If
         End If
-        AddToLog("Check is finished", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckDone, LogLevel.Info)
 
     End Sub
 
