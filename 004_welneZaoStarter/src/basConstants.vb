@@ -20,15 +20,8 @@ Friend Module basConstants
     ''' straight after them, so keep the trailing space.
     ''' </summary>
     Public Const gstrVereGW As String = "Running on eGroupware version: "
-    ''' <summary>
-    ''' CheckForNewVersion shows this same wording as a literal, so changing the constant alone does
-    ''' not change that dialog.
-    ''' </summary>
     Public Const gstrNewVer As String = "There is a new version of eGWOSync available, download it from www.syncsite.example. Go there now?"
     Public Const gstrNewVerTitle As String = "New version available"
-    ''' <summary>
-    ''' CheckForNewVersion also logs this wording as a literal rather than using the constant.
-    ''' </summary>
     Public Const gstrNewVerFailed As String = "Checking for new version failed with message: "
     Public Const gstrNewVerNoneAvailable As String = "No new version of eGWOSync is available at this time!"
     Public Const gstrNewVerNoneAvailableTitle As String = "No new version available"

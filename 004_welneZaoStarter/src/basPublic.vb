@@ -303,7 +303,7 @@ Friend Module basPublic
                 If New Version(Application.ProductVersion) < New Version(lstrRemoteVer) Then
                     'New version avilable
                     Dim l As MsgBoxResult
-                    l = MsgBox("There is a new version of eGWOSync available, download it from www.syncsite.example. Go there now?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo, "New version available")
+                    l = MsgBox(gstrNewVer, MsgBoxStyle.Information Or MsgBoxStyle.YesNo, gstrNewVerTitle)
                     If l = MsgBoxResult.Yes Then
                         ShellExecute("http://egwosync.syncsite.example", WIN_NORMAL)
                     End If
@@ -313,7 +313,7 @@ Friend Module basPublic
             Return False
 
         Catch exp As WebException
-            AddToLog("Checking for new version failed with message: " & exp.Message.ToString, LogLevel.Warning)
+            AddToLog(gstrNewVerFailed & exp.Message.ToString, LogLevel.Warning)
             Return False
         Finally
             If s IsNot Nothing Then s.Close()
