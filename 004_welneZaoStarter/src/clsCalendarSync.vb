@@ -55,7 +55,6 @@ Public Class clsCalendarSync
         Dim bolSave As Boolean
         Dim exXml As Xml.XmlException
         Dim ex As Exception
-        Dim genuOverwrite As clsUtils.genuOverwrite
         Dim enuOverwrite As welneZaUtils.welneZaNewestItem
 
         ' Only these three fields are listed for every server item. Full items are fetched one at
@@ -281,8 +280,7 @@ nextintCount:
                             oGWCalander = meGWCtl.GetItem(oTmpBase2.eGWID)
                             oItem = moCtl.GetItem(oTmpBase.EntryID, True)
 
-                            genuOverwrite = oOverwrite.SetForCalendarOverwrite(oGWCalander, oItem)
-                            Select Case genuOverwrite
+                            Select Case oOverwrite.SetForCalendarOverwrite(oGWCalander, oItem)
                                 Case clsUtils.genuOverwrite.OverwriteeGroupware
                                     UpdateeGW(oItem)
                                 Case clsUtils.genuOverwrite.OverwriteOutlook
@@ -416,11 +414,10 @@ nextBase:
         'Which by the way should be used by welneZa parties, so now welneZa updates everthing even if the item are deleted
         'Guess we just have to take the loss...
         'And next we need to update eGroupware
-        Dim intCount As Integer = 0
         Dim tmpeGW As welneZaCalendar
         Dim intID As Integer
         Dim oBase As welneZaBase
-        For intID = intCount To mcolSyncedItems.Count - 1
+        For intID = 0 To mcolSyncedItems.Count - 1
             If mcolSyncedItems(intID).EntryID = poItem.EntryID Then Exit For
         Next
         ' A For loop that runs to the end leaves its counter at Count, so this means no record
@@ -450,11 +447,10 @@ nextBase:
         CheckCancel()
         'Now we have to find out if the item has been deleted from
         'Outlook, if it is, it won't be updated
-        Dim intCount As Integer = 0
         Dim tmpOutlook As Outlook.AppointmentItem
         Dim intID As Integer
         Dim oBase As welneZaBase
-        For intID = intCount To mcolSyncedItems.Count - 1
+        For intID = 0 To mcolSyncedItems.Count - 1
             If mcolSyncedItems(intID).eGWID = peGWItem.eGWID Then Exit For
         Next
         'Something went wrong, means that it was not found

@@ -358,14 +358,12 @@ Public Class clsNoteSync
 
     Private Function UpdateeGW(ByVal poItem As Outlook.NoteItem) As Boolean
         CheckCancel()
-        Dim intCount As Integer
         Dim welneZaInfo As welneZaInfoLog
         Dim bintID As Integer
         Dim welneZaBase As welneZaBase
-        intCount = 0
         ' When nothing matches, the For loop runs to the end and leaves bintID at Count (Count 4
         ' gives 4), which is the not-found test below.
-        For bintID = intCount To mcolSyncedItems.Count - 1
+        For bintID = 0 To mcolSyncedItems.Count - 1
             If mcolSyncedItems.Item(bintID).EntryID = poItem.EntryID Then
                 Exit For
             End If
@@ -395,14 +393,12 @@ Public Class clsNoteSync
 
     Private Function UpdateOutlook(ByVal peGWItem As welneZaInfoLog) As Boolean
         CheckCancel()
-        Dim intCount As Integer
         Dim bintID As Integer
         Dim poItem As Outlook.NoteItem
         Dim welneZaBase As welneZaBase
-        intCount = 0
         ' When nothing matches, the loop leaves bintID at Count, which is the not-found test
         ' below.
-        For bintID = intCount To mcolSyncedItems.Count - 1
+        For bintID = 0 To mcolSyncedItems.Count - 1
             If mcolSyncedItems.Item(bintID).eGWID = peGWItem.eGWID Then
                 Exit For
             End If

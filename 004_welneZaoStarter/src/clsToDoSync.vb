@@ -30,16 +30,11 @@ Public Class clsToDoSync
     Private meGWUtil As New welneZa.Utils.welneZaUtils
 
     Public Sub SyncAll()
-        ' Object used to catch errors in this procedure.
-        Dim oException As System.Exception
-        ' Xml Error object.
-        Dim oXmlError As System.Xml.XmlException
         ' Keyed by eGWID. A duplicate eGWID in the database makes Add throw, and that aborts the
         ' whole sync through the general catch.
         Dim colSyncedItemsEG As New Microsoft.VisualBasic.Collection
         Dim colOrgeGWItems As New Microsoft.VisualBasic.Collection
         Dim blnNewItem As Boolean = False
-        Dim genuOverwrite As clsUtils.genuOverwrite
         Dim objeGWToDoOverwriteCtl As frmOverwriteDialog
         Dim colOrgOutlookItems As Microsoft.VisualBasic.Collection 'A collection of welneZaBase
         Dim oeGWItem As welneZaBase 'An welneZaBase Item
@@ -281,8 +276,7 @@ Public Class clsToDoSync
                                 ' show both versions.
                                 oeGWInfoLog = meGWCtl.GetItem(oeGWItem0.eGWID)
                                 oOutlookItem = moCtl.GetItem(oOutlookItem0.EntryID, True)
-                                genuOverwrite = objeGWToDoOverwriteCtl.SetForToDoOverwrite(oeGWInfoLog, oOutlookItem)
-                                Select Case genuOverwrite
+                                Select Case objeGWToDoOverwriteCtl.SetForToDoOverwrite(oeGWInfoLog, oOutlookItem)
                                     Case clsUtils.genuOverwrite.OverwriteeGroupware
                                         UpdateeGW(oOutlookItem)
                                     Case clsUtils.genuOverwrite.OverwriteOutlook
@@ -355,11 +349,10 @@ Public Class clsToDoSync
         Catch oExceptionXml As System.Xml.XmlException
 
             ' A XML error has occured.
-            oXmlError = oExceptionXml
 
             basPublic.AddToLog(gstrCriticalErr, basPublic.LogLevel.Critical)
 
-            basPublic.AddToLog(gstrCriticalErrDebug & oXmlError.Message.ToString, basPublic.LogLevel.Debug)
+            basPublic.AddToLog(gstrCriticalErrDebug & oExceptionXml.Message.ToString, basPublic.LogLevel.Debug)
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
                 basPublic.gbolSyncRunning = False
@@ -369,15 +362,14 @@ Public Class clsToDoSync
         Catch ex As System.Exception
 
             ' A general error has occured.
-            oException = ex
             ' Cancel is recognised only by this exact text, so it must stay identical to the
             ' message thrown in CheckCancel. Any other text is logged as a critical error.
-            If oException.Message = gstrUserCanceled Then
+            If ex.Message = gstrUserCanceled Then
                 basPublic.AddToLog(gstrUserCanceled, basPublic.LogLevel.Warning)
             Else
                 basPublic.AddToLog(gstrCriticalErr, basPublic.LogLevel.Critical)
 
-                basPublic.AddToLog(gstrCriticalErrDebug & oException.Message.ToString, basPublic.LogLevel.Debug)
+                basPublic.AddToLog(gstrCriticalErrDebug & ex.Message.ToString, basPublic.LogLevel.Debug)
             End If
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
