@@ -55,9 +55,6 @@ Friend Class frmOverwriteDialog
 	End Property
 	
 	Public Function SetForContactOverwrite(ByVal peGWItem As welneZa.Items.welneZaContact, ByVal poItem As Outlook.ContactItem) As clsUtils.genuOverwrite
-		Dim loeGWItem As welneZa.Items.welneZaContact
-		Dim loItem As Outlook.ContactItem
-		
 		mbolSetForOverwrite = True
 		mbolSetForDel = False
 		
@@ -115,8 +112,7 @@ Friend Class frmOverwriteDialog
 		lblONameLine5.Text = ""
 		
 		'Outlook INFO lab
-		loItem = poItem
-		With loItem
+		With poItem
 			lblOLine1.Text = .EntryID
 			' The date is shown as converted to text under the current culture.
 			lblOLine2.Text = .LastModificationTime
@@ -144,9 +140,6 @@ Friend Class frmOverwriteDialog
 		
 	End Function
 	Public Function SetForCalendarOverwrite(ByVal peGWItem As welneZa.Items.welneZaCalendar, ByVal poItem As Outlook.AppointmentItem) As clsUtils.genuOverwrite
-		Dim loeGWItem As welneZa.Items.welneZaCalendar
-		Dim loItem As Outlook.AppointmentItem
-		
 		mbolSetForOverwrite = True
 		mbolSetForDel = False
 		
@@ -200,7 +193,6 @@ Friend Class frmOverwriteDialog
 		lblONameLine5.Text = "End Time:"
 		
 		'Outlook INFO lab
-		loItem = poItem
 		With poItem
 			lblOLine1.Text = .EntryID
 			lblOLine2.Text = .LastModificationTime
@@ -225,9 +217,6 @@ Friend Class frmOverwriteDialog
 		
 	End Function
 	Public Function SetForNotesOverwrite(ByVal peGWItem As welneZa.Items.welneZaInfoLog, ByVal poItem As Outlook.NoteItem) As clsUtils.genuOverwrite
-		Dim loeGWItem As welneZa.Items.welneZaInfoLog
-		Dim loItem As Outlook.NoteItem
-		
 		mbolSetForOverwrite = True
 		mbolSetForDel = False
 		
@@ -282,8 +271,7 @@ Friend Class frmOverwriteDialog
 		lblONameLine5.Text = ""
 		
 		'Outlook INFO lab
-		loItem = poItem
-		With loItem
+		With poItem
 			lblOLine1.Text = .EntryID
 			lblOLine2.Text = .LastModificationTime
 			lblOLine3.Text = .Subject
@@ -306,9 +294,6 @@ Friend Class frmOverwriteDialog
 		
 	End Function
 	Public Function SetForToDoOverwrite(ByVal peGWItem As welneZa.Items.welneZaInfoLog, ByVal poItem As Outlook.TaskItem) As clsUtils.genuOverwrite
-		Dim loeGWItem As welneZa.Items.welneZaInfoLog
-		Dim loItem As Outlook.TaskItem
-		
 		mbolSetForOverwrite = True
 		mbolSetForDel = False
 		
@@ -362,8 +347,7 @@ Friend Class frmOverwriteDialog
 		lblONameLine5.Text = ""
 		
 		'Outlook INFO lab
-		loItem = poItem
-		With loItem
+		With poItem
 			lblOLine1.Text = .EntryID
 			lblOLine2.Text = .LastModificationTime
 			lblOLine3.Text = .Subject
