@@ -38,7 +38,6 @@ Friend Class clsUtils
         Dim loNote, loTodo As welneZa.Items.welneZaBase
         Dim liCounter, liCounter1 As Integer
 
-        Dim MsgBoxResult As MsgBoxResult = MsgBoxResult.No
         Dim lcShareFilePath As String
         ' Each item type has its own sync file under the user's roaming application data
         ' folder, in the eGWOSync subfolder.
@@ -93,8 +92,7 @@ Friend Class clsUtils
             If lcDoublet.Count <> 0 Then
 
                 ' The user is asked only when at least one doublet was found.
-                MsgBoxResult = MsgBox(gstrUtilsDBCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsDBCheckFixTitle)
-                If MsgBoxResult = MsgBoxResult.Yes Then
+                If MsgBox(gstrUtilsDBCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsDBCheckFixTitle) = MsgBoxResult.Yes Then
                     For Each loNote In lcDoublet
                         ' Records are removed by eGWID, not by position, so the key of each
                         ' listed record decides what goes out of loColl1.
@@ -126,7 +124,6 @@ Friend Class clsUtils
         Dim loFolder As Outlook.MAPIFolder
         Dim loFolderItemA, loFolderItemB, loFolderItemC As Outlook.AppointmentItem
         Dim loNameSpace As Outlook.NameSpace = moApp.GetNamespace("MAPI")
-        Dim CounterResult As MsgBoxResult = MsgBoxResult.No
         loFolder = loNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderCalendar)
 
         Dim liCounter As Integer
@@ -186,10 +183,8 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle)
-                ' Nothing in Outlook is changed unless the user answers Yes. The result starts
-                ' as No.
-                If CounterResult = MsgBoxResult.Yes Then
+                ' Nothing in Outlook is changed unless the user answers Yes.
+                If MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle) = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
                         AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The queued item objects are not deleted directly. The deletion goes
@@ -209,7 +204,6 @@ Friend Class clsUtils
         Dim loFolder As Outlook.MAPIFolder
         Dim loFolderItemA, loFolderItemB, loFolderItemC As Outlook.ContactItem
         Dim loNameSpace As Outlook.NameSpace = moApp.GetNamespace("MAPI")
-        Dim CounterResult As MsgBoxResult = MsgBoxResult.No
         loFolder = loNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderContacts)
 
         Dim liCounter As Integer
@@ -258,8 +252,7 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle)
-                If CounterResult = MsgBoxResult.Yes Then
+                If MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle) = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
                         AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The contact controller removes each queued duplicate by its EntryID.
@@ -278,7 +271,6 @@ Friend Class clsUtils
         Dim loFolder As Outlook.MAPIFolder
         Dim loFolderItemA, loFolderItemB, loFolderItemC As Outlook.NoteItem
         Dim loNameSpace As Outlook.NameSpace = moApp.GetNamespace("MAPI")
-        Dim CounterResult As MsgBoxResult = MsgBoxResult.No
         loFolder = loNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderNotes)
 
         Dim liCounter As Integer
@@ -325,8 +317,7 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle)
-                If CounterResult = MsgBoxResult.Yes Then
+                If MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle) = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
                         AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The note controller removes each queued duplicate by its EntryID.
@@ -347,7 +338,6 @@ Friend Class clsUtils
         Dim loFolder As Outlook.MAPIFolder
         Dim loFolderItemA, loFolderItemB, loFolderItemC As Outlook.TaskItem
         Dim loNameSpace As Outlook.NameSpace = moApp.GetNamespace("MAPI")
-        Dim CounterResult As MsgBoxResult = MsgBoxResult.No
         loFolder = loNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderTasks)
 
         Dim liCounter As Integer
@@ -395,8 +385,7 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle)
-                If CounterResult = MsgBoxResult.Yes Then
+                If MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle) = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
                         AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The task controller removes each queued duplicate by its EntryID.
