@@ -302,9 +302,7 @@ Friend Module basPublic
 
                 If New Version(Application.ProductVersion) < New Version(lstrRemoteVer) Then
                     'New version avilable
-                    Dim l As MsgBoxResult
-                    l = MsgBox(gstrNewVer, MsgBoxStyle.Information Or MsgBoxStyle.YesNo, gstrNewVerTitle)
-                    If l = MsgBoxResult.Yes Then
+                    If MsgBox(gstrNewVer, MsgBoxStyle.Information Or MsgBoxStyle.YesNo, gstrNewVerTitle) = MsgBoxResult.Yes Then
                         ShellExecute("http://egwosync.syncsite.example", WIN_NORMAL)
                     End If
                     Return True

@@ -71,8 +71,7 @@ Imports System.IO
                     End If
                 End Using
             Else
-                Dim item As New clsSettings
-                Return item
+                Return New clsSettings
             End If
         Catch ex As InvalidOperationException
             MsgBox(ex.ToString)

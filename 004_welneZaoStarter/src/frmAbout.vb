@@ -64,7 +64,6 @@ Friend Class frmAbout
     End Sub
 
     Private Sub llblwww_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llblwww.LinkClicked
-        Dim webaddress As String = "http://www.synctool.example/"
-        ShellExecute(webaddress, WIN_NORMAL)
+        ShellExecute("http://www.synctool.example/", WIN_NORMAL)
     End Sub
 End Class

@@ -62,24 +62,18 @@ Friend Partial Class frmFirstTime4
 
     Private Sub cmdTestLogin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdTestLogin.Click
         Dim oLogin As New clsLogin
-        Dim lLogin As Boolean
-        Dim lLogout As Boolean
 
         Me.lblTestLogin.Text = "Logging in.. "
         ' Clear the earlier logout result so it isn't read as part of this attempt.
         Me.lblTestLogout.Text = "No logout test done yet"
 
-        lLogin = oLogin.Login()
-
-        If lLogin = True Then
+        If oLogin.Login() = True Then
             Me.lblTestLogin.Text = Me.lblTestLogin.Text & "Success!"
             Me.lblTestLogout.Text = "Logging out.. "
 
             ' Logout is tested only after a successful login; if login fails, the logout label
             ' keeps its reset text.
-            lLogout = oLogin.Logout()
-
-            If lLogout = True Then
+            If oLogin.Logout() = True Then
                 Me.lblTestLogout.Text = Me.lblTestLogout.Text & "Success!"
             Else
                 Me.lblTestLogout.Text = Me.lblTestLogout.Text & "Failed!"
