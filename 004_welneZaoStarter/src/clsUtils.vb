@@ -35,7 +35,7 @@ Friend Class clsUtils
         Dim loColl1, loColl2 As welneZa.Items.welneZaBaseCol
 
         Dim liCounterErrors As Integer
-        Dim loNote, loTodo As welneZa.Items.welneZaBase
+        Dim loDoublet, loListed As welneZa.Items.welneZaBase
         Dim liCounter, liCounter1 As Integer
 
         Dim lcShareFilePath As String
@@ -71,8 +71,8 @@ Friend Class clsUtils
                     If loColl1(liCounter).eGWID = loColl2(liCounter1).eGWID Then
                         If lbInColl1 Then
                             lbInColl3 = False
-                            For Each loTodo In lcDoublet
-                                If loTodo Is loColl1(liCounter) Then lbInColl3 = True
+                            For Each loListed In lcDoublet
+                                If loListed Is loColl1(liCounter) Then lbInColl3 = True
                             Next
                             If Not lbInColl3 Then lcDoublet.Add(loColl1(liCounter))
                         Else
@@ -80,8 +80,8 @@ Friend Class clsUtils
                         End If
                     ElseIf loColl1(liCounter).EntryID = loColl2(liCounter1).EntryID Then
                         lbInColl3 = False
-                        For Each loTodo In lcDoublet
-                            If loTodo Is loColl1(liCounter) Then lbInColl3 = True
+                        For Each loListed In lcDoublet
+                            If loListed Is loColl1(liCounter) Then lbInColl3 = True
                         Next
                         If Not lbInColl3 Then lcDoublet.Add(loColl1(liCounter))
                     End If
@@ -93,10 +93,10 @@ Friend Class clsUtils
 
                 ' The user is asked only when at least one doublet was found.
                 If MsgBox(gstrUtilsDBCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsDBCheckFixTitle) = MsgBoxResult.Yes Then
-                    For Each loNote In lcDoublet
+                    For Each loDoublet In lcDoublet
                         ' Records are removed by eGWID, not by position, so the key of each
                         ' listed record decides what goes out of loColl1.
-                        loColl1.Remove(loNote.eGWID)
+                        loColl1.Remove(loDoublet.eGWID)
                     Next
                     ' The file is written back only after the user agrees, so declining leaves
                     ' the records on disk as they were.
@@ -198,7 +198,7 @@ Friend Class clsUtils
     End Sub
 
     Public Sub oContactsCheck()
-        Dim lcCalendarCtl As New welneZa.Control.oContactCtl(goApp)
+        Dim lcContactCtl As New welneZa.Control.oContactCtl(goApp)
         Dim lbInColl1, lbInColl2 As Boolean
         Dim lcDoublet As New Collection, lcMoveCol, lcObjColItem As Collection
         Dim loFolder As Outlook.MAPIFolder
@@ -256,7 +256,7 @@ Friend Class clsUtils
                     For Each loFolderItemA In lcDoublet
                         AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The contact controller removes each queued duplicate by its EntryID.
-                        lcCalendarCtl.DelItem(loFolderItemA.EntryID)
+                        lcContactCtl.DelItem(loFolderItemA.EntryID)
                     Next
                 End If
             End If
@@ -265,7 +265,7 @@ Friend Class clsUtils
     End Sub
 
     Public Sub oNotesCheck()
-        Dim lcCalendarCtl As New welneZa.Control.oNoteCtl(goApp)
+        Dim lcNoteCtl As New welneZa.Control.oNoteCtl(goApp)
         Dim lbInColl1, lbInColl2 As Boolean
         Dim lcDoublet As New Collection, lcMoveCol, lcObjColItem As Collection
         Dim loFolder As Outlook.MAPIFolder
@@ -321,7 +321,7 @@ Friend Class clsUtils
                     For Each loFolderItemA In lcDoublet
                         AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The note controller removes each queued duplicate by its EntryID.
-                        lcCalendarCtl.DelItem(loFolderItemA.EntryID)
+                        lcNoteCtl.DelItem(loFolderItemA.EntryID)
                     Next
                 End If
             End If
@@ -332,7 +332,7 @@ Friend Class clsUtils
 
     Public Sub oTodoCheck()
 
-        Dim lcCalendarCtl As New welneZa.Control.oToDoCtl(goApp)
+        Dim lcToDoCtl As New welneZa.Control.oToDoCtl(goApp)
         Dim lbInColl1, lbInColl2 As Boolean
         Dim lcDoublet As New Collection, lcMoveCol, lcObjColItem As Collection
         Dim loFolder As Outlook.MAPIFolder
@@ -389,7 +389,7 @@ Friend Class clsUtils
                     For Each loFolderItemA In lcDoublet
                         AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The task controller removes each queued duplicate by its EntryID.
-                        lcCalendarCtl.DelItem(loFolderItemA.EntryID)
+                        lcToDoCtl.DelItem(loFolderItemA.EntryID)
                     Next
                 End If
             End If
