@@ -379,10 +379,10 @@ nextBase:
     Private Function DelFromeGW(ByVal pintID As Integer) As Boolean
         CheckCancel()
         'The Delete from eGroupware routine
-        Dim bolOutlook As Boolean
+        Dim bolDeleted As Boolean
         AddToLog(gstrDelItemeGW & pintID, LogLevel.Info)
-        bolOutlook = meGWCtl.DelItem(pintID)
-        If bolOutlook Then
+        bolDeleted = meGWCtl.DelItem(pintID)
+        If bolDeleted Then
             AddToLog(gstrBaseDelDeadItem, LogLevel.Info)
             mcolSyncedItems.Remove(pintID)
             ' ToString matters here. A Collection given an Integer removes by position, while a
@@ -392,7 +392,7 @@ nextBase:
             AddToLog(gstrDeleteError, LogLevel.Warning)
         End If
         If gSettings.SaveDB Then SaveDB(False)
-        Return bolOutlook
+        Return bolDeleted
     End Function
     Private Function DelFromOutlook(ByVal pstrEntryID As String) As Boolean
         CheckCancel()
