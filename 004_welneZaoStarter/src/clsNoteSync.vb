@@ -17,10 +17,10 @@ Public Class clsNoteSync
     Dim meGWUtil As New welneZaUtils
 
     Public Sub SyncAll()
-        Dim uudID(2) As String
-        uudID(0) = "id"
-        uudID(1) = "uid"
-        uudID(2) = "modtime"
+        Dim strMetaInfo(2) As String
+        strMetaInfo(0) = "id"
+        strMetaInfo(1) = "uid"
+        strMetaInfo(2) = "modtime"
         Dim bolNew As Boolean = False
         Dim bolFound As Boolean
         Dim intCount As Integer
@@ -106,7 +106,7 @@ Public Class clsNoteSync
             AddToLog(gstrBaseGetFromeGW, LogLevel.Info)
             ' Only id, uid and modtime are fetched, which is enough to find additions, removals
             ' and changes without loading every full note.
-            mcolOrgeGWItems = meGWCtl.GetAllBase(welneZaBase.welneZaItemType.welneZaNote, uudID)
+            mcolOrgeGWItems = meGWCtl.GetAllBase(welneZaBase.welneZaItemType.welneZaNote, strMetaInfo)
             ' colItems and mcolOrgeGWItems are the same Collection object, so removals made by
             ' DelFromeGW also show up in colItems.
             colItems = mcolOrgeGWItems
