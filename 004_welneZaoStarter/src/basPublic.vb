@@ -311,7 +311,7 @@ Friend Module basPublic
             Return False
 
         Catch exp As WebException
-            AddToLog(gstrNewVerFailed & exp.Message.ToString, LogLevel.Warning)
+            AddToLog(gstrNewVerFailed & exp.Message, LogLevel.Warning)
             Return False
         Finally
             If s IsNot Nothing Then s.Close()

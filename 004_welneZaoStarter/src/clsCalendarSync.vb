@@ -349,7 +349,7 @@ nextBase:
             gbolSyncRunning = False
         Catch exXml
             AddToLog(gstrCriticalErr, LogLevel.Critical)
-            AddToLog(gstrCriticalErrDebug & exXml.Message.ToString, LogLevel.Debug)
+            AddToLog(gstrCriticalErrDebug & exXml.Message, LogLevel.Debug)
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
                 gbolSyncRunning = False
@@ -363,7 +363,7 @@ nextBase:
                 AddToLog(gstrUserCanceled, LogLevel.Warning)
             Else
                 AddToLog(gstrCriticalErr, LogLevel.Critical)
-                AddToLog(gstrCriticalErrDebug & ex.Message.ToString, LogLevel.Debug)
+                AddToLog(gstrCriticalErrDebug & ex.Message, LogLevel.Debug)
             End If
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then

@@ -415,7 +415,7 @@ LABEL_Cont_02:
             Exit Sub
         Catch ex As System.Xml.XmlException
             AddToLog(gstrCriticalErr, LogLevel.Critical)
-            AddToLog(gstrCriticalErrDebug & ex.Message.ToString, LogLevel.Debug)
+            AddToLog(gstrCriticalErrDebug & ex.Message, LogLevel.Debug)
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
                 gbolSyncRunning = False
@@ -431,7 +431,7 @@ LABEL_Cont_02:
                 AddToLog(gstrUserCanceled, LogLevel.Warning)
             Else
                 AddToLog(gstrCriticalErr, LogLevel.Critical)
-                AddToLog(gstrCriticalErrDebug & ex.Message.ToString, LogLevel.Debug)
+                AddToLog(gstrCriticalErrDebug & ex.Message, LogLevel.Debug)
             End If
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then

@@ -298,7 +298,7 @@ Public Class clsNoteSync
             gbolSyncRunning = False
         Catch exXML As XmlException
             AddToLog(gstrCriticalErr, LogLevel.Critical)
-            AddToLog(gstrCriticalErrDebug & exXML.Message.ToString, LogLevel.Debug)
+            AddToLog(gstrCriticalErrDebug & exXML.Message, LogLevel.Debug)
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
                 gbolSyncRunning = False
@@ -311,7 +311,7 @@ Public Class clsNoteSync
                 AddToLog(gstrUserCanceled, LogLevel.Warning)
             Else
                 AddToLog(gstrCriticalErr, LogLevel.Critical)
-                AddToLog(gstrCriticalErrDebug & exNotCh.Message.ToString, LogLevel.Debug)
+                AddToLog(gstrCriticalErrDebug & exNotCh.Message, LogLevel.Debug)
             End If
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then

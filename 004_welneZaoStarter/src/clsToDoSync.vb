@@ -352,7 +352,7 @@ Public Class clsToDoSync
 
             basPublic.AddToLog(gstrCriticalErr, basPublic.LogLevel.Critical)
 
-            basPublic.AddToLog(gstrCriticalErrDebug & oExceptionXml.Message.ToString, basPublic.LogLevel.Debug)
+            basPublic.AddToLog(gstrCriticalErrDebug & oExceptionXml.Message, basPublic.LogLevel.Debug)
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
                 basPublic.gbolSyncRunning = False
@@ -369,7 +369,7 @@ Public Class clsToDoSync
             Else
                 basPublic.AddToLog(gstrCriticalErr, basPublic.LogLevel.Critical)
 
-                basPublic.AddToLog(gstrCriticalErrDebug & ex.Message.ToString, basPublic.LogLevel.Debug)
+                basPublic.AddToLog(gstrCriticalErrDebug & ex.Message, basPublic.LogLevel.Debug)
             End If
             ' A database that could not be read leaves it Nothing: this run set no flag and saves nothing.
             If Not mcolSyncedItems Is Nothing Then
