@@ -35,10 +35,9 @@ Friend Class clsUtils
         Dim loColl1, loColl2 As welneZa.Items.welneZaBaseCol
 
         Dim liCounterErrors As Integer
-        Dim loNote, loTodo As welneZa.Items.welneZaBase
+        Dim loDoublet, loListed As welneZa.Items.welneZaBase
         Dim liCounter, liCounter1 As Integer
 
-        Dim MsgBoxResult As MsgBoxResult = MsgBoxResult.No
         Dim lcShareFilePath As String
         ' Each item type has its own sync file under the user's roaming application data
         ' folder, in the eGWOSync subfolder.
@@ -72,8 +71,8 @@ Friend Class clsUtils
                     If loColl1(liCounter).eGWID = loColl2(liCounter1).eGWID Then
                         If lbInColl1 Then
                             lbInColl3 = False
-                            For Each loTodo In lcDoublet
-                                If loTodo Is loColl1(liCounter) Then lbInColl3 = True
+                            For Each loListed In lcDoublet
+                                If loListed Is loColl1(liCounter) Then lbInColl3 = True
                             Next
                             If Not lbInColl3 Then lcDoublet.Add(loColl1(liCounter))
                         Else
@@ -81,8 +80,8 @@ Friend Class clsUtils
                         End If
                     ElseIf loColl1(liCounter).EntryID = loColl2(liCounter1).EntryID Then
                         lbInColl3 = False
-                        For Each loTodo In lcDoublet
-                            If loTodo Is loColl1(liCounter) Then lbInColl3 = True
+                        For Each loListed In lcDoublet
+                            If loListed Is loColl1(liCounter) Then lbInColl3 = True
                         Next
                         If Not lbInColl3 Then lcDoublet.Add(loColl1(liCounter))
                     End If
@@ -93,12 +92,11 @@ Friend Class clsUtils
             If lcDoublet.Count <> 0 Then
 
                 ' The user is asked only when at least one doublet was found.
-                MsgBoxResult = MsgBox("There was found dublicates/errors in your database, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Errors found")
-                If MsgBoxResult = MsgBoxResult.Yes Then
-                    For Each loNote In lcDoublet
+                If MsgBox(gstrUtilsDBCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsDBCheckFixTitle) = MsgBoxResult.Yes Then
+                    For Each loDoublet In lcDoublet
                         ' Records are removed by eGWID, not by position, so the key of each
                         ' listed record decides what goes out of loColl1.
-                        loColl1.Remove(loNote.eGWID)
+                        loColl1.Remove(loDoublet.eGWID)
                     Next
                     ' The file is written back only after the user agrees, so declining leaves
                     ' the records on disk as they were.
@@ -126,13 +124,12 @@ Friend Class clsUtils
         Dim loFolder As Outlook.MAPIFolder
         Dim loFolderItemA, loFolderItemB, loFolderItemC As Outlook.AppointmentItem
         Dim loNameSpace As Outlook.NameSpace = moApp.GetNamespace("MAPI")
-        Dim CounterResult As MsgBoxResult = MsgBoxResult.No
         loFolder = loNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderCalendar)
 
         Dim liCounter As Integer
 
         'Check if folders are empty
-        AddToLog("Starting check of Calendar folder", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckStartingCal, LogLevel.Info)
         ' An empty folder skips the whole check, but the finish message is still logged.
         If loFolder.Items.Count = 0 Then
             'There is no entries in the Calendar folder
@@ -155,7 +152,7 @@ Friend Class clsUtils
             ' and a second match marks the item as a doublet.
             For Each loFolderItemA In lcObjColItem
                 'check for dounlicates
-                AddToLog("Checking doublets for item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                AddToLog(gstrUtilsoCheckCheckingItem & loFolderItemA.EntryID, LogLevel.Info)
                 lbInColl1 = False
                 ' Every item is compared with the items up to itself, so a folder of n items
                 ' costs about n times n / 2 comparisons, each reading several COM properties.
@@ -173,7 +170,7 @@ Friend Class clsUtils
                             ' first item. With three identical appointments, two are deleted.
                             If Not lbInColl2 Then
                                 'Doublet found
-                                AddToLog("Doublets found! Schedule for deletion. It had ID: " & loFolderItemA.EntryID, LogLevel.Warning)
+                                AddToLog(gstrUtilsoCheckDoubletsFound & loFolderItemA.EntryID, LogLevel.Warning)
                                 lcDoublet.Add(loFolderItemA)
                             End If
                         Else
@@ -186,12 +183,10 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox("There was found dublicates in your Outlook folder, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Doublets found")
-                ' Nothing in Outlook is changed unless the user answers Yes. The result starts
-                ' as No.
-                If CounterResult = MsgBoxResult.Yes Then
+                ' Nothing in Outlook is changed unless the user answers Yes.
+                If MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle) = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
-                        AddToLog("Now deleting item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                        AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The queued item objects are not deleted directly. The deletion goes
                         ' through the calendar controller by EntryID.
                         lcCalendarCtl.DelItem(loFolderItemA.EntryID)
@@ -199,23 +194,22 @@ Friend Class clsUtils
                 End If
             End If
         End If
-        AddToLog("Check is finished", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckDone, LogLevel.Info)
     End Sub
 
     Public Sub oContactsCheck()
-        Dim lcCalendarCtl As New welneZa.Control.oContactCtl(goApp)
+        Dim lcContactCtl As New welneZa.Control.oContactCtl(goApp)
         Dim lbInColl1, lbInColl2 As Boolean
         Dim lcDoublet As New Collection, lcMoveCol, lcObjColItem As Collection
         Dim loFolder As Outlook.MAPIFolder
         Dim loFolderItemA, loFolderItemB, loFolderItemC As Outlook.ContactItem
         Dim loNameSpace As Outlook.NameSpace = moApp.GetNamespace("MAPI")
-        Dim CounterResult As MsgBoxResult = MsgBoxResult.No
         loFolder = loNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderContacts)
 
         Dim liCounter As Integer
 
         'Check if folders are empty
-        AddToLog("Starting check of Contacts folder", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckStartingCon, LogLevel.Info)
         If loFolder.Items.Count = 0 Then
             'There is no entries in the Contacts folder
         Else
@@ -232,7 +226,7 @@ Friend Class clsUtils
 
             For Each loFolderItemA In lcObjColItem
                 'check for dounlicates
-                AddToLog("Checking doublets for item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                AddToLog(gstrUtilsoCheckCheckingItem & loFolderItemA.EntryID, LogLevel.Info)
                 lbInColl1 = False
                 For Each loFolderItemB In lcMoveCol
                     'Search for dublicates
@@ -245,7 +239,7 @@ Friend Class clsUtils
                             Next
                             If Not lbInColl2 Then
                                 'Doublet found
-                                AddToLog("Doublets found! Schedule for deletion. It had ID: " & loFolderItemA.EntryID, LogLevel.Warning)
+                                AddToLog(gstrUtilsoCheckDoubletsFound & loFolderItemA.EntryID, LogLevel.Warning)
                                 lcDoublet.Add(loFolderItemA)
                             End If
                         Else
@@ -258,33 +252,31 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox("There was found dublicates in your Outlook folder, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Doublets found")
-                If CounterResult = MsgBoxResult.Yes Then
+                If MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle) = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
-                        AddToLog("Now deleting item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                        AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The contact controller removes each queued duplicate by its EntryID.
-                        lcCalendarCtl.DelItem(loFolderItemA.EntryID)
+                        lcContactCtl.DelItem(loFolderItemA.EntryID)
                     Next
                 End If
             End If
         End If
-        AddToLog("Check is finished", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckDone, LogLevel.Info)
     End Sub
 
     Public Sub oNotesCheck()
-        Dim lcCalendarCtl As New welneZa.Control.oNoteCtl(goApp)
+        Dim lcNoteCtl As New welneZa.Control.oNoteCtl(goApp)
         Dim lbInColl1, lbInColl2 As Boolean
         Dim lcDoublet As New Collection, lcMoveCol, lcObjColItem As Collection
         Dim loFolder As Outlook.MAPIFolder
         Dim loFolderItemA, loFolderItemB, loFolderItemC As Outlook.NoteItem
         Dim loNameSpace As Outlook.NameSpace = moApp.GetNamespace("MAPI")
-        Dim CounterResult As MsgBoxResult = MsgBoxResult.No
         loFolder = loNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderNotes)
 
         Dim liCounter As Integer
 
         'Check if folders are empty
-        AddToLog("Starting check of Notes folder", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckStartingNote, LogLevel.Info)
         If loFolder.Items.Count = 0 Then
             'There is no entries in the Notes folder
         Else
@@ -300,7 +292,7 @@ Friend Class clsUtils
 
             For Each loFolderItemA In lcObjColItem
                 'check for dounlicates
-                AddToLog("Checking doublets for item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                AddToLog(gstrUtilsoCheckCheckingItem & loFolderItemA.EntryID, LogLevel.Info)
                 lbInColl1 = False
                 For Each loFolderItemB In lcMoveCol
                     'Search for dublicates
@@ -312,7 +304,7 @@ Friend Class clsUtils
                             Next
                             If Not lbInColl2 Then
                                 'Doublet found
-                                AddToLog("Doublets found! Schedule for deletion. It had ID: " & loFolderItemA.EntryID, LogLevel.Warning)
+                                AddToLog(gstrUtilsoCheckDoubletsFound & loFolderItemA.EntryID, LogLevel.Warning)
                                 lcDoublet.Add(loFolderItemA)
                             End If
                         Else
@@ -325,35 +317,33 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox("There was found dublicates in your Outlook folder, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Doublets found")
-                If CounterResult = MsgBoxResult.Yes Then
+                If MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle) = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
-                        AddToLog("Now deleting item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                        AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The note controller removes each queued duplicate by its EntryID.
-                        lcCalendarCtl.DelItem(loFolderItemA.EntryID)
+                        lcNoteCtl.DelItem(loFolderItemA.EntryID)
                     Next
                 End If
             End If
         End If
-        AddToLog("Check is finished", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckDone, LogLevel.Info)
 
     End Sub
 
     Public Sub oTodoCheck()
 
-        Dim lcCalendarCtl As New welneZa.Control.oToDoCtl(goApp)
+        Dim lcToDoCtl As New welneZa.Control.oToDoCtl(goApp)
         Dim lbInColl1, lbInColl2 As Boolean
         Dim lcDoublet As New Collection, lcMoveCol, lcObjColItem As Collection
         Dim loFolder As Outlook.MAPIFolder
         Dim loFolderItemA, loFolderItemB, loFolderItemC As Outlook.TaskItem
         Dim loNameSpace As Outlook.NameSpace = moApp.GetNamespace("MAPI")
-        Dim CounterResult As MsgBoxResult = MsgBoxResult.No
         loFolder = loNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderTasks)
 
         Dim liCounter As Integer
 
         'Check if folders are empty
-        AddToLog("Starting check of Todo's folder", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckStartingToDo, LogLevel.Info)
         If loFolder.Items.Count = 0 Then
             'There is no entries in the Todo's folder
         Else
@@ -369,7 +359,7 @@ Friend Class clsUtils
 
             For Each loFolderItemA In lcObjColItem
                 'check for dounlicates
-                AddToLog("Checking doublets for item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                AddToLog(gstrUtilsoCheckCheckingItem & loFolderItemA.EntryID, LogLevel.Info)
                 lbInColl1 = False
                 For Each loFolderItemB In lcMoveCol
                     'Search for dublicates
@@ -382,7 +372,7 @@ Friend Class clsUtils
                             Next
                             If Not lbInColl2 Then
                                 'Doublet found
-                                AddToLog("Doublets found! Schedule for deletion. It had ID: " & loFolderItemA.EntryID, LogLevel.Warning)
+                                AddToLog(gstrUtilsoCheckDoubletsFound & loFolderItemA.EntryID, LogLevel.Warning)
                                 lcDoublet.Add(loFolderItemA)
                             End If
                         Else
@@ -395,17 +385,16 @@ Friend Class clsUtils
 
             If lcDoublet.Count <> 0 Then
                 'Doublet existing'
-                CounterResult = MsgBox("There was found dublicates in your Outlook folder, delete them?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, "Doublets found")
-                If CounterResult = MsgBoxResult.Yes Then
+                If MsgBox(gstrUtilsoCheckFix, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, gstrUtilsoCheckFixTitle) = MsgBoxResult.Yes Then
                     For Each loFolderItemA In lcDoublet
-                        AddToLog("Now deleting item with ID: " & loFolderItemA.EntryID, LogLevel.Info)
+                        AddToLog(gstrUtilsoCheckDeleting & loFolderItemA.EntryID, LogLevel.Info)
                         ' The task controller removes each queued duplicate by its EntryID.
-                        lcCalendarCtl.DelItem(loFolderItemA.EntryID)
+                        lcToDoCtl.DelItem(loFolderItemA.EntryID)
                     Next
                 End If
             End If
         End If
-        AddToLog("Check is finished", LogLevel.Info)
+        AddToLog(gstrUtilsoCheckDone, LogLevel.Info)
 
     End Sub
 
