@@ -145,7 +145,7 @@ Public Class welneZaContactCtl
                 welneZaStruct.Add("fields", parrFields)
             End If
 
-            RaiseEvent StatusLog("Getting ID, Modtimes etc. from eGroupware")
+            RaiseEvent StatusLog(gstrGetBasesFromeGW)
 
 
             Result = ContactSearch(welneZaStruct)
@@ -153,13 +153,13 @@ Public Class welneZaContactCtl
             ' A String reply is taken to mean no data, and an empty collection is returned.
             ' Any other reply that is not an array fails the cast below and ends in the catch.
             If TypeOf Result Is String Then
-                RaiseEvent StatusLog("Nothing seems to have been returned from eGroupware!!")
+                RaiseEvent StatusLog(gstrNothingReturnedFromeGW)
 
                 GetAllBase = New Collection
                 Exit Function
             End If
 
-            RaiseEvent StatusLog("Success.. Got ID, Modtimes etc. from eGroupware")
+            RaiseEvent StatusLog(gstrGetBasesFromeGWReturned)
 
 
             'The call returns a hashtable, only the hashtable values can be read in a FOR NEXT loop. As the key value has to be accessed for the ID fields it is easier to change the results into an array.
@@ -183,7 +183,7 @@ Public Class welneZaContactCtl
         Dim actObjectEntry As DictionaryEntry
 
         Try
-            RaiseEvent StatusLog("Starting to assemble eGroupware item now.")
+            RaiseEvent StatusLog(gstrAssembleItemStart)
 
             For Each actObjectEntry In pxmlStruct
                 With welneZaItem
@@ -305,7 +305,7 @@ Public Class welneZaContactCtl
                 End With
             Next
 
-            RaiseEvent StatusLog("Assemble finished, assembled item had ID: " & CStr(welneZaItem.eGWID))
+            RaiseEvent StatusLog(gstrAssembleItemEnd & CStr(welneZaItem.eGWID))
 
             AssembleItem = welneZaItem
 
@@ -331,7 +331,7 @@ Public Class welneZaContactCtl
             ' A Nothing array is logged and gives an empty collection, not Nothing.
             If Not IsNothing(pxmlArray) Then
 
-                RaiseEvent StatusLog("Starting to assemble eGroupware Item collection, items returned: " & CStr(pxmlArray.Length))
+                RaiseEvent StatusLog(gstrAssembleCollectionStart & CStr(pxmlArray.Length))
 
 
                 ' The array is read by index so that every entry must be an XmlRpcStruct; any
@@ -360,10 +360,10 @@ Public Class welneZaContactCtl
                 Next
             Else
 
-                RaiseEvent StatusLog("Nothing seems to have been returned from eGroupware!!")
+                RaiseEvent StatusLog(gstrNothingReturnedFromeGW)
             End If
 
-            RaiseEvent StatusLog("Assemble finished, total items assembled: " & CStr(colContacts.Count()))
+            RaiseEvent StatusLog(gstrAssembleCollectionEnd & CStr(colContacts.Count()))
 
             AssembleCollection = colContacts
 
@@ -381,14 +381,14 @@ Public Class welneZaContactCtl
         Dim objResult As Object
 
         Try
-            RaiseEvent StatusLog("Sending item to eGroupware, ID is: " & CStr(peGWItem.eGWID))
+            RaiseEvent StatusLog(gstrSendItemToeGW & CStr(peGWItem.eGWID))
 
             objResult = ContactWrite(SetFields(peGWItem))
 
             ' A True reply carries no ID, so the existing eGWID is kept.
             If TypeOf objResult Is Boolean Then
                 If CType(objResult, Boolean) = True Then
-                    RaiseEvent StatusLog("Success.. Got item ID back, ID is: " & CStr(peGWItem.eGWID))
+                    RaiseEvent StatusLog(gstrSendItemToeGWReturned & CStr(peGWItem.eGWID))
                 Else
                     SubmitItem = Nothing
                     Exit Function
@@ -399,7 +399,7 @@ Public Class welneZaContactCtl
                 ' An Integer or String reply is taken as the item's ID. A String that CInt
                 ' cannot convert throws, and the call returns Nothing. A reply of any other
                 ' type leaves the ID unchanged but still stamps the time.
-                RaiseEvent StatusLog("Success.. Got item ID back, ID is: " & objResult.ToString())
+                RaiseEvent StatusLog(gstrSendItemToeGWReturned & objResult.ToString())
                 peGWItem.eGWID = CInt(objResult)
             End If
 
@@ -429,11 +429,11 @@ Public Class welneZaContactCtl
             welneZaStruct.Add("id", CStr(pinteGWID))
             welneZaStruct.Add("fields", GetFields())
 
-            RaiseEvent StatusLog("Getting item from eGroupware with ID: " & CStr(pinteGWID))
+            RaiseEvent StatusLog(gstrGetItemFromeGW & CStr(pinteGWID))
 
             objResult = ContactRead(welneZaStruct)
 
-            RaiseEvent StatusLog("Success.. Got item from eGroupware with ID: " & CStr(pinteGWID))
+            RaiseEvent StatusLog(gstrGetItemFromeGWReturned & CStr(pinteGWID))
 
             GetItem = AssembleItem(CType(objResult(0), XmlRpcStruct))
 
@@ -452,13 +452,13 @@ Public Class welneZaContactCtl
         Dim blnCancel As Boolean
 
         Try
-            RaiseEvent StatusLog("Starting to delete item from eGroupware, ID is: " & CStr(pinteGWID))
+            RaiseEvent StatusLog(gstrDeleteItemStart & CStr(pinteGWID))
 
             ' blnCancel starts as False, so with no handler attached the deletion goes ahead.
             RaiseEvent CancelDelete(pinteGWID, blnCancel)
 
             If blnCancel = True Then
-                RaiseEvent StatusLog("User as canceled deletion of item from eGroupware with ID: " & CStr(pinteGWID))
+                RaiseEvent StatusLog(gstrDeleteItemCanceled & CStr(pinteGWID))
                 DelItem = False
                 Exit Function
             End If
@@ -467,16 +467,16 @@ Public Class welneZaContactCtl
 
             If TypeOf objResult Is Boolean Then
                 If CType(objResult, Boolean) = True Then
-                    RaiseEvent StatusLog("Success.. Item has been deleted from eGroupware, ID was: " & CStr(pinteGWID))
+                    RaiseEvent StatusLog(gstrDeleteItemEnd & CStr(pinteGWID))
 
                     DelItem = True
                 Else
-                    RaiseEvent StatusLog("Deletion failed... Sorry...")
+                    RaiseEvent StatusLog(gstrDeleteItemFailed)
                     DelItem = False
                 End If
             Else
                 ' Any reply that is not a Boolean is counted as a successful deletion.
-                RaiseEvent StatusLog("No status has been returned from server, I guess that the item was deleted.")
+                RaiseEvent StatusLog(gstrDeleteItemNoStatus)
                 DelItem = True
             End If
 
@@ -489,7 +489,7 @@ Public Class welneZaContactCtl
     Private Function GetFields() As System.Array
         ' The upper bound is 43, which gives 44 slots (0 to 43). A new field needs both a
         ' larger bound and its own index. An unset slot would be sent as Nothing.
-        Dim strFields(-1 + 44) As String
+        Dim strFields(43) As String
 
         Try
             'The first two fields must be an organisation name and an unit/abteilung

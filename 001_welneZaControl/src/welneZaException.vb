@@ -70,7 +70,7 @@ Public Class welneZaException
             Case 10
                 Return "Entry does not (longer) exist!"
             Case 1001
-                Return "There was not supplied Start, Endtime or Title for the calendar appointment!"
+                Return gstrCalNoStartEndTimeOrTitle
             Case 9999
                 Return "xmlrpc service is not enabled in the eGroupWare system configuration"
             Case Else
