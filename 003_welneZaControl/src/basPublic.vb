@@ -50,7 +50,7 @@ Public Const gstrErrFunction As String = "There was a critical error in Function
 #End Region
 
 #Region "Warning strings"
-   Public Const gstrToDoCantConvertUgent As String = "Can't convert priority 'urgent' to Outlook setting it to high"
+   Public Const gstrToDoCantConvertUrgent As String = "Can't convert priority 'urgent' to Outlook setting it to high"
 #End Region
 
 End Module

@@ -65,12 +65,12 @@ Public Class oSharedCtl
             oNameSpace = moApp.GetNamespace("MAPI")
             oFolder = oNameSpace.GetDefaultFolder(poFromFolder)
             'Deleting item
-            RaiseEvent StatusLog("Deleting item from Outlook with EntryID: " & pstrEntryID)
+            RaiseEvent StatusLog(gstrDelItemStart & pstrEntryID)
             ' The veto is asked before the folder is searched, so a cancel is reported even when
             ' the EntryID does not exist.
             RaiseEvent CancelDelete(pstrEntryID, bolCancel)
             If bolCancel Then
-                RaiseEvent StatusLog("User canceled, delete aborted.")
+                RaiseEvent StatusLog(gstrDelItemCancel)
                 Return False
             End If
             'Loop all items if match then delete
@@ -82,14 +82,14 @@ Public Class oSharedCtl
                     ' A cached lookup must not return the deleted item.
                     ClearUnknownCache(poFromFolder)
                     'Report
-                    RaiseEvent StatusLog("Success... Item was deleted, EntryID was: " & pstrEntryID)
+                    RaiseEvent StatusLog(gstrDelItemEnd & pstrEntryID)
                     ' Returning straight after Delete matters: continuing the 1-based loop would
                     ' run past the new, smaller Items.Count.
                     Return True
                 End If
             Next
             'If not found report it
-            RaiseEvent StatusLog("Failed deleting item with EntryID: ")
+            RaiseEvent StatusLog(gstrDelItemFailed)
             Return False
 
         Catch ex As COMException
@@ -121,18 +121,18 @@ Public Class oSharedCtl
             oFolder = oNameSpace.GetDefaultFolder(poFolder)
 
             'Report to screen that...
-            RaiseEvent StatusLog("Getting Outlook item with EntryID: " & pstrEntryID)
+            RaiseEvent StatusLog(gstrGetItemStart & pstrEntryID)
             'Found item?
             For p = 1 To oFolder.Items.Count
                 ' This is a linear scan with two COM calls per item. GetUnknownFromCache is the
                 ' faster path for repeated lookups.
                 If oFolder.Items.Item(p).EntryID = pstrEntryID Then
-                    RaiseEvent StatusLog("Success... Item was found.")
+                    RaiseEvent StatusLog(gstrGetItemEnd)
                     Return oFolder.Items.Item(p)
                 End If
             Next
             'No, we didnt find it.
-            RaiseEvent StatusLog("Failed, Item was NOT found!")
+            RaiseEvent StatusLog(gstrGetItemFailed)
         Catch ex As COMException
             RaiseWarning(0, "There was a critical error in Function/Source: GetUnknownItem/System.Runtime.InteropServices.COMException")
             RaiseCriticalErr(0, ex.Message.ToString)
@@ -163,7 +163,7 @@ Public Class oSharedCtl
             oFolder = oNameSpace.GetDefaultFolder(poFolder)
 
             'Report to screen that...
-            RaiseEvent StatusLog("Getting Outlook item bases now")
+            RaiseEvent StatusLog(gstrGetBasesStart)
 
             'Loop throu all items, retriving the EntryID
             For p = 1 To oFolder.Items.Count
@@ -184,7 +184,7 @@ Public Class oSharedCtl
 
             Next
             'Return the list as a collection of welneZaBase
-            RaiseEvent StatusLog("Got all Outlook base items, total count is: " & ocolLocalList.Count)
+            RaiseEvent StatusLog(gstrGetBasesEnd & ocolLocalList.Count)
             ' An empty folder returns an empty collection, not Nothing.
             Return ocolLocalList
         Catch ex As COMException
@@ -208,7 +208,7 @@ Public Class oSharedCtl
             oNameSpace = moApp.GetNamespace("MAPI")
             ofld = oNameSpace.GetDefaultFolder(pofolder)
             'Report to screen that...
-            RaiseEvent StatusLog("Getting Outlook Store ID for store: " & pofolder.ToString)
+            RaiseEvent StatusLog(gstrGetStoreIDStart & pofolder.ToString)
             'Return the ID.
             Return ofld.StoreID
         Catch ex As COMException
@@ -235,7 +235,7 @@ Public Class oSharedCtl
             oNameSpace = moApp.GetNamespace("MAPI")
             oFolder = oNameSpace.GetDefaultFolder(poFolder)
 
-            RaiseEvent StatusLog("Getting Outlook item from cache EntryID is: " & pstrEntryID)
+            RaiseEvent StatusLog(gstrGetFromCacheStart & pstrEntryID)
             ' The cache is rebuilt when the folder's item count differs from the cached count or
             ' the EntryID is not in it, so an item added after a delete is found. An EntryID
             ' missing after the rebuild makes Collection.Item throw, which is reported and gives
@@ -250,7 +250,7 @@ Public Class oSharedCtl
                         ' callers already holding the old one are not affected.
                         mocolCalendar = New Collection
                         'Report
-                        RaiseEvent StatusLog("Cache is out of date, updating it now.")
+                        RaiseEvent StatusLog(gstrGetFromCacheOutOfDate)
                         'Not a match then refresh it
                         'Go and loop it
                         For p = 1 To oFolder.Items.Count
@@ -263,7 +263,7 @@ Public Class oSharedCtl
                     'Return the passed entryID 
                     'If your looking in outlook, then this hard return should give exactly the same results as the reload
 
-                    RaiseEvent StatusLog("Returning Outlook item from cache")
+                    RaiseEvent StatusLog(gstrGetFromCacheEnd)
                     Return mocolCalendar.Item(pstrEntryID)
 
                 Case Is = Outlook.OlDefaultFolders.olFolderContacts
@@ -272,7 +272,7 @@ Public Class oSharedCtl
                     If oFolder.Items.Count <> mocolContacts.Count Or Not mocolContacts.Contains(pstrEntryID) Then
                         mocolContacts = New Collection
                         'Report
-                        RaiseEvent StatusLog("Cache is out of date, updating it now.")
+                        RaiseEvent StatusLog(gstrGetFromCacheOutOfDate)
                         'Not a match then refresh it
                         'Go and loop it
                         For p = 1 To oFolder.Items.Count
@@ -283,7 +283,7 @@ Public Class oSharedCtl
                     'Return the passed entryID 
                     'If your looking in outlook, then this hard return should give exactly the same results as the reload
 
-                    RaiseEvent StatusLog("Returning Outlook item from cache")
+                    RaiseEvent StatusLog(gstrGetFromCacheEnd)
                     Return mocolContacts.Item(pstrEntryID)
 
                 Case Is = Outlook.OlDefaultFolders.olFolderNotes
@@ -292,7 +292,7 @@ Public Class oSharedCtl
                     If oFolder.Items.Count <> mocolNotes.Count Or Not mocolNotes.Contains(pstrEntryID) Then
                         mocolNotes = New Collection
                         'Report
-                        RaiseEvent StatusLog("Cache is out of date, updating it now.")
+                        RaiseEvent StatusLog(gstrGetFromCacheOutOfDate)
                         'Not a match then refresh it
                         'Go and loop it
                         For p = 1 To oFolder.Items.Count
@@ -303,7 +303,7 @@ Public Class oSharedCtl
                     'Return the passed entryID 
                     'If your looking in outlook, then this hard return should give exactly the same results as the reload
 
-                    RaiseEvent StatusLog("Returning Outlook item from cache")
+                    RaiseEvent StatusLog(gstrGetFromCacheEnd)
                     Return mocolNotes.Item(pstrEntryID)
 
                 Case Is = Outlook.OlDefaultFolders.olFolderTasks
@@ -312,7 +312,7 @@ Public Class oSharedCtl
                     If oFolder.Items.Count <> mocolTasks.Count Or Not mocolTasks.Contains(pstrEntryID) Then
                         mocolTasks = New Collection
                         'Report
-                        RaiseEvent StatusLog("Cache is out of date, updating it now.")
+                        RaiseEvent StatusLog(gstrGetFromCacheOutOfDate)
                         'Not a match then refresh it
                         'Go and loop it
                         For p = 1 To oFolder.Items.Count
@@ -323,7 +323,7 @@ Public Class oSharedCtl
                     'Return the passed entryID 
                     'If your looking in outlook, then this hard return should give exactly the same results as the reload
 
-                    RaiseEvent StatusLog("Returning Outlook item from cache")
+                    RaiseEvent StatusLog(gstrGetFromCacheEnd)
                     Return mocolTasks.Item(pstrEntryID)
 
 

@@ -65,7 +65,7 @@ Public Class oToDoCtl
                     ' Outlook importance has only three levels, so Urgent and High both map to
                     ' olImportanceHigh. A priority not listed here leaves Importance unchanged.
                     Case welneZa.Items.welneZaInfoLog.InfoLogPriority.Urgent
-                        RaiseWarning(0, "Can't convert priority 'urgent' to Outlook setting it to high")
+                        RaiseWarning(0, gstrToDoCantConvertUrgent)
                         oItem.Importance = Outlook.OlImportance.olImportanceHigh
                     Case welneZa.Items.welneZaInfoLog.InfoLogPriority.High
                         oItem.Importance = Outlook.OlImportance.olImportanceHigh
@@ -142,7 +142,7 @@ Public Class oToDoCtl
         If bolRetry Then
             ' Both passes failed. The caller gets Nothing after CriticalErr has been raised.
             If oItem.EntryID = "" Then
-                RaiseCriticalErr(0, "There was a error creating a new Outlook item, a secound try didnt help. Sorry :-)")
+                RaiseCriticalErr(0, gstrErrCreatingNewItemCritical)
                 Exit Function
             End If
             RaiseWarning(0, "There was a error creating a new Outlook item, but we handled it and we should be okay now!")
