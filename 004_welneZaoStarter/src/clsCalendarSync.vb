@@ -356,8 +356,8 @@ nextBase:
                 SaveDB(True)
             End If
         Catch ex
-            ' Cancellation is recognised only by this exact text, which CheckCancel throws. The
-            ' two strings must stay identical, or a cancel is logged as a critical error.
+            ' Cancellation is recognised only by this exact text, gstrUserCanceled, which CheckCancel
+            ' throws. Any other text is logged as a critical error.
             If ex.Message = gstrUserCanceled Then
                 'This was just the user canceling the sync, we handle that one differently
                 AddToLog(gstrUserCanceled, LogLevel.Warning)

@@ -425,8 +425,8 @@ LABEL_Cont_02:
             End If
             Exit Sub
         Catch ex As Exception
-            ' Cancellation is recognised only by this exact text. It must stay identical to the
-            ' message thrown in CheckCancel.
+            ' Cancellation is recognised only by this exact text, gstrUserCanceled, which
+            ' CheckCancel throws.
             If ex.Message = gstrUserCanceled Then
                 AddToLog(gstrUserCanceled, LogLevel.Warning)
             Else

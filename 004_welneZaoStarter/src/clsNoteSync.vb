@@ -305,8 +305,8 @@ Public Class clsNoteSync
                 SaveDB(True)
             End If
         Catch exNotCh As Exception
-            ' A cancel is recognised only by this exact text, which must stay identical to the
-            ' message thrown in CheckCancel.
+            ' A cancel is recognised only by this exact text, gstrUserCanceled, which
+            ' CheckCancel throws.
             If exNotCh.Message = gstrUserCanceled Then
                 AddToLog(gstrUserCanceled, LogLevel.Warning)
             Else

@@ -362,8 +362,8 @@ Public Class clsToDoSync
         Catch ex As System.Exception
 
             ' A general error has occured.
-            ' Cancel is recognised only by this exact text, so it must stay identical to the
-            ' message thrown in CheckCancel. Any other text is logged as a critical error.
+            ' Cancel is recognised only by this exact text, gstrUserCanceled, which CheckCancel
+            ' throws. Any other text is logged as a critical error.
             If ex.Message = gstrUserCanceled Then
                 basPublic.AddToLog(gstrUserCanceled, basPublic.LogLevel.Warning)
             Else
